@@ -1,0 +1,53 @@
+Partial Class FormDocument
+    Inherits DevComponents.DotNetBar.Office2007Form
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents PdfBookmarksView1 As O2S.Components.PDFView4NET.PDFBookmarksView
+    Friend WithEvents PdfPageView1 As O2S.Components.PDFView4NET.PDFPageView
+    Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
+    Friend WithEvents PdfFileAttachmentsView1 As O2S.Components.PDFView4NET.PDFFileAttachmentsView
+    Friend WithEvents PdfDocument1 As O2S.Components.PDFView4NET.PDFDocument
+    Friend WithEvents TabControl1 As DevComponents.DotNetBar.TabControl
+    Friend WithEvents TabControlPanel1 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem1 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel3 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem3 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel2 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem2 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents colFileName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colDescription As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colModDate As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colSize As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabControlPanel4 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents AdvTree1 As DevComponents.AdvTree.AdvTree
+    Friend WithEvents NodeConnector1 As DevComponents.AdvTree.NodeConnector
+    Friend WithEvents ElementStyle1 As DevComponents.DotNetBar.ElementStyle
+    Friend WithEvents TabItem4 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents Node1 As DevComponents.AdvTree.Node
+    Friend WithEvents Node2 As DevComponents.AdvTree.Node
+    Friend WithEvents Button_Find As System.Windows.Forms.Button
+    Friend WithEvents TextBox_Text As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents TextBox_PageText As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem_Delete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_Property As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_Edit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_SendTo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_EditCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem_Cut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_Copy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_Past As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem_NoteSendTo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabControlPanel5 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents TabItem5 As DevComponents.DotNetBar.TabItem
+    Friend WithEvents TabControlPanel6 As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents AdvTree2 As DevComponents.AdvTree.AdvTree
+    Friend WithEvents Node3 As DevComponents.AdvTree.Node
+    Friend WithEvents NodeConnector2 As DevComponents.AdvTree.NodeConnector
+End Class
