@@ -8,8 +8,6 @@ Imports System.Drawing
 Partial Public Class Form1
 
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
-    Public Const WM_CLOSE As Int32 = &H10
-    Const WAC_BUTTON5_UP As Int32 = 10
 
     Private Sub Process_Annotation_Text_Modify(newForm As FormDocument, str_val() As String)
         Dim xml_string As String

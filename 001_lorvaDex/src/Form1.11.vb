@@ -35,7 +35,6 @@ Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
 #Region "Global Variables"
-    Public Const WM_CLOSE As Integer = 16
 #End Region
 
 #Region "Annotation function"

@@ -3,8 +3,6 @@ Imports O2S.Components.PDFView4NET.Annotations
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Public Const WM_CLOSE = 16
-    Private Const WAC_BUTTON5_UP As Integer = &HA
 
     ''' <summary>
     ''' Handles both Clear buttons. A Nothing sender marks a call from code rather than a click: it

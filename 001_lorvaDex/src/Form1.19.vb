@@ -10,7 +10,6 @@ Imports O2S.Components.PDFView4NET.Text
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Private Const WAC_BUTTON5_UP As Integer = &HA
 
     Private Sub ButtonItem_ClsFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim myForm As FormDocument = GetFormDocument()

@@ -4,7 +4,6 @@ Imports O2S.Components.PDFView4NET
 
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
-    Private Const WAC_BUTTON5_UP As Integer = &HA
 
 #Region "send Message"
     Private Sub ButtonItem_Stamps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem_Approved.Click, ButtonItem_AsIs.Click, ButtonItem_Confidential.Click, ButtonItem_Departmental.Click, ButtonItem_Draft.Click, ButtonItem_Experimental.Click, ButtonItem_Expired.Click, ButtonItem_Final.Click, ButtonItem_ForComment.Click, ButtonItem_ForPublicRelease.Click, ButtonItem_NotApproved.Click, ButtonItem_NotForPublicRelease.Click, ButtonItem_Sold.Click, ButtonItem_TopSecret.Click, ButtonItem_custom1.Click, ButtonItem_custom2.Click, ButtonItem_custom3.Click

@@ -35,8 +35,6 @@ Imports EventSource4Net
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Public Const WM_CLOSE As Int32 = &H10
-    Const WAC_BUTTON5_UP As Int32 = &HA
     Private Sub ButtonItem_Share_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonItem_Share.Click
         Dim current_saveflag As Boolean
         If ActiveMdiChild Is Nothing Then

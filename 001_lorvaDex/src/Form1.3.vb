@@ -57,7 +57,7 @@ Partial Public Class Form1
                 Me.Activate()
                 ' The handler is called directly with Nothing for sender and arguments, so it must
                 ' not depend on either.
-                ButtonItem_ScreenShort_Click(Nothing, Nothing)
+                ButtonItem_ScreenShot_Click(Nothing, Nothing)
             ElseIf m.Msg = WM_HOTKEY AndAlso m.LParam.Equals(lParam_x) Then
             Else
                 ' Tablet messages and both matched hotkeys return without reaching the base

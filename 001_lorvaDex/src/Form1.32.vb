@@ -351,7 +351,6 @@ Partial Public Class Form1
         PostMsg.Top = Screen.AllScreens(monitor).WorkingArea.Top + Screen.AllScreens(monitor).WorkingArea.Height / 2 - PostMsg.Height / 2
 
     End Sub
-    Private Const WAC_BUTTON5_UP = &HA
 
 
 

@@ -125,7 +125,6 @@ Partial Public Class Form1
 
 #Region "Windows フォーム デザイナで生成されたコード "
 
-    Private Declare Function UnregisterHotKey Lib "user32" (ByVal hWnd As IntPtr, ByVal id As Integer) As Integer
 
     Public array_CourseID As New ArrayList()
     Public array_CourseName As New ArrayList()

@@ -17,8 +17,6 @@ Imports O2S.Components.PDF4NET.Forms
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    'アプリケーション定義メッセージ
-    Private Const WAC_BUTTON5_UP As Integer = &HA
 
     Public Sub AnnotationClick(sender As Object, e As O2S.Components.PDFView4NET.AnnotationClickEventArgs, newForm As FormDocument)
 

@@ -17,7 +17,6 @@ Imports O2S.Components.PDF4NET
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Public Const WM_CLOSE As Integer = 16
 
     Private Sub Process_Pooling(ByVal newForm As FormDocument, ByVal str_val() As String)
 

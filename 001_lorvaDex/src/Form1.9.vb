@@ -14,7 +14,6 @@ Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
 
-    Private Const WAC_BUTTON5_UP As Integer = &HA
 
     Private Sub Process_Annotation_Strikeout_Modify(ByVal newForm As FormDocument, ByVal str_val() As String)
 

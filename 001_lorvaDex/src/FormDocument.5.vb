@@ -18,23 +18,6 @@ Partial Public Class FormDocument
 
 #End Region
 
-    '=== API ===
-    Private Declare Function GetScrollPos _
-    Lib "user32.dll" _
-     (ByVal hWnd As IntPtr, _
-     ByVal nBar As Integer) As Integer
-    Private Declare Function SetScrollPos _
-     Lib "user32.dll" _
-     (ByVal hWnd As IntPtr, _
-     ByVal nBar As Integer, _
-     ByVal nPos As Integer, _
-     ByVal bRedraw As Boolean) As Integer
-    Private Declare Function PostMessageA Lib "user32.dll" _
-      (ByVal hwnd As IntPtr, _
-       ByVal wMsg As Integer, _
-       ByVal wParam As Integer, _
-       ByVal lParam As Integer) As Boolean
-    '============
 
 #Region "ToolStripMenuItem_DeleteFile_Click Event"
 
