@@ -67,7 +67,7 @@ Namespace O2S.Components.PDFView4NET
                 If ol IsNot Nothing Then ReadOutlines(ol.Elements.GetDictionary("/First"), doc.Bookmarks, pd, doc)
                 Dim names = pd.Internals.Catalog.Elements.GetDictionary("/Names")
                 If names IsNot Nothing Then ReadNameTree(names.Elements.GetDictionary("/EmbeddedFiles"), doc)
-                If pd.SecuritySettings.IsEncrypted Then
+                If System.Text.Encoding.ASCII.GetString(doc.Bytes).Contains("/Encrypt") Then
                     Dim s = pd.SecuritySettings
                     doc.SecurityManager = New PDFSecurityManager With {
                         .AllowPrint = s.PermitPrint, .AllowModifyDocument = s.PermitModifyDocument,
@@ -297,8 +297,22 @@ Namespace O2S.Components.PDFView4NET
 
         ' ---- writing ----
 
+        ' A copy opened without the owner password cannot be modified: its pages go into a new file.
+        Private Function OpenForWrite(doc As PDFDocument) As SDoc
+            Try
+                Return Open(doc.Bytes, doc.Password, PdfDocumentOpenMode.Modify)
+            Catch ex As PdfReaderException
+                Dim src = Open(doc.Bytes, doc.Password, PdfDocumentOpenMode.Import)
+                Dim pd As New SDoc()
+                For Each p As SPage In src.Pages
+                    pd.AddPage(p)
+                Next
+                Return pd
+            End Try
+        End Function
+
         Friend Function Write(doc As PDFDocument) As Byte()
-            Using pd = Open(doc.Bytes, doc.Password, PdfDocumentOpenMode.Modify)
+            Using pd = OpenForWrite(doc)
                 For i As Integer = 0 To Math.Min(pd.PageCount, doc.Pages.Count) - 1
                     Dim p = pd.Pages(i)
                     Dim pg = doc.Pages(i)
