@@ -341,6 +341,16 @@ Module Server
                 Return If(p Is Nothing, "", File.ReadAllText(p, utf8))
             Case "isjoin", "join", "exit", "syncon", "syncoff", "cost"
                 Return Session(mode, uid, course, x("RoomID") & "")
+            Case "userlist"
+                ' participants (FormList): who joined the session or uses the room's message relay
+                SyncLock gate
+                    Dim room = x("RoomID") & "", s As Dictionary(Of String, Date) = Nothing
+                    sessions.TryGetValue(course & "|" & room, s)
+                    Dim ids As IEnumerable(Of String) = If(s Is Nothing, New List(Of String), s.Keys.ToList())
+                    If rooms.ContainsKey(room) Then ids = ids.Union(rooms(room).Keys)
+                    Return Xd(ids.Where(Function(u) u <> "").ToList().Select(Function(u) Rec("UserID", u, "UserName", If(UserRow(u) Is Nothing, u, UserRow(u)(3)),
+                              "JoinTime", If(s IsNot Nothing AndAlso s.ContainsKey(u), s(u).ToString("HH:mm:ss"), ""))))
+                End SyncLock
             Case "send"
                 Return Relay(q("from") & "", q("to") & "", q("uid"), form("xml") & "")
             Case "recv"
