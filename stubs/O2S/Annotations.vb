@@ -147,7 +147,7 @@ Namespace O2S.Components.PDFView4NET.Annotations
         Public Property Subject As String = ""
         Public Property CreationDate As Date = Date.Now
         Public Property ModifiedDate As Date = Date.Now
-        Public Property Color As PDFDeviceColor = New PDFRgbColor(255, 0, 0)
+        Friend Property ColorValue As PDFDeviceColor = New PDFRgbColor(255, 0, 0)
         Public Property Flags As PDFAnnotationFlags = PDFAnnotationFlags.Print
         Public Property Opacity As Double = 1
         Public Property Rotation As PDFRotationMode
@@ -176,8 +176,17 @@ Namespace O2S.Components.PDFView4NET.Annotations
         End Property
     End Class
 
+    ' Color is declared here and on links, not on the base: a file imports the base type.
     Public MustInherit Class PDFMarkupAnnotation
         Inherits PDFAnnotation
+        Public Property Color As PDFDeviceColor
+            Get
+                Return ColorValue
+            End Get
+            Set(value As PDFDeviceColor)
+                ColorValue = value
+            End Set
+        End Property
     End Class
 
     Public MustInherit Class PDFSCAnnotation
@@ -361,6 +370,14 @@ Namespace O2S.Components.PDFView4NET.Annotations
         Inherits PDFAnnotation
         Public Property Action As Actions.PDFAction
         Public Property BorderWidth As Double
+        Public Property Color As PDFDeviceColor
+            Get
+                Return ColorValue
+            End Get
+            Set(value As PDFDeviceColor)
+                ColorValue = value
+            End Set
+        End Property
         Public Sub New()
             Color = New PDFRgbColor(0, 0, 255)
         End Sub

@@ -644,16 +644,17 @@ Namespace O2S.Components.PDFView4NET
                         If Not _moved Then RaiseEvent PageClick(Me, New PageClickEventArgs(_dragPage, x.ToPage(e.X, e.Y)))
                     ElseIf _moved Then
                         Dim r = x.ToDevice(_hit.PDFRectangle)
+                        Dim old = _hit.PDFRectangle.Copy()
                         If _resizing Then
                             Dim nr = x.ToPage(RectangleF.FromLTRB(r.Left, r.Top, Math.Max(r.Left + 4, e.X), Math.Max(r.Top + 4, e.Y)))
                             Geometry.Resize(_hit, nr)
                             _hit.ModifiedDate = Date.Now
-                            RaiseEvent AfterAnnotationResize(Me, New AfterAnnotationResizeEventArgs(_hit))
+                            RaiseEvent AfterAnnotationResize(Me, New AfterAnnotationResizeEventArgs(_hit, old))
                         Else
                             Dim a = x.ToPage(_down.X, _down.Y), b = x.ToPage(e.X, e.Y)
                             Geometry.Move(_hit, b.X - a.X, b.Y - a.Y)
                             _hit.ModifiedDate = Date.Now
-                            RaiseEvent AfterAnnotationMove(Me, New AfterAnnotationMoveEventArgs(_hit))
+                            RaiseEvent AfterAnnotationMove(Me, New AfterAnnotationMoveEventArgs(_hit, old))
                         End If
                     End If
                 Case UserInteractiveWorkMode.TextSelect

@@ -119,7 +119,7 @@ Namespace O2S.Components.PDFView4NET
             If (a.Flags And (PDFAnnotationFlags.Hidden Or PDFAnnotationFlags.Invisible)) <> 0 Then Return
             Dim s As Single = CSng(x.Scale)
             Dim rc = x.ToDevice(a.PDFRectangle)
-            Dim col = Argb(a.Color, a.Alpha, Color.Red)
+            Dim col = Argb(a.ColorValue, a.Alpha, Color.Red)
             Dim state = g.Save()
             g.SmoothingMode = SmoothingMode.AntiAlias
             Select Case True
@@ -133,7 +133,7 @@ Namespace O2S.Components.PDFView4NET
                             If ell Then g.FillEllipse(b, inner) Else g.FillRectangle(b, inner)
                         End Using
                     End If
-                    If w > 0 AndAlso a.Color IsNot Nothing Then
+                    If w > 0 AndAlso a.ColorValue IsNot Nothing Then
                         Using p As New Pen(col, w)
                             If ell Then g.DrawEllipse(p, inner) Else g.DrawRectangle(p, inner.X, inner.Y, inner.Width, inner.Height)
                         End Using
@@ -212,7 +212,7 @@ Namespace O2S.Components.PDFView4NET
                     End If
                 Case TypeOf a Is PDFTextAnnotation, TypeOf a Is PDFFileAttachmentAnnotation
                     Dim icon As New RectangleF(rc.X, rc.Y, 20 * s, 20 * s)
-                    g.FillRectangle(New SolidBrush(Argb(a.Color, a.Alpha, Color.Yellow)), icon)
+                    g.FillRectangle(New SolidBrush(Argb(a.ColorValue, a.Alpha, Color.Yellow)), icon)
                     g.DrawRectangle(Pens.Black, icon.X, icon.Y, icon.Width, icon.Height)
                     If TypeOf a Is PDFTextAnnotation Then
                         For i As Integer = 1 To 3

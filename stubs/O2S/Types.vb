@@ -178,14 +178,18 @@ Namespace O2S.Components.PDFView4NET
     End Class
     Public Class AfterAnnotationMoveEventArgs
         Inherits AnnotationEventArgs
-        Public Sub New(a As PDFAnnotation)
+        Public Property OldRectangle As PDFRectangle
+        Public Sub New(a As PDFAnnotation, old As PDFRectangle)
             MyBase.New(a)
+            OldRectangle = old
         End Sub
     End Class
     Public Class AfterAnnotationResizeEventArgs
         Inherits AnnotationEventArgs
-        Public Sub New(a As PDFAnnotation)
+        Public Property OldRectangle As PDFRectangle
+        Public Sub New(a As PDFAnnotation, old As PDFRectangle)
             MyBase.New(a)
+            OldRectangle = old
         End Sub
     End Class
     Public Class AnnotationClickEventArgs
