@@ -42,7 +42,7 @@ Public Class FormQGraph
         ZedGraphControl1.Invalidate()
     End Sub
 
-    Private Sub FormQGraph_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub FormQGraph_Shown(sender As Object, e As EventArgs) Handles Me.Shown, Me.Activated
         DisplayData(frmForm1.response_count)
     End Sub
 
