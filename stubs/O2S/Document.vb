@@ -88,7 +88,15 @@ Namespace O2S.Components.PDFView4NET
             OnChanged()
         End Sub
 
+        Private _pig As UglyToad.PdfPig.PdfDocument
+        Friend Function Pig() As UglyToad.PdfPig.PdfDocument
+            If _pig Is Nothing AndAlso Bytes IsNot Nothing Then _pig = UglyToad.PdfPig.PdfDocument.Open(Bytes, New UglyToad.PdfPig.ParsingOptions() With {.Password = Password})
+            Return _pig
+        End Function
+
         Public Sub Close()
+            If _pig IsNot Nothing Then _pig.Dispose()
+            _pig = Nothing
             Pages.Clear()
             FileAttachments.Clear()
             Bookmarks.Clear()

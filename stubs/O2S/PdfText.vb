@@ -15,15 +15,13 @@ Namespace O2S.Components.PDFView4NET
             Dim list As New List(Of Glyph)
             If page.Document Is Nothing OrElse page.Document.Bytes Is Nothing Then Return list
             Try
-                Using pp = UglyToad.PdfPig.PdfDocument.Open(page.Document.Bytes, New ParsingOptions() With {.Password = page.Document.Password})
-                    For Each l In pp.GetPage(page.Index + 1).Letters
-                        If String.IsNullOrWhiteSpace(l.Value) Then Continue For
-                        Dim b = l.BoundingBox
-                        list.Add(New Glyph With {.Text = l.Value, .X = l.StartBaseLine.X, .Y = l.StartBaseLine.Y,
-                                 .Left = b.Left, .Bottom = b.Bottom, .Right = b.Right, .Top = b.Top,
-                                 .Size = If(l.PointSize > 0, l.PointSize, Math.Max(1, b.Height))})
-                    Next
-                End Using
+                For Each l In page.Document.Pig().GetPage(page.Index + 1).Letters
+                    If String.IsNullOrWhiteSpace(l.Value) Then Continue For
+                    Dim b = l.BoundingBox
+                    list.Add(New Glyph With {.Text = l.Value, .X = l.StartBaseLine.X, .Y = l.StartBaseLine.Y,
+                             .Left = b.Left, .Bottom = b.Bottom, .Right = b.Right, .Top = b.Top,
+                             .Size = If(l.PointSize > 0, l.PointSize, Math.Max(1, b.Height))})
+                Next
             Catch
             End Try
             Return list
