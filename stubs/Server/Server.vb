@@ -500,13 +500,17 @@ Module Server
         Return rooms(room)(user)
     End Function
 
-    ' Queues the command for every other member of the room (or only the one named by uid).
+    ' Queues the command for every other member of the room (or only the one named by uid);
+    ' a student's control-admin-msg goes to the room's teachers (admins and course providers) only.
     Function Relay(from As String, room As String, target As String, msg As String) As String
         If msg = "" Then Return ""
+        Dim toTeachers = msg.StartsWith("control-admin-msg,"), cs = Courses()
         SyncLock gate
             If msg.StartsWith("control-") Then lastControl(room) = msg
             Mem(room, from)
             For Each kv In rooms(room)
+                Dim u = If(toTeachers, UserRow(kv.Key), Nothing)
+                If toTeachers AndAlso Not (u IsNot Nothing AndAlso (u(6) = "admin" OrElse cs.Any(Function(c) c(3) = room AndAlso InList(c(8), u(2))))) Then Continue For
                 If kv.Key <> from AndAlso (String.IsNullOrEmpty(target) OrElse target = kv.Key OrElse target = kv.Value.Ip) Then
                     kv.Value.Q.Add(msg)
                     If kv.Value.Q.Count > 1000 Then kv.Value.Q.RemoveAt(0)
