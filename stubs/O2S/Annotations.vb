@@ -343,8 +343,18 @@ Namespace O2S.Components.PDFView4NET.Annotations
 
     Public Class PDFStampAnnotation
         Inherits PDFMarkupAnnotation
-        Public Property Icon As PDFStampAnnotationIcon = PDFStampAnnotationIcon.Draft
+        Private _icon As PDFStampAnnotationIcon = PDFStampAnnotationIcon.Draft
         Public Property IconName As String = "Draft"
+        ' A standard stamp icon also names the stamp.
+        Public Property Icon As PDFStampAnnotationIcon
+            Get
+                Return _icon
+            End Get
+            Set(value As PDFStampAnnotationIcon)
+                _icon = value
+                If value < PDFStampAnnotationIcon.Custom AndAlso value >= 0 Then IconName = value.ToString()
+            End Set
+        End Property
         Public Property Appearance As PDFAnnotationAppearance
         Public Overrides ReadOnly Property Type As PDFAnnotationType
             Get

@@ -159,7 +159,8 @@ Namespace O2S.Components.PDFView4NET
                 Return _zoom
             End Get
             Set(value As Double)
-                If value <= 0 Then Return
+                ' the zoom slider writes back the rounded zoom of a fit mode: that keeps the mode
+                If value <= 0 OrElse Math.Abs(value - _zoom) < 0.5 Then Return
                 _zoom = value
                 _zoomMode = PDFZoomMode.Custom
                 Relayout()
@@ -301,8 +302,10 @@ Namespace O2S.Components.PDFView4NET
 
         Protected Overrides Sub OnResize(e As EventArgs)
             MyBase.OnResize(e)
+            Dim z = _zoom
             Relayout()
             Invalidate()
+            If z <> _zoom Then RaiseEvent ZoomChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnScroll(se As ScrollEventArgs)

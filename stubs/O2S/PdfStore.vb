@@ -267,8 +267,9 @@ Namespace O2S.Components.PDFView4NET
                     End If
                 Case PDFAnnotationType.Stamp
                     Dim st = CType(a, PDFStampAnnotation)
-                    st.IconName = If(d.Elements.ContainsKey("/IconName"), d.Elements.GetString("/IconName"), d.Elements.GetName("/Name").TrimStart("/"c))
-                    st.Icon = If(d.Elements.ContainsKey("/Icon"), CType(d.Elements.GetInteger("/Icon"), PDFStampAnnotationIcon), ParseEnum(Of PDFStampAnnotationIcon)(st.IconName))
+                    Dim nm As String = If(d.Elements.ContainsKey("/IconName"), d.Elements.GetString("/IconName"), d.Elements.GetName("/Name").TrimStart("/"c))
+                    st.Icon = If(d.Elements.ContainsKey("/Icon"), CType(d.Elements.GetInteger("/Icon"), PDFStampAnnotationIcon), ParseEnum(Of PDFStampAnnotationIcon)(nm))
+                    st.IconName = nm
                     Dim img = d.Elements.GetDictionary("/ImageData")
                     If img IsNot Nothing AndAlso img.Stream IsNot Nothing Then
                         st.Appearance = New PDFImageAppearance(New Bitmap(New MemoryStream(img.Stream.UnfilteredValue)))
