@@ -245,9 +245,9 @@ Partial Public Class Form1
         End If
         change_PageNumber(newForm, split_string(9))
         g_adminname = DecodeBase64(split_string(0))
-        If split_string.Length > 10 Then
-            If newForm.ha_annotation_indexid.ContainsKey(split_string(10)) Then
-                my_annobj = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid.Item(split_string(10)))
+        If split_string.Length > 15 Then
+            If newForm.ha_annotation_indexid.ContainsKey(split_string(15)) Then
+                my_annobj = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid.Item(split_string(15)))
             End If
         Else
             my_annobj = findAnnotation(newForm, CDbl(split_string(1)), CDbl(split_string(2)), CDbl(split_string(3)), CDbl(split_string(4)), PDFAnnotationType.Square)

@@ -51,16 +51,16 @@ Partial Public Class Form1
         Dim single_info As String = str_val(1)
         Dim val() As String = single_info.Split(str_sp)
         Dim obj_Squiggly As PDFSquigglyAnnotation = Nothing
-        newForm = change_ActiveDocuemnt(val(8))
+        newForm = change_ActiveDocuemnt(val(9))
         If newForm Is Nothing Then
             LabelItem_Status.Text = My.Resources.STATUS_REMOTE_INVALID + str_val(0)
             Exit Sub
         End If
-        change_PageNumber(newForm, val(9))
+        change_PageNumber(newForm, val(10))
         g_adminname = DecodeBase64(val(0))
-        If val.Length > 10 Then
-            If newForm.ha_annotation_indexid.ContainsKey(val(10)) = True Then
-                obj_Squiggly = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid.Item(val(10)))
+        If val.Length > 11 Then
+            If newForm.ha_annotation_indexid.ContainsKey(val(11)) = True Then
+                obj_Squiggly = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid.Item(val(11)))
             End If
         Else
             obj_Squiggly = findAnnotation(newForm, val(1), val(2), val(3), val(4), PDFAnnotationType.Squiggly)
@@ -135,9 +135,9 @@ Partial Public Class Form1
         newForm.TabItem2.Visible = True
         Document_Change(True, newForm)
         newForm.admin_annotation = True
-        l_y = newForm.all_annotation_cnt.Item(newForm.PdfPageView1.PageNumber)
+        l_y = newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
         save_AnnotationInfo(newForm.PdfPageView1.PageNumber, newForm)
-        newForm.all_annotation_total += newForm.all_annotation_cnt.Item(newForm.PdfPageView1.PageNumber) - l_y
+        newForm.all_annotation_total += newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - l_y
         newForm.ListViewEx_Annotation.VirtualListSize = newForm.all_annotation_total
 
         'add to annotation tab
@@ -323,9 +323,9 @@ Partial Public Class Form1
         newForm.TabItem2.Visible = True
         Document_Change(True, newForm)
         newForm.admin_annotation = True
-        l_y = newForm.all_annotation_cnt.Item(newForm.PdfPageView1.PageNumber)
+        l_y = newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
         save_AnnotationInfo(newForm.PdfPageView1.PageNumber, newForm)
-        newForm.all_annotation_total += newForm.all_annotation_cnt.Item(newForm.PdfPageView1.PageNumber) - l_y
+        newForm.all_annotation_total += newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - l_y
         newForm.ListViewEx_Annotation.VirtualListSize = newForm.all_annotation_total
     End Sub
 
@@ -407,9 +407,9 @@ Partial Public Class Form1
         newForm.TabItem2.Visible = True
         Document_Change(True, newForm)
         newForm.admin_annotation = True
-        l_y = newForm.all_annotation_cnt.Item(newForm.PdfPageView1.PageNumber)
+        l_y = newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
         save_AnnotationInfo(newForm.PdfPageView1.PageNumber, newForm)
-        newForm.all_annotation_total += newForm.all_annotation_cnt.Item(newForm.PdfPageView1.PageNumber) - l_y
+        newForm.all_annotation_total += newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - l_y
         newForm.ListViewEx_Annotation.VirtualListSize = newForm.all_annotation_total
     End Sub
 

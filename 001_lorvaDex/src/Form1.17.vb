@@ -41,11 +41,11 @@ Partial Public Class Form1
         ' Only the teacher with sync on broadcasts. A call with e = Nothing applies the mode
         ' without rebroadcasting it.
         If viewer_admin And CheckBoxItem_Sync.Checked = True And e IsNot Nothing Then
-            sendBroadcastMessage("control-zoommode", PDFZoomMode.ActualSize & "," & my_FormDocument.PdfFileName)
+            sendBroadcastMessage("control-zoommode", 3 & "," & my_FormDocument.PdfFileName)
         End If
         If ButtonItem_recaction.Checked = True Then
-            ' The recorded code is a literal (3 actual size, 2 fit page, 1 fit width), not the
-            ' PDFZoomMode value sent to the class. Record line:
+            ' The sent and recorded code is a literal (3 actual size, 2 fit page, 1 fit width), not the
+            ' PDFZoomMode value (SetData reads it). Record line:
             ' "control-zoommode,code,file,room,group".
             writeRecData(0, "control-zoommode," & 3 & "," & my_FormDocument.PdfFileName & "," & my_room & "," & g_group)
         End If
@@ -77,7 +77,7 @@ Partial Public Class Form1
         SliderItem_Zoom.Value = my_FormDocument.PdfPageView1.Zoom
         SliderItem_Zoom.Text = SliderItem_Zoom.Value & "%"
         If viewer_admin And CheckBoxItem_Sync.Checked = True And e IsNot Nothing Then
-            sendBroadcastMessage("control-zoommode", PDFZoomMode.FitPage & "," & my_FormDocument.PdfFileName)
+            sendBroadcastMessage("control-zoommode", 2 & "," & my_FormDocument.PdfFileName)
         End If
         If ButtonItem_recaction.Checked = True Then
             writeRecData(0, "control-zoommode," & 2 & "," & my_FormDocument.PdfFileName & "," & my_room & "," & g_group)
@@ -106,7 +106,7 @@ Partial Public Class Form1
         SliderItem_Zoom.Value = my_FormDocument.PdfPageView1.Zoom
         SliderItem_Zoom.Text = SliderItem_Zoom.Value & "%"
         If viewer_admin And CheckBoxItem_Sync.Checked = True And e IsNot Nothing Then
-            sendBroadcastMessage("control-zoommode", PDFZoomMode.FitWidth & "," & my_FormDocument.PdfFileName)
+            sendBroadcastMessage("control-zoommode", 1 & "," & my_FormDocument.PdfFileName)
         End If
         If ButtonItem_recaction.Checked = True Then
             writeRecData(0, "control-zoommode," & 1 & "," & my_FormDocument.PdfFileName & "," & my_room & "," & g_group)

@@ -415,7 +415,7 @@ Partial Public Class Form1
                 End If
             End If
             If (Form.selected_annotation.Type = PDFAnnotationType.StrikeOut) Then
-                Dim line As PDFUnderlineAnnotation = CType(Form.selected_annotation, PDFUnderlineAnnotation)
+                Dim line As PDFStrikeOutAnnotation = CType(Form.selected_annotation, PDFStrikeOutAnnotation)
                 Form.PdfPageView1.BeginContentUpdate()
                 line.Color = convertColorToPDFRgbColor(ColorPicker_Line.SelectedColor)
                 line.ModifiedDate = Now

@@ -263,7 +263,7 @@ Partial Public Class Form1
                     End If
 
                     If ButtonItem_recaction.Checked Then
-                        writeRecData(0, "annotation-highlight-modify," & messagebuf & "," & my_room & "," & g_group)
+                        writeRecData(0, "annotation-text-modify," & messagebuf & "," & my_room & "," & g_group)
 
                     End If
 
@@ -301,6 +301,7 @@ Partial Public Class Form1
 
                     messagebuf = setMessageString(messagebuf, EncodeBase64(FileAttachment_ann.FileName))
                     messagebuf = setMessageString(messagebuf, EncodeBase64(FileAttachment_ann.Description))
+                    messagebuf = setMessageString(messagebuf, compressData(FileAttachment_ann.Data))
 
 
                     messagebuf = messagebuf & frm.PdfFileName & Chr(1)
@@ -308,11 +309,11 @@ Partial Public Class Form1
 
 
                     If bsync Then
-                        sendBroadcastMessage("annotation-text-modify", messagebuf)
+                        sendBroadcastMessage("annotation-fileattachment-modify", messagebuf)
                     End If
 
                     If ButtonItem_recaction.Checked Then
-                        writeRecData(0, "annotation-highlight-modify," & messagebuf & "," & my_room & "," & g_group)
+                        writeRecData(0, "annotation-fileattachment-modify," & messagebuf & "," & my_room & "," & g_group)
 
                     End If
 

@@ -254,7 +254,7 @@ Partial Public Class Form1
         ' The admin sends to the limited broadcast address on vnc_port. If HTTP message mode is
         ' also on, the same message is posted to the server too.
         If g_broadcast And viewer_admin AndAlso Not broadcast Is Nothing Then
-            broadcast.Send(send_bytes, send_bytes.Length, "255.255.255.255", vnc_port)
+            broadcast.Send(send_bytes, send_bytes.Length, g_broadcast_address, vnc_port)
             If Not IsNothing(annotation_str) Then
                 System.Diagnostics.Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + " ブロードキャスト送信:" + message_type & "," & annotation_str & "," & my_room & "," & g_group)
             Else
@@ -315,7 +315,7 @@ Partial Public Class Form1
                 End Try
 
             Else
-                broadcast.Send(send_bytes, send_bytes.Length, "255.255.255.255", vnc_port)
+                broadcast.Send(send_bytes, send_bytes.Length, g_broadcast_address, vnc_port)
                 System.Diagnostics.Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + " ブロードキャスト送信:" + message_type & "," & annotation_str & "," & my_room & "," & g_group)
             End If
 

@@ -178,7 +178,7 @@ Partial Public Class Form1
                         End If
                         message_string = message_string & CType(newForm.PdfPageView1.PageNumber, String) & vbCtrlA
                         message_string = message_string & v_path & vbCtrlA
-                        message_string = message_string & Path.GetFileName(pic_filename) & vbCtrlA
+                        message_string = message_string & Path.GetFileName(video_name) & vbCtrlA
                         message_string = message_string & o_annot.ID
                         If send_client Then
                             sendBroadcastMessage("annotation-video", message_string)
@@ -543,6 +543,7 @@ Partial Public Class Form1
             If send_client Or ButtonItem_recaction.Checked Then
                 Dim message_string As String = ""
                 message_string = setMessageString(message_string, EncodeBase64(o_annot.Author))
+                message_string = setMessageString(message_string, "")
                 message_string = setMessageString(message_string, ColorToHext(o_annot.Color))
                 message_string = setMessageString(message_string, CType(event_annotation.CreationDate, String))
                 message_string = setMessageString(message_string, CType(o_annot.Flags, String))

@@ -1011,7 +1011,7 @@ Partial Public Class Form1
                         messagestr = messagestr & newForm.ha_fontname(TheAnnotation.ID) & Chr(1)
                         messagestr = messagestr & TheFreeText.BorderWidth & Chr(1)
                         messagestr = messagestr & TheFreeText.BorderStyle & Chr(1)
-                        messagestr = messagestr & Common.ColorToHext(TheFreeText.BorderColor)
+                        messagestr = messagestr & Common.ColorToHext(TheFreeText.BorderColor) & Chr(1) & getIndexID(newForm, TheAnnotation.ID)
                         If b Then sendBroadcastMessage("annotation-freetext-modify", messagestr)
                         If ButtonItem_recaction.Checked Then
                             writeRecData(0, "annotation-freetext-modify," & messagestr & "," & my_room & "," & g_group)

@@ -106,8 +106,8 @@ Partial Public Class Form1
         Dim message_string As String = ""
         message_string = setMessageString(message_string, EncodeBase64(annotation.Author))
         message_string = setMessageString(message_string, CType(CInt(annotation.Type), String))
-        message_string = message_string & convertRECTString(oldRectangle)
-        message_string = message_string & convertRECTString(annotation.PDFRectangle)
+        message_string = message_string & convertRECT2String(oldRectangle)
+        message_string = message_string & convertRECT2String(annotation.PDFRectangle)
         message_string = setMessageString(message_string, ColorToHext(annotation.Color))
         message_string = setMessageString(message_string, CType(annotation.ModifiedDate, String))
         message_string = setMessageString(message_string, CType(newForm.PdfPageView1.PageNumber, String))

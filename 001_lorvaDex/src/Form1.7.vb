@@ -377,6 +377,7 @@ Partial Public Class Form1
                 msg = Common.DecodeBase64(ss(1))
                 from = Common.DecodeBase64(ss(2))
                 dt = ss(3).Replace(vbCrLf, "")
+                If Not IsDate(dt) Then dt = Now.ToString(My.Resources.FORMAT_LONG_DATE)
                 title = ""
                 If ss.Length > 4 Then
                     title = ss(4).Replace(vbCrLf, "")

@@ -29,15 +29,15 @@ Partial Public Class Form1
         Dim change_val As String = str_val(1)
 
         Dim arra_val() As String = change_val.Split(Microsoft.VisualBasic.ChrW(1))
-        ' A modify needs at least ten fields. An eleventh field carries the sender's id.
-        If arra_val.Length < 10 Then
+        ' A modify needs at least eleven fields. A twelfth field carries the sender's id.
+        If arra_val.Length < 11 Then
             LabelItem_Status.Text = My.Resources.STATUS_REMOTE_INVALID & str_val(0)
             Return
         End If
         Dim anno As PDFStrikeOutAnnotation = Nothing
         ' The form passed in is replaced by the document the message names, so its incoming value
         ' is never used.
-        newForm = change_ActiveDocuemnt(arra_val(8))
+        newForm = change_ActiveDocuemnt(arra_val(9))
 
         If newForm Is Nothing Then
             LabelItem_Status.Text = My.Resources.STATUS_REMOTE_INVALID & str_val(0)
@@ -45,17 +45,17 @@ Partial Public Class Form1
         End If
 
         'PageNumber 변경
-        change_PageNumber(newForm, arra_val(9))
+        change_PageNumber(newForm, arra_val(10))
 
         g_adminname = DecodeBase64(arra_val(0))
 
         '2. 좌표로 shape 찾기....
-        If arra_val.Length > 10 Then
-            ' With an id in field 10, the mark is looked up through the id map on the current page
+        If arra_val.Length > 11 Then
+            ' With an id in field 11, the mark is looked up through the id map on the current page
             ' only. An unknown id leaves anno Nothing, and the message then changes nothing. CType
             ' throws if the mark found is not a strikeout.
-            If newForm.ha_annotation_indexid.ContainsKey(arra_val(10)) Then
-                anno = CType(newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid(arra_val(10))), PDFStrikeOutAnnotation)
+            If newForm.ha_annotation_indexid.ContainsKey(arra_val(11)) Then
+                anno = CType(newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid(arra_val(11))), PDFStrikeOutAnnotation)
             End If
         Else
             ' Without an id, fields 1 to 4 locate the strikeout by its coordinates.
@@ -193,12 +193,12 @@ Partial Public Class Form1
         Dim change_val As String = str_val(1)
 
         Dim arra_val() As String = change_val.Split(Microsoft.VisualBasic.ChrW(1))
-        If arra_val.Length < 10 Then
+        If arra_val.Length < 11 Then
             LabelItem_Status.Text = My.Resources.STATUS_REMOTE_INVALID & str_val(0)
             Return
         End If
         Dim anno As PDFUnderlineAnnotation = Nothing
-        newForm = change_ActiveDocuemnt(arra_val(8))
+        newForm = change_ActiveDocuemnt(arra_val(9))
 
         If newForm Is Nothing Then
             LabelItem_Status.Text = My.Resources.STATUS_REMOTE_INVALID & str_val(0)
@@ -206,15 +206,15 @@ Partial Public Class Form1
         End If
 
         'PageNumber 변경
-        change_PageNumber(newForm, arra_val(9))
+        change_PageNumber(newForm, arra_val(10))
 
         g_adminname = DecodeBase64(arra_val(0))
 
         '2. 좌표로 shape 찾기....
-        If arra_val.Length > 10 Then
-            If newForm.ha_annotation_indexid.ContainsKey(arra_val(10)) Then
+        If arra_val.Length > 11 Then
+            If newForm.ha_annotation_indexid.ContainsKey(arra_val(11)) Then
                 ' CType throws if the mark found under this id is not an underline.
-                anno = CType(newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid(arra_val(10))), PDFUnderlineAnnotation)
+                anno = CType(newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid(arra_val(11))), PDFUnderlineAnnotation)
             End If
         Else
             anno = CType(findAnnotation(newForm, arra_val(1), arra_val(2), arra_val(3), arra_val(4), PDFAnnotationType.Underline), PDFUnderlineAnnotation)

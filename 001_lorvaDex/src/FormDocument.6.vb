@@ -320,7 +320,7 @@ Partial Public Class FormDocument
                         End If
 
                         If frmForm1.ButtonItem_recaction.Checked = True Then
-                            frmForm1.writeRecData(0, "control-pointer-set," & msgStr & "," & frmForm1.my_room & "," & frmForm1.g_group)
+                            frmForm1.writeRecData(0, "annotation-picture," & msgStr & "," & frmForm1.my_room & "," & frmForm1.g_group)
                         End If
 
                     End If

@@ -144,10 +144,10 @@ Public Class FormFull
 
             If frmForm1.viewer_admin And frmForm1.CheckBoxItem_Sync.Checked Then
                 Dim data As String = ""
-                ' The reset payload is "file,page", while the set payload is "x,y,page,file".
-                data &= Me.newForm.PdfFileName
-                data &= ","
+                ' The reset payload is "page,file", as the set payload is "x,y,page,file".
                 data &= Me.PdfPageView1.PageNumber
+                data &= ","
+                data &= Me.newForm.PdfFileName
                 frmForm1.sendBroadcastMessage("control-pointer-reset", data)
                 frmForm1.LabelItem_Status.Text = My.Resources.MSG_RESTPOINTER_SEND
             End If
