@@ -997,8 +997,8 @@ Partial Public Class Form1
                 If b Or ButtonItem_recaction.Checked Then
                     If frm1.Type = O2S.Components.PDFView4NET.Annotations.PDFAnnotationType.FreeText Then
                         ' This message reuses the annotation-freetext-modify command but is built
-                        ' from TheFreeText and the side tables. It ends at the border color, with
-                        ' no index ID after it.
+                        ' from TheFreeText and the side tables. After the border color comes the
+                        ' index ID.
                         messagestr = ""
                         messagestr = Common.setMessageString(messagestr, Common.EncodeBase64(TheFreeText.Author))
                         messagestr = messagestr & Common.convertRECT2String(TheFreeText.PDFRectangle)

@@ -229,7 +229,7 @@ Partial Public Class Form1
         g_adminname = DecodeBase64(val(0))
         Dim id_ix As Integer = If(CInt(val(1)) = PDFAnnotationType.Line, 19, 15)
         Dim anno As PDFAnnotation = Nothing
-        If val.Length > id_ix Then
+        If val.Length > id_ix AndAlso val(id_ix) <> "" Then
             If newForm.ha_annotation_indexid.ContainsKey(val(id_ix)) Then
                 anno = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid.Item(val(id_ix)))
             End If
@@ -306,7 +306,7 @@ Partial Public Class Form1
                 Return False
             End If
         Next
-        If val.Length > id_ix Then
+        If val.Length > id_ix AndAlso val(id_ix) <> "" Then
             If newForm.ha_annotation_indexid.ContainsKey(val(id_ix)) Then Return False
             newForm.ha_annotation_indexid.Add(val(id_ix), anno.ID)
         Else
@@ -330,7 +330,7 @@ Partial Public Class Form1
         newForm = Remote_Document(val, id_ix - 2, False, str_val)
         If newForm Is Nothing Then Return Nothing
         g_adminname = DecodeBase64(val(0))
-        If val.Length > id_ix Then
+        If val.Length > id_ix AndAlso val(id_ix) <> "" Then
             If Not newForm.ha_annotation_indexid.ContainsKey(val(id_ix)) Then Return Nothing
             Return newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.FindByID(newForm.ha_annotation_indexid.Item(val(id_ix)))
         End If
