@@ -454,7 +454,8 @@ Namespace O2S.Components.PDFView4NET
                 Dim x = Xform(i)
                 Dim r As New RectangleF(CSng(x.Left), CSng(x.Top), CSng(x.Width), CSng(x.Height))
                 If Not r.IntersectsWith(e.ClipRectangle) Then Continue For
-                g.DrawImage(PageBitmap(i), r.Location)
+                Dim bmp = PageBitmap(i)
+                g.DrawImage(bmp, r.X, r.Y, bmp.Width, bmp.Height)
                 g.DrawRectangle(Pens.Black, r.X, r.Y, r.Width, r.Height)
                 If ShowAnnotations Then
                     For Each a In _doc.Pages(i).Annotations

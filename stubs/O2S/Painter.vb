@@ -85,12 +85,13 @@ Namespace O2S.Components.PDFView4NET
             g.SmoothingMode = SmoothingMode.AntiAlias
             g.TextRenderingHint = TextRenderingHint.AntiAlias
             Dim fmt = StringFormat.GenericTypographic
+            Dim baseTransform = g.Transform
             For Each l In page.Letters
                 Dim f = PixelFont(l.Size * scale)
                 If f.Size < 1.5 Then Continue For
                 Dim asc As Double = f.Size * f.FontFamily.GetCellAscent(FontStyle.Regular) / f.FontFamily.GetEmHeight(FontStyle.Regular)
                 Dim p = x.ToDevice(l.X, l.Y)
-                g.ResetTransform()
+                g.Transform = baseTransform
                 g.TranslateTransform(p.X, p.Y)
                 If x.Rot <> 0 Then g.RotateTransform(x.Rot)
                 g.DrawString(l.Text, f, Brushes.Black, 0, CSng(-asc), fmt)

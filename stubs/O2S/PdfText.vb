@@ -15,11 +15,24 @@ Namespace O2S.Components.PDFView4NET
             Dim list As New List(Of Glyph)
             If page.Document Is Nothing OrElse page.Document.Bytes Is Nothing Then Return list
             Try
-                For Each l In page.Document.Pig().GetPage(page.Index + 1).Letters
+                ' PdfPig gives positions in the rotated view of the page; they are turned back here.
+                Dim pp = page.Document.Pig().GetPage(page.Index + 1)
+                Dim rot As Integer = ((pp.Rotation.Value Mod 360) + 360) Mod 360
+                Dim w As Double = page.Width, h As Double = page.Height
+                Dim back = Function(x As Double, y As Double) As Double()
+                               Select Case rot
+                                   Case 90 : Return {w - y, x}
+                                   Case 180 : Return {w - x, h - y}
+                                   Case 270 : Return {y, h - x}
+                                   Case Else : Return {x, y}
+                               End Select
+                           End Function
+                For Each l In pp.Letters
                     If String.IsNullOrWhiteSpace(l.Value) Then Continue For
                     Dim b = l.BoundingBox
-                    list.Add(New Glyph With {.Text = l.Value, .X = l.StartBaseLine.X, .Y = l.StartBaseLine.Y,
-                             .Left = b.Left, .Bottom = b.Bottom, .Right = b.Right, .Top = b.Top,
+                    Dim o = back(l.StartBaseLine.X, l.StartBaseLine.Y), c1 = back(b.Left, b.Bottom), c2 = back(b.Right, b.Top)
+                    list.Add(New Glyph With {.Text = l.Value, .X = o(0), .Y = o(1),
+                             .Left = Math.Min(c1(0), c2(0)), .Bottom = Math.Min(c1(1), c2(1)), .Right = Math.Max(c1(0), c2(0)), .Top = Math.Max(c1(1), c2(1)),
                              .Size = If(l.PointSize > 0, l.PointSize, Math.Max(1, b.Height))})
                 Next
             Catch

@@ -138,7 +138,7 @@ Namespace O2S.Components.PDFView4NET
                 Dim top = i * h + AutoScrollPosition.Y + 4
                 Dim b = Thumb(i)
                 Dim left = Math.Max(4, (ClientSize.Width - b.Width) \ 2)
-                e.Graphics.DrawImage(b, left, top)
+                e.Graphics.DrawImage(b, left, top, b.Width, b.Height)
                 Dim cur = (_view IsNot Nothing AndAlso _view.PageNumber = i) OrElse (SelectedPages IsNot Nothing AndAlso SelectedPages.Contains(i))
                 e.Graphics.DrawRectangle(If(cur, New Pen(Color.RoyalBlue, 3), Pens.Gray), left, top, b.Width, b.Height)
                 If ShowPageNumbers Then e.Graphics.DrawString((i + 1).ToString(), Font, Brushes.Black, left, top + b.Height + 2)
