@@ -327,7 +327,7 @@ Partial Public Class Form1
                             reader.XmlResolver = Nothing
 
                             Do While (reader.Read())
-                                If reader.NodeType = Xml.XmlNodeType.Element Then
+                                If reader.NodeType = System.Xml.XmlNodeType.Element Then
                                     ' ノードタイプが要素だったら
                                     If reader.Name = "telnoNorView_Page" Then
                                         reader.ReadAttributeValue()

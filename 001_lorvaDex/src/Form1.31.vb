@@ -42,7 +42,7 @@ Partial Public Class Form1
         ' A white 800x600 24-bit bitmap, so the paint tool opens a blank canvas of that size.
         Dim g_newbmp As Bitmap = New Bitmap(cst_BMPWIDTH, cst_BMPHEIGHT, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
 
-        Dim g_bm_graphics As Graphics = Graphics.FromImage(g_newbmp)
+        Dim g_bm_graphics As Drawing.Graphics = Drawing.Graphics.FromImage(g_newbmp)
         g_bm_graphics.FillRectangle(System.Drawing.Brushes.White, 0, 0, cst_BMPWIDTH, cst_BMPHEIGHT)
 
         g_newbmp.Save(tmppath, System.Drawing.Imaging.ImageFormat.Bmp)

@@ -79,9 +79,9 @@ Partial Public Class Form1
                 line.Subject = My.Resources.TEXT_LINE
             End If
         ElseIf e.Annotation.Type = PDFAnnotationType.Underline And g_Default_UnderLine_Color <> "" Then
-            e.Annotation.Color = convertColorToPDFRgbColor(ColorTranslator.FromHtml("#" & g_Default_UnderLine_Color))
+            CType(e.Annotation, PDFUnderlineAnnotation).Color = convertColorToPDFRgbColor(ColorTranslator.FromHtml("#" & g_Default_UnderLine_Color))
         ElseIf e.Annotation.Type = PDFAnnotationType.StrikeOut And g_Default_StrikeOut_Color <> "" Then
-            e.Annotation.Color = convertColorToPDFRgbColor(ColorTranslator.FromHtml("#" & g_Default_StrikeOut_Color))
+            CType(e.Annotation, PDFStrikeOutAnnotation).Color = convertColorToPDFRgbColor(ColorTranslator.FromHtml("#" & g_Default_StrikeOut_Color))
         End If
     End Sub
 
@@ -95,7 +95,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Sends a moved or resized annotation in the layout Process_Annotation_Move reads: author,
-    ''' type, the old and the new rectangle, colour, modified date, page, subject, file name, then
+    ''' type, the old and the new rectangle, creation and modified dates, page, subject, file name, then
     ''' the line's end points for a line, and the annotation ID last.
     ''' </summary>
     Private Sub AfterAnnotationChange(ByVal kind As String, ByVal annotation As PDFAnnotation, ByVal oldRectangle As PDFRectangle, ByVal newForm As FormDocument)
@@ -108,7 +108,7 @@ Partial Public Class Form1
         message_string = setMessageString(message_string, CType(CInt(annotation.Type), String))
         message_string = message_string & convertRECT2String(oldRectangle)
         message_string = message_string & convertRECT2String(annotation.PDFRectangle)
-        message_string = setMessageString(message_string, ColorToHext(annotation.Color))
+        message_string = setMessageString(message_string, CType(annotation.CreationDate, String))
         message_string = setMessageString(message_string, CType(annotation.ModifiedDate, String))
         message_string = setMessageString(message_string, CType(newForm.PdfPageView1.PageNumber, String))
         message_string = setMessageString(message_string, EncodeBase64(annotation.Subject))
@@ -158,7 +158,7 @@ Partial Public Class Form1
             screenshort_hwnd = IntPtr.Zero
             Dim capture_file As String = g_screencapturepath & "capture" & DateTime.Now.ToString("yyyyMMddHHmmss") & ".png"
             Using bmp As New Bitmap(area.Width, area.Height)
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
                     g.CopyFromScreen(area.Location, Point.Empty, area.Size)
                 End Using
                 bmp.Save(capture_file, ImageFormat.Png)

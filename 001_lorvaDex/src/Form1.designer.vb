@@ -116,7 +116,7 @@ Partial Class Form1
         Me.LabelItem1 = New DevComponents.DotNetBar.LabelItem()
         Me.LabelItem_Status = New DevComponents.DotNetBar.LabelItem()
         Me.SliderItem_Zoom = New DevComponents.DotNetBar.SliderItem()
-        Me.SuperTooltip = New DevComponents.DotNetBar.SuperTooltip(Me.components)
+        Me.SuperTooltip = New DevComponents.DotNetBar.SuperTooltip()
         Me.ButtonItem_Left = New DevComponents.DotNetBar.ButtonItem()
         Me.LabelItem_TotalPage = New DevComponents.DotNetBar.LabelItem()
         Me.ButtonItem_Right = New DevComponents.DotNetBar.ButtonItem()
@@ -633,7 +633,6 @@ Partial Class Form1
         '
         'RibbonTabItemGroup1
         '
-        Me.RibbonTabItemGroup1.Name = "RibbonTabItemGroup1"
         '
         'ButtonItem_Delete
         '
@@ -642,15 +641,12 @@ Partial Class Form1
         '
         'ComboItem1
         '
-        Me.ComboItem1.Name = "ComboItem1"
         '
         'ComboItem2
         '
-        Me.ComboItem2.Name = "ComboItem2"
         '
         'ComboItem3
         '
-        Me.ComboItem3.Name = "ComboItem3"
         '
         'ButtonItem_Hand
         '
@@ -700,12 +696,10 @@ Partial Class Form1
         '
         'ComboItem_Approved
         '
-        Me.ComboItem_Approved.Name = "ComboItem_Approved"
         Me.ComboItem_Approved.Text = "Approved"
         '
         'ComboItem4
         '
-        Me.ComboItem4.Name = "ComboItem4"
         '
         'ButtonItem_Stamp_List
         '
@@ -785,31 +779,24 @@ Partial Class Form1
         '
         'ComboItem_Fontsize6
         '
-        Me.ComboItem_Fontsize6.Name = "ComboItem_Fontsize6"
         '
         'ComboItem_Fontsize7
         '
-        Me.ComboItem_Fontsize7.Name = "ComboItem_Fontsize7"
         '
         'ComboItem_Fontsize8
         '
-        Me.ComboItem_Fontsize8.Name = "ComboItem_Fontsize8"
         '
         'ComboItem_Fontsize9
         '
-        Me.ComboItem_Fontsize9.Name = "ComboItem_Fontsize9"
         '
         'ComboItem_Fontsize10
         '
-        Me.ComboItem_Fontsize10.Name = "ComboItem_Fontsize10"
         '
         'ComboItem_Fontsize11
         '
-        Me.ComboItem_Fontsize11.Name = "ComboItem_Fontsize11"
         '
         'ComboItem_Fontsize12
         '
-        Me.ComboItem_Fontsize12.Name = "ComboItem_Fontsize12"
         '
         'ButtonItem_Layout1
         '
@@ -848,35 +835,27 @@ Partial Class Form1
         '
         'ComboItem_Fontsize14
         '
-        Me.ComboItem_Fontsize14.Name = "ComboItem_Fontsize14"
         '
         'ComboItem_Fontsize16
         '
-        Me.ComboItem_Fontsize16.Name = "ComboItem_Fontsize16"
         '
         'ComboItem_Fontsize18
         '
-        Me.ComboItem_Fontsize18.Name = "ComboItem_Fontsize18"
         '
         'ComboItem_Fontsize20
         '
-        Me.ComboItem_Fontsize20.Name = "ComboItem_Fontsize20"
         '
         'ComboItem_Fontsize24
         '
-        Me.ComboItem_Fontsize24.Name = "ComboItem_Fontsize24"
         '
         'ComboItem_Fontsize28
         '
-        Me.ComboItem_Fontsize28.Name = "ComboItem_Fontsize28"
         '
         'ComboItem_Fontsize32
         '
-        Me.ComboItem_Fontsize32.Name = "ComboItem_Fontsize32"
         '
         'ComboItem_Fontsize36
         '
-        Me.ComboItem_Fontsize36.Name = "ComboItem_Fontsize36"
         '
         'RibbonBar_Show
         '
@@ -1095,17 +1074,14 @@ Partial Class Form1
         '
         'ComboItem5
         '
-        Me.ComboItem5.Name = "ComboItem5"
         Me.ComboItem5.Text = "Fit"
         '
         'ComboItem6
         '
-        Me.ComboItem6.Name = "ComboItem6"
         Me.ComboItem6.Text = "Scroll"
         '
         'ComboItem7
         '
-        Me.ComboItem7.Name = "ComboItem7"
         Me.ComboItem7.Text = "Stretch"
         '
         'RibbonPanel4
@@ -1160,42 +1136,34 @@ Partial Class Form1
         '
         'ComboItem8
         '
-        Me.ComboItem8.Name = "ComboItem8"
         Me.ComboItem8.Text = "8"
         '
         'ComboItem9
         '
-        Me.ComboItem9.Name = "ComboItem9"
         Me.ComboItem9.Text = "9"
         '
         'ComboItem10
         '
-        Me.ComboItem10.Name = "ComboItem10"
         Me.ComboItem10.Text = "10"
         '
         'ComboItem11
         '
-        Me.ComboItem11.Name = "ComboItem11"
         Me.ComboItem11.Text = "12"
         '
         'ComboItem12
         '
-        Me.ComboItem12.Name = "ComboItem12"
         Me.ComboItem12.Text = "14"
         '
         'ComboItem13
         '
-        Me.ComboItem13.Name = "ComboItem13"
         Me.ComboItem13.Text = "18"
         '
         'ComboItem14
         '
-        Me.ComboItem14.Name = "ComboItem14"
         Me.ComboItem14.Text = "24"
         '
         'ComboItem15
         '
-        Me.ComboItem15.Name = "ComboItem15"
         Me.ComboItem15.Text = "36"
         '
         'ColorPicker_Paint_Line
@@ -1271,17 +1239,14 @@ Partial Class Form1
         '
         'ComboItem16
         '
-        Me.ComboItem16.Name = "ComboItem16"
         Me.ComboItem16.Text = "Window"
         '
         'ComboItem17
         '
-        Me.ComboItem17.Name = "ComboItem17"
         Me.ComboItem17.Text = "Second monitor"
         '
         'ComboItem18
         '
-        Me.ComboItem18.Name = "ComboItem18"
         Me.ComboItem18.Text = "Full screen"
         '
         'RibbonBar_RoomSetting
@@ -1469,17 +1434,14 @@ Partial Class Form1
         '
         'ComboItem_Monitor_Primary
         '
-        Me.ComboItem_Monitor_Primary.Name = "ComboItem_Monitor_Primary"
         Me.ComboItem_Monitor_Primary.Text = "Primary monitor"
         '
         'ComboItem_Monitor_Second
         '
-        Me.ComboItem_Monitor_Second.Name = "ComboItem_Monitor_Second"
         Me.ComboItem_Monitor_Second.Text = "Second monitor"
         '
         'Timer1
         '
-        Me.Timer1.Name = "Timer1"
         '
         'ButtonItem_SendPage
         '
@@ -1533,7 +1495,6 @@ Partial Class Form1
         '
         'Timer2
         '
-        Me.Timer2.Name = "Timer2"
         '
         'RibbonBar_ValbControl
         '
@@ -1735,7 +1696,6 @@ Partial Class Form1
         '
         'Timer3
         '
-        Me.Timer3.Name = "Timer3"
         '
         'RibbonBar_ValueService
         '
@@ -1755,7 +1715,6 @@ Partial Class Form1
         '
         'NotifyIcon1
         '
-        Me.NotifyIcon1.Name = "NotifyIcon1"
         '
         'TextBoxItem_LockPass
         '
@@ -1829,7 +1788,7 @@ Partial Class Form1
         Me.ToolStripMenuItem_Unlock.Visible = False
         Me.NotifyIcon1.ContextMenuStrip = Me.ContextMenuStrip1
         Me.NotifyIcon1.Text = My.Resources.TITLE
-        Me.ImageList_Type.Images.AddRange(New System.Drawing.Image() {My.Resources.icon_rectangle, My.Resources.icon_line, My.Resources.custom_stamp1, My.Resources.icon_pen, My.Resources.icon_heilight, My.Resources.Icon1, My.Resources.icon_freetext, My.Resources.Icon2, My.Resources.Icon3, My.Resources.Icon4, My.Resources.Icon5})
+        Me.ImageList_Type.Images.AddRange(New System.Drawing.Image() {My.Resources.icon_rectangle, My.Resources.icon_line, My.Resources.custom_stamp1, My.Resources.icon_pen, My.Resources.icon_heilight, My.Resources.Icon1.ToBitmap(), My.Resources.icon_freetext, My.Resources.Icon2.ToBitmap(), My.Resources.Icon3.ToBitmap(), My.Resources.Icon4.ToBitmap(), My.Resources.Icon5.ToBitmap()})
         Me.PrintPreviewDialog1.Document = Me.PrintDocument1
         Me.PrintDialog1.Document = Me.PrintDocument1
         '
