@@ -188,7 +188,7 @@ Public Module Common
 
     ' kind 0: 始点, 1: 終点
     Public Sub setLineEndStyle(ByVal style As PDFLineEndingStyle, ByVal frm As Form2, ByVal kind As Integer)
-        Dim btn As Object = If(kind = 0, frm.Button_LineStart, frm.Button_LineEnd)
+        Dim btn As Button = If(kind = 0, frm.Button_LineStart, frm.Button_LineEnd)
         btn.Tag = style
         btn.Text = style.ToString()
     End Sub
