@@ -15,6 +15,7 @@ Namespace O2S.Components.PDFView4NET
         Friend Bytes As Byte()
         Friend Password As String = ""
         Friend Bookmarks As New List(Of PDFBookmark)
+        Friend Generation As Integer
         Friend Event Changed As EventHandler
 
         Public Event PasswordRequired As EventHandler(Of PasswordRequiredEventArgs)
@@ -79,6 +80,7 @@ Namespace O2S.Components.PDFView4NET
             Close()
             Bytes = data
             Password = pw
+            Generation += 1
             _loading = True
             Try
                 PdfStore.Read(Me)
@@ -102,6 +104,7 @@ Namespace O2S.Components.PDFView4NET
             Bookmarks.Clear()
             SecurityManager = Nothing
             Bytes = Nothing
+            Generation += 1
             _filePath = Nothing
             OnChanged()
         End Sub

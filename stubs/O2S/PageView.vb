@@ -22,7 +22,7 @@ Namespace O2S.Components.PDFView4NET
         Private _slots As New Dictionary(Of Integer, Rectangle)
         Private _cache As New Dictionary(Of Integer, Tuple(Of Double, Integer, Bitmap))
         Private _updates As Integer
-        Private _pageCount As Integer = -1
+        Private _gen As Integer = -1
         Private _marks As New List(Of Tuple(Of Integer, PDFRectangle))
         Private _selPage As Integer = -1
         Private _selFirst, _selLast As Integer
@@ -90,17 +90,18 @@ Namespace O2S.Components.PDFView4NET
                 _doc = value
                 If _doc IsNot Nothing Then AddHandler _doc.Changed, AddressOf DocumentChanged
                 _page = 0
-                _pageCount = -1
+                _gen = -2
                 DocumentChanged(Nothing, EventArgs.Empty)
             End Set
         End Property
 
         Private Sub DocumentChanged(sender As Object, e As EventArgs)
             Dim n As Integer = If(_doc Is Nothing, 0, _doc.PageCount)
-            If n <> _pageCount OrElse sender Is Nothing Then
+            Dim gen As Integer = If(_doc Is Nothing, -1, _doc.Generation)
+            If gen <> _gen OrElse sender Is Nothing Then
                 _cache.Clear() : _marks.Clear() : _selPage = -1 : _selected = Nothing
                 If _page >= n Then _page = Math.Max(0, n - 1)
-                _pageCount = n
+                _gen = gen
             End If
             If _selected IsNot Nothing AndAlso _selected.Page Is Nothing Then _selected = Nothing
             Relayout()

@@ -26,16 +26,16 @@ Namespace O2S.Components.PDFView4NET
             End Get
         End Property
 
-        Private _shown As List(Of PDFBookmark)
+        Private _shown As Integer = -1
         Private Sub DocumentChanged(sender As Object, e As EventArgs)
-            If _doc Is Nothing OrElse _shown IsNot _doc.Bookmarks OrElse Nodes.Count <> _doc.Bookmarks.Count Then Fill()
+            If _doc Is Nothing OrElse _shown <> _doc.Generation Then Fill()
         End Sub
 
         Private Sub Fill()
             BeginUpdate()
             Nodes.Clear()
             If _doc IsNot Nothing Then Add(Nodes, _doc.Bookmarks)
-            _shown = If(_doc Is Nothing, Nothing, _doc.Bookmarks)
+            _shown = If(_doc Is Nothing, -1, _doc.Generation)
             EndUpdate()
         End Sub
 
