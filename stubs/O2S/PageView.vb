@@ -99,7 +99,7 @@ Namespace O2S.Components.PDFView4NET
             Dim n As Integer = If(_doc Is Nothing, 0, _doc.PageCount)
             Dim gen As Integer = If(_doc Is Nothing, -1, _doc.Generation)
             If gen <> _gen OrElse sender Is Nothing Then
-                _cache.Clear() : _marks.Clear() : _selPage = -1 : _selected = Nothing
+                ClearCache() : _marks.Clear() : _selPage = -1 : _selected = Nothing
                 If _page >= n Then _page = Math.Max(0, n - 1)
                 _gen = gen
             End If
@@ -194,7 +194,16 @@ Namespace O2S.Components.PDFView4NET
             End Set
         End Property
 
-        Public Property ShowAnnotations As Boolean = True
+        Private _showAnnotations As Boolean = True
+        Public Property ShowAnnotations As Boolean
+            Get
+                Return _showAnnotations
+            End Get
+            Set(value As Boolean)
+                _showAnnotations = value
+                Invalidate()
+            End Set
+        End Property
 
         ' Same sign rule as AutoScrollPosition: reads negative offsets, takes positive ones.
         Public Property ScrollPosition As Point
@@ -427,17 +436,19 @@ Namespace O2S.Components.PDFView4NET
 
         ' ---- painting ----
 
+        Private Sub ClearCache()
+            For Each v In _cache.Values
+                v.Item3.Dispose()
+            Next
+            _cache.Clear()
+        End Sub
+
         Private Function PageBitmap(i As Integer) As Bitmap
             Dim pg = _doc.Pages(i)
             Dim c As Tuple(Of Double, Integer, Bitmap) = Nothing
             If _cache.TryGetValue(i, c) AndAlso c.Item1 = _scale AndAlso c.Item2 = CInt(pg.Rotation) Then Return c.Item3
             If c IsNot Nothing Then c.Item3.Dispose()
-            If _cache.Count > 8 OrElse Not CacheRenderedPages Then
-                For Each v In _cache.Values
-                    v.Item3.Dispose()
-                Next
-                _cache.Clear()
-            End If
+            If _cache.Count > 8 OrElse Not CacheRenderedPages Then ClearCache()
             Dim x As New PageXform(pg, _scale, 0, 0)
             Dim bmp As New Bitmap(Math.Max(1, CInt(x.Width)), Math.Max(1, CInt(x.Height)))
             Using g = Drawing.Graphics.FromImage(bmp)
@@ -596,8 +607,9 @@ Namespace O2S.Components.PDFView4NET
                     Case UserInteractiveWorkMode.Hand
                         AutoScrollPosition = New Point(-_downScroll.X - (e.X - _down.X), -_downScroll.Y - (e.Y - _down.Y))
                         _down = New Point(_down.X + (AutoScrollPosition.X - _downScroll.X), _down.Y + (AutoScrollPosition.Y - _downScroll.Y))
+                        If AutoScrollPosition.Y <> _downScroll.Y Then OnScroll(New ScrollEventArgs(ScrollEventType.ThumbPosition, -_downScroll.Y, -AutoScrollPosition.Y, ScrollOrientation.VerticalScroll))
+                        If AutoScrollPosition.X <> _downScroll.X Then OnScroll(New ScrollEventArgs(ScrollEventType.ThumbPosition, -_downScroll.X, -AutoScrollPosition.X, ScrollOrientation.HorizontalScroll))
                         _downScroll = AutoScrollPosition
-                        UpdatePageFromScroll()
                     Case UserInteractiveWorkMode.CreatePDFInkAnnotations
                         If _dragPage >= 0 Then _stroke.Add(New PointF(e.X - AutoScrollPosition.X, e.Y - AutoScrollPosition.Y))
                     Case UserInteractiveWorkMode.TextSelect
