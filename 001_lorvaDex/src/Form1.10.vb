@@ -137,8 +137,8 @@ Partial Public Class Form1
         my_stampAnnot.PDFRectangle = myfreetext_annotation.PDFRectangle
         If split_string.Length > 24 Then
             newForm.ha_annotation_indexid.Add(split_string(24), my_stampAnnot.ID)
-        ElseIf split_string.Length > 21 Then
-            newForm.ha_annotation_indexid.Add(split_string(21), my_stampAnnot.ID)
+        ElseIf split_string.Length > 22 Then
+            newForm.ha_annotation_indexid.Add(split_string(22), my_stampAnnot.ID)
         Else
             newForm.ha_annotation_indexid.Add(my_stampAnnot.ID, my_stampAnnot.ID)
         End If
