@@ -24,6 +24,7 @@ Namespace O2S.Components.PDFView4NET
         Private _updates As Integer
         Private _gen As Integer = -1
         Private _marks As New List(Of Tuple(Of Integer, PDFRectangle))
+        Private _lastSearch As String
         Private _selPage As Integer = -1
         Private _selFirst, _selLast As Integer
         Private _selected As PDFAnnotation
@@ -406,9 +407,12 @@ Namespace O2S.Components.PDFView4NET
             Dim res As New PDFPageSearchTextResultCollection
             _marks.Clear()
             If Count = 0 OrElse String.IsNullOrEmpty(text) Then Invalidate() : Return res
+            ' searching the same text again goes on to the next page that has it
+            Dim start As Integer = If(text = _lastSearch, _page + 1, _page)
+            _lastSearch = text
             Dim first As Integer = -1
             For k As Integer = 0 To Count - 1
-                Dim i As Integer = (_page + k) Mod Count
+                Dim i As Integer = (start + k) Mod Count
                 Dim found = PdfText.Search(_doc.Pages(i), text)
                 If found.Count = 0 Then Continue For
                 res.Add(New PDFPageSearchTextResult With {.PageNumber = i, .SearchTextResults = found})
@@ -426,6 +430,7 @@ Namespace O2S.Components.PDFView4NET
 
         Public Sub ClearSearch()
             _marks.Clear()
+            _lastSearch = Nothing
             Invalidate()
         End Sub
 
