@@ -453,7 +453,6 @@ Namespace O2S.Components.PDFView4NET
             Dim c As Tuple(Of Double, Integer, Bitmap) = Nothing
             If _cache.TryGetValue(i, c) AndAlso c.Item1 = _scale AndAlso c.Item2 = CInt(pg.Rotation) Then Return c.Item3
             If c IsNot Nothing Then c.Item3.Dispose()
-            If _cache.Count > 8 OrElse Not CacheRenderedPages Then ClearCache()
             Dim x As New PageXform(pg, _scale, 0, 0)
             Dim bmp As New Bitmap(Math.Max(1, CInt(x.Width)), Math.Max(1, CInt(x.Height)))
             Using g = Drawing.Graphics.FromImage(bmp)
@@ -467,6 +466,14 @@ Namespace O2S.Components.PDFView4NET
             MyBase.OnPaint(e)
             If _updates > 0 OrElse Count = 0 Then Return
             Dim g = e.Graphics
+            ' only the pictures of pages in view are kept
+            For Each k In _cache.Keys.ToList()
+                Dim sr As Rectangle
+                If Not _slots.TryGetValue(k, sr) OrElse Not New Rectangle(sr.X + AutoScrollPosition.X, sr.Y + AutoScrollPosition.Y, sr.Width, sr.Height).IntersectsWith(ClientRectangle) Then
+                    _cache(k).Item3.Dispose()
+                    _cache.Remove(k)
+                End If
+            Next
             For Each i In _slots.Keys
                 Dim x = Xform(i)
                 Dim r As New RectangleF(CSng(x.Left), CSng(x.Top), CSng(x.Width), CSng(x.Height))
@@ -816,6 +823,22 @@ Namespace O2S.Components.PDFView4NET
             If ev.Cancel Then Return
             page.Annotations.Add(a)
             RaiseEvent AfterAnnotationAdd(Me, New AfterAnnotationAddEventArgs(a))
+            If TypeOf a Is PDFFreeTextAnnotation AndAlso String.IsNullOrEmpty(a.Contents) Then EditText(a)
+        End Sub
+
+        ' An editor over a new free text annotation; leaving it keeps the typed text.
+        Private Sub EditText(a As PDFAnnotation)
+            Dim x = Xform(_page)
+            If x Is Nothing Then Return
+            Dim box As New TextBox With {.Multiline = True, .Bounds = Rectangle.Round(x.ToDevice(a.PDFRectangle))}
+            AddHandler box.Leave, Sub()
+                                      a.Contents = box.Text
+                                      Controls.Remove(box)
+                                      box.Dispose()
+                                      Invalidate()
+                                  End Sub
+            Controls.Add(box)
+            box.Focus()
         End Sub
 
     End Class
