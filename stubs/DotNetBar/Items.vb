@@ -71,8 +71,13 @@ Namespace DevComponents.DotNetBar
             Upd()
         End Sub
 
+        ' Shows the new state; the bar is laid out again when the item appears or goes.
         Friend Overridable Sub Upd()
-            If Tsi IsNot Nothing Then Apply(Tsi)
+            If Tsi Is Nothing Then Return
+            Dim was = Tsi.Available
+            Apply(Tsi)
+            Dim h = TryCast(Tsi.Owner, ItemStrip)
+            If h IsNot Nothing AndAlso was <> Tsi.Available AndAlso h.Rebuilt IsNot Nothing Then h.Rebuilt()
         End Sub
 
         Friend Overridable Sub Apply(t As ToolStripItem)
@@ -181,6 +186,7 @@ Namespace DevComponents.DotNetBar
             MyBase.New()
             Source.Host = Me
             GripStyle = ToolStripGripStyle.Hidden
+            CanOverflow = False
             ImageScalingSize = New Size(32, 32)
             RenderMode = ToolStripRenderMode.System
         End Sub
@@ -350,17 +356,11 @@ Namespace DevComponents.DotNetBar
         Inherits EventArgs
     End Class
 
+    ' A check box shown as a button with a check mark.
     Public Class CheckBoxItem
         Inherits BaseItem
         Private _checked As Boolean
-        Private ReadOnly _box As New CheckBox With {.AutoSize = True, .BackColor = Color.Transparent}
-        Private _host As ToolStripControlHost
         Public Event CheckedChanged(sender As Object, e As CheckBoxChangeEventArgs)
-
-        Public Sub New()
-            AddHandler _box.CheckedChanged, Sub() Checked = _box.Checked
-            AddHandler _box.Click, Sub() RaiseClick()
-        End Sub
 
         Public Property Checked As Boolean
             Get
@@ -369,29 +369,32 @@ Namespace DevComponents.DotNetBar
             Set(value As Boolean)
                 If value = _checked Then Return
                 _checked = value
-                _box.Checked = value
                 Upd()
                 RaiseEvent CheckedChanged(Me, New CheckBoxChangeEventArgs)
             End Set
         End Property
 
         Friend Overrides Function Make(menu As Boolean) As ToolStripItem
-            If menu Then
-                Dim m = New ToolStripMenuItem
-                AddHandler m.Click, Sub()
-                                        Checked = Not Checked
-                                        RaiseClick()
-                                    End Sub
-                Return m
-            End If
-            If _host Is Nothing Then _host = New ToolStripControlHost(_box)
-            Return _host
+            Dim t = If(menu, New ToolStripMenuItem, CType(New ToolStripButton, ToolStripItem))
+            AddHandler t.Click, Sub()
+                                    Checked = Not Checked
+                                    RaiseClick()
+                                End Sub
+            Return t
         End Function
 
         Friend Overrides Sub Apply(t As ToolStripItem)
             MyBase.Apply(t)
-            _box.Text = Text
-            If TypeOf t Is ToolStripMenuItem Then DirectCast(t, ToolStripMenuItem).Checked = _checked
+            If TypeOf t Is ToolStripMenuItem Then
+                DirectCast(t, ToolStripMenuItem).Checked = _checked
+            Else
+                Dim b = New Bitmap(14, 14)
+                Using g = Graphics.FromImage(b)
+                    ControlPaint.DrawCheckBox(g, 0, 0, 14, 14, If(_checked, ButtonState.Checked, ButtonState.Normal))
+                End Using
+                t.Image = b
+                t.ImageScaling = ToolStripItemImageScaling.None
+            End If
         End Sub
     End Class
 
@@ -411,37 +414,48 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Class
 
-    ' Base of the items that show one Windows Forms control.
+    ' Base of the items that keep one ToolStrip item holding a control.
     Public Class ControlItem
         Inherits BaseItem
-        Friend Ctl As Control
-        Private _host As ToolStripControlHost
+        Friend Host As ToolStripItem
 
         Friend Overrides Function Make(menu As Boolean) As ToolStripItem
-            If _host Is Nothing Then _host = New ToolStripControlHost(Ctl)
-            Return _host
+            Return Host
         End Function
+    End Class
 
-        Friend Overrides Sub Apply(t As ToolStripItem)
-            MyBase.Apply(t)
-            Ctl.Enabled = Enabled
+    ' Hosts a control at the control's own size.
+    Friend Class FixedHost
+        Inherits ToolStripControlHost
+
+        Public Sub New(c As Control)
+            MyBase.New(c)
         End Sub
+
+        Public Overrides Function GetPreferredSize(constrainingSize As Size) As Size
+            Return Control.Size
+        End Function
     End Class
 
     Public Class TextBoxItem
         Inherits ControlItem
-        Public ReadOnly Property TextBox As New TextBox With {.Width = 60}
         Public Property Style As eDotNetBarStyle
         Public Event InputTextChanged(sender As Object)
         Public Event KeyDown(sender As Object, e As KeyEventArgs)
         Public Event KeyPress(sender As Object, e As KeyPressEventArgs)
 
         Public Sub New()
-            Ctl = TextBox
+            Host = New FixedHost(New TextBox With {.Width = 60})
             AddHandler TextBox.TextChanged, Sub() RaiseEvent InputTextChanged(Me)
             AddHandler TextBox.KeyDown, Sub(s, e) RaiseEvent KeyDown(Me, e)
             AddHandler TextBox.KeyPress, Sub(s, e) RaiseEvent KeyPress(Me, e)
         End Sub
+
+        Public ReadOnly Property TextBox As TextBox
+            Get
+                Return DirectCast(DirectCast(Host, FixedHost).Control, TextBox)
+            End Get
+        End Property
 
         Public Overrides Property Text As String
             Get
@@ -464,11 +478,11 @@ Namespace DevComponents.DotNetBar
 
     Public Class ComboBoxItem
         Inherits ControlItem
-        Private ReadOnly _combo As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 100}
+        Private ReadOnly _combo As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
         Public Event SelectedIndexChanged As EventHandler
 
         Public Sub New()
-            Ctl = _combo
+            Host = _combo
             AddHandler _combo.SelectedIndexChanged, Sub(s, e) RaiseEvent SelectedIndexChanged(Me, e)
         End Sub
 
@@ -527,7 +541,7 @@ Namespace DevComponents.DotNetBar
             Dim p = New Panel With {.Size = New Size(150, 24)}
             p.Controls.Add(_bar)
             p.Controls.Add(_lbl)
-            Ctl = p
+            Host = New FixedHost(p)
             AddHandler _bar.ValueChanged, Sub() Value = _bar.Value
         End Sub
 
@@ -568,7 +582,7 @@ Namespace DevComponents.DotNetBar
     End Class
 
     Public Class ProgressBarItem
-        Inherits BaseItem
+        Inherits ControlItem
         Private ReadOnly _bar As New ToolStripProgressBar
         Public Property Maximum As Long
             Get
@@ -597,9 +611,9 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Friend Overrides Function Make(menu As Boolean) As ToolStripItem
-            Return _bar
-        End Function
+        Public Sub New()
+            Host = _bar
+        End Sub
     End Class
 
     Public Class PopupOpenEventArgs
@@ -691,18 +705,35 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Friend Overrides Function Make(menu As Boolean) As ToolStripItem
-            Dim p = New FlowLayoutPanel With {.Size = New Size(_colors.Length * 18, 18), .Margin = Padding.Empty, .BackColor = Color.Transparent}
-            Dim host = New ToolStripControlHost(p) With {.AutoSize = False, .Size = p.Size}
-            For Each c In _colors
-                Dim b = New Button With {.BackColor = c, .Size = New Size(16, 16), .Margin = New Padding(1), .FlatStyle = FlatStyle.Flat}
-                AddHandler b.Click, Sub()
-                                        If TypeOf host.Owner Is ToolStripDropDown Then DirectCast(host.Owner, ToolStripDropDown).Close()
-                                        _picker.SelectedColor = b.BackColor
-                                    End Sub
-                p.Controls.Add(b)
-            Next
-            Return host
+            Return New Swatches With {.Row = Me}
         End Function
+
+        Friend Overrides Sub Apply(t As ToolStripItem)
+        End Sub
+
+        Private Class Swatches
+            Inherits ToolStripMenuItem
+            Friend Row As ColorRow
+
+            Public Overrides Function GetPreferredSize(constrainingSize As Size) As Size
+                Return New Size(Row._colors.Length * 18 + 4, 18)
+            End Function
+
+            Protected Overrides Sub OnPaint(e As PaintEventArgs)
+                For i = 0 To Row._colors.Length - 1
+                    Using b As New SolidBrush(Row._colors(i))
+                        e.Graphics.FillRectangle(b, 2 + i * 18, 1, 16, 16)
+                    End Using
+                    e.Graphics.DrawRectangle(Pens.Gray, 2 + i * 18, 1, 16, 16)
+                Next
+            End Sub
+
+            Protected Overrides Sub OnClick(e As EventArgs)
+                MyBase.OnClick(e)
+                Dim i = (Owner.PointToClient(Control.MousePosition).X - Bounds.X - 2) \ 18
+                If i >= 0 AndAlso i < Row._colors.Length Then Row._picker.SelectedColor = Row._colors(i)
+            End Sub
+        End Class
     End Class
 
 End Namespace

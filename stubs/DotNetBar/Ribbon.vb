@@ -112,8 +112,17 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then RecalcLayout()
+        End Sub
+
         Public Sub RecalcLayout()
-            Dim w = Math.Max(_strip.GetPreferredSize(Size.Empty).Width, TextRenderer.MeasureText(_caption.Text, _caption.Font).Width + 8)
+            Dim w = _strip.Padding.Horizontal + 8
+            For Each t As ToolStripItem In _strip.Items
+                If t.Available Then w += Math.Max(t.Width, t.GetPreferredSize(Size.Empty).Width) + t.Margin.Horizontal
+            Next
+            w = Math.Max(w, TextRenderer.MeasureText(_caption.Text, _caption.Font).Width + 8)
             Size = New Size(w + 4, Math.Max(_strip.GetPreferredSize(Size.Empty).Height, 60) + _caption.Height + 4)
         End Sub
     End Class
@@ -136,6 +145,11 @@ Namespace DevComponents.DotNetBar
                 Return _strip.Source
             End Get
         End Property
+
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then RecalcLayout()
+        End Sub
 
         Public Sub RecalcLayout()
             _strip.Rebuild()
