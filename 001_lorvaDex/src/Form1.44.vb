@@ -6,7 +6,7 @@ Imports O2S.Components.PDFView4NET.Annotations
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    ' UDP の送信先 (レジストリ Broadcast_Address)
+    ' UDP の送信先 (設定ファイル broadcast_address)
     Private g_broadcast_address As String = "255.255.255.255"
 
 #Region "Annotation receive"

@@ -450,7 +450,6 @@ Partial Public Class Form1
             g_Default_Highlight_Color = CType(reg1.GetValue("Default_Highlight_Color", "F2FB03"), String)
             g_request_timeout = CType(reg1.GetValue("RequestTimeout", 60), Integer)
             g_broadcast = CType(reg1.GetValue("Broadcast_Message", True), Boolean)
-            g_broadcast_address = CType(reg1.GetValue("Broadcast_Address", g_broadcast_address), String)
             ComboBoxItem_AdminDisplay.SelectedIndex = CType(reg1.GetValue("Admin_Display", 0), Integer)
 
             g_debug = CType(reg1.GetValue("debug", False), Boolean)
@@ -717,6 +716,9 @@ Partial Public Class Form1
 
             ElseIf conftoken.StartsWith("relay_url=") Then
                 serverRelayURL = Mid(conftoken, "relay_url=".Length + 1, conftoken.Length - "relay_url=".Length)
+
+            ElseIf conftoken.StartsWith("broadcast_address=") Then
+                g_broadcast_address = Mid(conftoken, "broadcast_address=".Length + 1, conftoken.Length - "broadcast_address=".Length)
 
             ElseIf conftoken.StartsWith("cashe=") Then
                 token = Mid(conftoken, "cashe=".Length + 1, conftoken.Length - "cashe=".Length)

@@ -1,0 +1,181 @@
+Imports System.Diagnostics
+Imports System.Reflection
+Imports Microsoft.Win32
+
+''' <summary>
+''' Runs a test inside the program as the program starts: a child process of this assembly reads
+''' the config file from its command line, starts lorvaDex's own application (Form1_Load and
+''' Form1_Shown), then calls the test's body with the main window. The server stand-in serves it.
+''' </summary>
+Public Module Host
+
+    Public Const Port As Integer = 18642
+    Private Const Passed As String = "-- body passed --"
+    Public Const RegistryPath As String = "Software\System Technology i\telnoNor Viewer"
+
+    ''' <summary>Called with each dialog that opens while a body runs; it answers and closes it.</summary>
+    Public OnDialog As Action(Of Form)
+    ''' <summary>The test's own folder: kits, saved files and captures go here.</summary>
+    Public Work As String
+
+    Private _server As Process
+    Private _serverData As String
+
+    Public ReadOnly Property Root As String
+        Get
+            Dim d As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until File.Exists(Path.Combine(d, "lorvaDex.sln"))
+                d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
+            Loop
+            Return d
+        End Get
+    End Property
+
+    Public ReadOnly Property ServerUrl As String
+        Get
+            Return "http://127.0.0.1:" & Port & "/"
+        End Get
+    End Property
+
+    ''' <summary>Starts the server stand-in once for the test run, on a copy of its data.</summary>
+    Public Function ServerData() As String
+        SyncLock GetType(Host)
+            If _server Is Nothing Then
+                Dim bin As String = Path.Combine(Root, "stubs", "Server", "bin", "Debug", "net48")
+                _serverData = Path.Combine(Path.GetTempPath(), "lorvaDexTests", "server" & Process.GetCurrentProcess().Id)
+                My.Computer.FileSystem.CopyDirectory(Path.Combine(bin, "data"), _serverData, True)
+                _server = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(bin, "Server.exe") & """ " & Port & " """ & _serverData & """") With {.UseShellExecute = False})
+                Dim ready As Boolean = False
+                For i As Integer = 1 To 50
+                    Try
+                        Using c As New Net.WebClient()
+                            c.DownloadString(ServerUrl & "version.xml")
+                        End Using
+                        ready = True
+                        Exit For
+                    Catch ex As Net.WebException
+                        Threading.Thread.Sleep(200)
+                    End Try
+                Next
+                Assert.True(ready, "the server stand-in did not start")
+            End If
+            Return _serverData
+        End SyncLock
+    End Function
+
+    Public Sub StopServer()
+        If _server IsNot Nothing AndAlso Not _server.HasExited Then _server.Kill()
+        _server = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Runs body (a Public Shared Sub of testClass taking Form1) in the program, with the server
+    ''' stand-in's config where settings replaces or (with Nothing) removes keys. Returns what the
+    ''' child printed; fails with that output when the body failed.
+    ''' </summary>
+    Public Function Run(ByVal testClass As Type, ByVal body As String, Optional ByVal settings As Dictionary(Of String, String) = Nothing, Optional ByVal seconds As Integer = 90) As String
+        ServerData()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "lorvaDexTests", body & "_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(dir)
+        Dim lines As New List(Of String)
+        Dim given As New Dictionary(Of String, String)(If(settings, New Dictionary(Of String, String)))
+        For Each line As String In File.ReadAllLines(Path.Combine(Root, "stubs", "Server", "lorvaDex.txt"))
+            Dim key As String = line.Split(","c)(0)
+            If Not given.ContainsKey(key) Then lines.Add(line.Replace(":8642/", ":" & Port & "/"))
+        Next
+        For Each pair In given
+            If pair.Value IsNot Nothing Then lines.Add(pair.Key & "," & pair.Value)
+        Next
+        Dim config As String = Path.Combine(dir, "lorvaDex.txt")
+        File.WriteAllLines(config, lines)
+
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "lorvaDex.Tests.exe") & """ """ & config & """ " & testClass.FullName & " " & body)
+        start.UseShellExecute = False
+        start.RedirectStandardOutput = True
+        start.RedirectStandardError = True
+        start.WorkingDirectory = dir
+        start.EnvironmentVariables("HOME") = dir
+        start.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using child As Process = Process.Start(start)
+            Dim errors = child.StandardError.ReadToEndAsync()
+            Dim output = child.StandardOutput.ReadToEndAsync()
+            If Not child.WaitForExit(seconds * 1000) Then
+                child.Kill()
+                child.WaitForExit()
+                Assert.True(False, body & " did not finish in " & seconds & " s" & vbLf & output.Result & errors.Result)
+            End If
+            child.WaitForExit()
+            Assert.True(output.Result.Contains(Passed), body & " failed" & vbLf & output.Result & errors.Result)
+            Return output.Result
+        End Using
+    End Function
+
+    ''' <summary>The child: settings first, then the program's own start, then the body.</summary>
+    Public Function Main(ByVal args As String()) As Integer
+        Work = Path.GetDirectoryName(args(0))
+        Dim body As MethodInfo = GetType(Host).Assembly.GetType(args(1)).GetMethod(args(2))
+        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(RegistryPath)
+            For Each name As String In {"eKitPath", "savePath", "ScreenCapturePath", "CDPath"}
+                Directory.CreateDirectory(Path.Combine(Work, name))
+                key.SetValue(name, Path.Combine(Work, name) & Path.DirectorySeparatorChar)
+            Next
+            key.SetValue("PaintPath", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Paint.exe"))
+            Dim prepare As MethodInfo = body.DeclaringType.GetMethod(args(2) & "_Prepare")
+            If prepare IsNot Nothing Then prepare.Invoke(Nothing, {key})
+        End Using
+
+        Dim running As Boolean = False
+        Dim poll As New Timer With {.Interval = 200}
+        AddHandler poll.Tick,
+            Sub()
+                Dim window As lorvaDex.Form1 = Application.OpenForms.OfType(Of lorvaDex.Form1)().FirstOrDefault()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                    If f IsNot window AndAlso f.Modal AndAlso OnDialog IsNot Nothing Then OnDialog(f)
+                Next
+                If window Is Nothing OrElse running OrElse Not window.Visible Then Return
+                ' The start is over when neither Form1_Load nor Form1_Shown is still on the stack.
+                If New StackTrace().GetFrames().Any(Function(frame) frame.GetMethod().Name = "Form1_Load" Or frame.GetMethod().Name = "Form1_Shown") Then Return
+                running = True
+                Try
+                    body.Invoke(Nothing, {window})
+                    Console.WriteLine(Passed)
+                Catch ex As TargetInvocationException
+                    Console.WriteLine(ex.InnerException.ToString())
+                End Try
+                Console.Out.Flush()
+                ' Ends at once: Mono's window system is not shut down cleanly under a test.
+                Process.GetCurrentProcess().Kill()
+            End Sub
+        poll.Start()
+        lorvaDex.My.MyApplication.Main(New String() {args(0)})
+        Return 1
+    End Function
+
+    ''' <summary>Lets the window's queued work (timers, posted calls, downloads) run for a while.</summary>
+    Public Sub Pump(Optional ByVal milliseconds As Integer = 500)
+        Dim till As Date = Now.AddMilliseconds(milliseconds)
+        Do While Now < till
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+End Module
+
+''' <summary>Every test runs in this one collection, one at a time, with one server stand-in.</summary>
+<CollectionDefinition("program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ServerFixture)
+End Class
+
+Public Class ServerFixture
+    Implements IDisposable
+
+    Public Sub New()
+        Host.ServerData()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.StopServer()
+    End Sub
+End Class
