@@ -256,8 +256,9 @@ Namespace O2S.Components.PDFView4NET
                 maxW = Math.Max(maxW, If(dbl AndAlso i Mod 2 = 0, w, s.Width))
             Next
             If dbl Then cur = New SizeF(maxW, cur.Height)
-            Dim availW As Double = Math.Max(50, ClientSize.Width - 2 * Gap - If(_layout = PDFPageDisplayLayout.SinglePage, 0, SystemInformation.VerticalScrollBarWidth))
-            Dim availH As Double = Math.Max(50, ClientSize.Height - 2 * Gap)
+            ' measured without scroll bars, less a vertical one where the fit leaves the pages taller
+            Dim availW As Double = Math.Max(50, Width - 2 * Gap - 4 - If(_zoomMode = PDFZoomMode.FitWidth, SystemInformation.VerticalScrollBarWidth, 0))
+            Dim availH As Double = Math.Max(50, Height - 2 * Gap - 4)
             Select Case _zoomMode
                 Case PDFZoomMode.FitWidth : _scale = availW / maxW
                 Case PDFZoomMode.FitPage : _scale = Math.Min(availW / cur.Width, availH / cur.Height)
