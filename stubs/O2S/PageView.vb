@@ -646,13 +646,7 @@ Namespace O2S.Components.PDFView4NET
             Dim wasDragging = _dragging
             _dragging = False
             _last = e.Location
-            If wasDragging AndAlso _dragPage >= 0 Then
-                Try
-                    FinishDrag(e)
-                Catch ex As Exception
-                    Trace.WriteLine(ex.ToString())
-                End Try
-            End If
+            If wasDragging AndAlso _dragPage >= 0 Then FinishDrag(e)
             Invalidate()
             MyBase.OnMouseUp(e)
         End Sub
