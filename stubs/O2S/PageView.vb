@@ -404,27 +404,28 @@ Namespace O2S.Components.PDFView4NET
 
         ' ---- search and selection ----
 
+        ' AllInstances marks the text on the page shown; HighlightInPage goes to the next page that
+        ' has it (the page after this one when the same text is searched again). Either way the
+        ' result is that one page's.
         Public Function SearchText(text As String, mode As PDFHighlightSearchResultsMode) As PDFPageSearchTextResultCollection
             Dim res As New PDFPageSearchTextResultCollection
             _marks.Clear()
             If Count = 0 OrElse String.IsNullOrEmpty(text) Then Invalidate() : Return res
-            ' searching the same text again goes on to the next page that has it
-            Dim start As Integer = If(text = _lastSearch, _page + 1, _page)
+            Dim start As Integer = If(text = _lastSearch AndAlso mode <> PDFHighlightSearchResultsMode.AllInstances, _page + 1, _page)
             _lastSearch = text
-            Dim first As Integer = -1
-            For k As Integer = 0 To Count - 1
+            For k As Integer = 0 To If(mode = PDFHighlightSearchResultsMode.AllInstances, 0, Count - 1)
                 Dim i As Integer = (start + k) Mod Count
                 Dim found = PdfText.Search(_doc.Pages(i), text)
                 If found.Count = 0 Then Continue For
                 res.Add(New PDFPageSearchTextResult With {.PageNumber = i, .SearchTextResults = found})
-                If first < 0 Then first = i
                 For Each f In found
                     For Each r In f.TextRuns
                         _marks.Add(Tuple.Create(i, r.Bounds))
                     Next
                 Next
+                If i <> _page Then PageNumber = i
+                Exit For
             Next
-            If first >= 0 AndAlso first <> _page Then PageNumber = first
             Invalidate()
             Return res
         End Function
