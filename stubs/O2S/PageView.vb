@@ -21,7 +21,6 @@ Namespace O2S.Components.PDFView4NET
         Private _layout As PDFPageDisplayLayout = PDFPageDisplayLayout.SinglePage
         Private _slots As New Dictionary(Of Integer, Rectangle)
         Private _cache As New Dictionary(Of Integer, Tuple(Of Double, Integer, Bitmap))
-        Private _updates As Integer
         Private _gen As Integer = -1
         Private _marks As New List(Of Tuple(Of Integer, PDFRectangle))
         Private _lastSearch As String
@@ -218,13 +217,12 @@ Namespace O2S.Components.PDFView4NET
             End Set
         End Property
 
+        ' Painting goes on between the two: a Begin without its End must not freeze the view.
         Public Sub BeginContentUpdate()
-            _updates += 1
         End Sub
 
         Public Sub EndContentUpdate()
-            _updates = Math.Max(0, _updates - 1)
-            If _updates = 0 Then Invalidate()
+            Invalidate()
         End Sub
 
         Private Function PageSize(i As Integer) As SizeF
@@ -466,7 +464,7 @@ Namespace O2S.Components.PDFView4NET
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
-            If _updates > 0 OrElse Count = 0 Then Return
+            If Count = 0 Then Return
             Dim g = e.Graphics
             ' only the pictures of pages in view are kept
             For Each k In _cache.Keys.ToList()
