@@ -1,5 +1,5 @@
-' Stand-in for O2S PDF4NET: new or existing documents, blank pages, go-to bookmarks and owner-password
-' security, written by PDFsharp.
+' Stand-ins for O2S PDF4NET (new or existing documents, blank pages, go-to bookmarks, owner-password
+' security, written by PDFsharp) and O2S PDFRender4NET (page sizes and page pictures for printing).
 Imports System.Collections.ObjectModel
 Imports PdfSharp.Pdf.IO
 Imports SDoc = PdfSharp.Pdf.PdfDocument
