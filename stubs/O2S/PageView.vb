@@ -815,6 +815,15 @@ Namespace O2S.Components.PDFView4NET
             Dim ev As New BeforeAnnotationAddEventArgs(a)
             RaiseEvent BeforeAnnotationAdd(Me, ev)
             If ev.Cancel Then Return
+            ' a file attachment that the handler left without a file asks for one
+            Dim fa = TryCast(a, PDFFileAttachmentAnnotation)
+            If fa IsNot Nothing AndAlso (fa.Data Is Nothing OrElse fa.Data.Length = 0) Then
+                Using dlg As New OpenFileDialog()
+                    If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+                    fa.FileName = dlg.FileName
+                    fa.Data = File.ReadAllBytes(dlg.FileName)
+                End Using
+            End If
             page.Annotations.Add(a)
             RaiseEvent AfterAnnotationAdd(Me, New AfterAnnotationAddEventArgs(a))
             If TypeOf a Is PDFFreeTextAnnotation AndAlso String.IsNullOrEmpty(a.Contents) Then EditText(a)
