@@ -169,9 +169,13 @@ Namespace O2S.Components.PDFView4NET
             Return def
         End Function
 
+        ' Gray, RGB or CMYK components.
         Private Function ReadColor(arr As PdfArray) As PDFRgbColor
-            If arr Is Nothing OrElse arr.Elements.Count < 3 Then Return Nothing
-            Return New PDFRgbColor(CByte(Math.Round(arr.Elements.GetReal(0) * 255)), CByte(Math.Round(arr.Elements.GetReal(1) * 255)), CByte(Math.Round(arr.Elements.GetReal(2) * 255)))
+            If arr Is Nothing OrElse arr.Elements.Count = 0 OrElse arr.Elements.Count = 2 Then Return Nothing
+            Dim v = ReadNumbers(arr).Select(Function(x) Math.Max(0, Math.Min(1, x))).ToArray()
+            If v.Length = 1 Then v = {v(0), v(0), v(0)}
+            If v.Length = 4 Then v = {(1 - v(0)) * (1 - v(3)), (1 - v(1)) * (1 - v(3)), (1 - v(2)) * (1 - v(3))}
+            Return New PDFRgbColor(CByte(Math.Round(v(0) * 255)), CByte(Math.Round(v(1) * 255)), CByte(Math.Round(v(2) * 255)))
         End Function
 
         Private Function ReadNumbers(arr As PdfArray) As Double()
