@@ -46,8 +46,8 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Gives a new annotation the stamp chosen on the ribbon, the arrow end of the arrow tool and
-    ''' the default colours and widths of the options.
+    ''' Gives a new annotation the stamp chosen on the ribbon, the arrow end of the arrow tool, the
+    ''' painted image to attach and the default colours and widths of the options.
     ''' </summary>
     Public Sub BeforeAnnotationAdd(sender As Object, e As BeforeAnnotationAddEventArgs, ByVal newForm As FormDocument)
         e.Annotation.Author = g_username
@@ -78,6 +78,13 @@ Partial Public Class Form1
             Else
                 line.Subject = My.Resources.TEXT_LINE
             End If
+        ElseIf e.Annotation.Type = PDFAnnotationType.FileAttachment And newForm.FA_InsertFalg Then
+            ' The painted image that Dialog2 placed on the page (ButtonItem_Paint_Click).
+            Dim att As PDFFileAttachmentAnnotation = e.Annotation
+            att.FileName = newForm.FA_FileName
+            att.Description = newForm.FA_Description
+            att.Contents = newForm.FA_Contents
+            att.Data = File.ReadAllBytes(newForm.FA_FileName)
         ElseIf e.Annotation.Type = PDFAnnotationType.Underline And g_Default_UnderLine_Color <> "" Then
             CType(e.Annotation, PDFUnderlineAnnotation).Color = convertColorToPDFRgbColor(ColorTranslator.FromHtml("#" & g_Default_UnderLine_Color))
         ElseIf e.Annotation.Type = PDFAnnotationType.StrikeOut And g_Default_StrikeOut_Color <> "" Then
