@@ -28,21 +28,33 @@ Namespace DevComponents.DotNetBar
         Public Property Style As eDotNetBarStyle
     End Class
 
-    ' A button that shows its colour and lets the user choose another.
+    ' A button that shows its colour; a click opens the colour menu of a ColorPickerDropDown.
     Public Class ColorPickerButton
         Inherits ButtonX
-        Private _color As Color = Color.Black
+        Private ReadOnly _dd As New ColorPickerDropDown, _menu As New ContextMenuStrip
         Private _rect As Rectangle
         Public Event SelectedColorChanged As EventHandler
+        Public Event PopupOpen(sender As Object, e As PopupOpenEventArgs)
+
+        Public Sub New()
+            AddHandler _dd.SelectedColorChanged, Sub()
+                                                     Invalidate()
+                                                     RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
+                                                 End Sub
+        End Sub
+
+        Public ReadOnly Property SubItems As SubItemsCollection
+            Get
+                Return _dd.SubItems
+            End Get
+        End Property
 
         Public Property SelectedColor As Color
             Get
-                Return _color
+                Return _dd.SelectedColor
             End Get
             Set(value As Color)
-                If value = _color Then Return
-                _color = value : Invalidate()
-                RaiseEvent SelectedColorChanged(Me, EventArgs.Empty)
+                _dd.SelectedColor = value
             End Set
         End Property
 
@@ -56,9 +68,13 @@ Namespace DevComponents.DotNetBar
         End Property
 
         Protected Overrides Sub OnClick(e As EventArgs)
-            Using d As New ColorDialog With {.Color = _color, .FullOpen = True}
-                If d.ShowDialog(Me) = DialogResult.OK Then SelectedColor = d.Color
-            End Using
+            Dim a As New PopupOpenEventArgs
+            RaiseEvent PopupOpen(Me, a)
+            If Not a.Cancel Then
+                _menu.Items.Clear()
+                BaseItem.Fill(_menu.Items, SubItems, True)
+                _menu.Show(Me, 0, Height)
+            End If
             MyBase.OnClick(e)
         End Sub
 
@@ -69,7 +85,7 @@ Namespace DevComponents.DotNetBar
                 Dim p = New Point((Width - Image.Width) \ 2, (Height - Image.Height) \ 2)
                 r.Offset(p)
             End If
-            Using b As New SolidBrush(_color)
+            Using b As New SolidBrush(SelectedColor)
                 e.Graphics.FillRectangle(b, r)
             End Using
         End Sub
