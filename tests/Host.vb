@@ -136,15 +136,19 @@ Public Module Host
                 ' The start is over when neither Form1_Load nor Form1_Shown is still on the stack.
                 If New StackTrace().GetFrames().Any(Function(frame) frame.GetMethod().Name = "Form1_Load" Or frame.GetMethod().Name = "Form1_Shown") Then Return
                 running = True
-                Try
-                    body.Invoke(Nothing, {window})
-                    Console.WriteLine(Passed)
-                Catch ex As TargetInvocationException
-                    Console.WriteLine(ex.InnerException.ToString())
-                End Try
-                Console.Out.Flush()
-                ' Ends at once: Mono's window system is not shut down cleanly under a test.
-                Process.GetCurrentProcess().Kill()
+                ' Posted, not run in this tick: Mono does not fire a timer again while its tick runs,
+                ' and the dialogs the body opens need this one.
+                window.BeginInvoke(Sub()
+                                       Try
+                                           body.Invoke(Nothing, {window})
+                                           Console.WriteLine(Passed)
+                                       Catch ex As TargetInvocationException
+                                           Console.WriteLine(ex.InnerException.ToString())
+                                       End Try
+                                       Console.Out.Flush()
+                                       ' Ends at once: Mono's window system is not shut down cleanly under a test.
+                                       Process.GetCurrentProcess().Kill()
+                                   End Sub)
             End Sub
         poll.Start()
         lorvaDex.My.MyApplication.Main(New String() {args(0)})
