@@ -1,9 +1,9 @@
 Imports System.IO
 
 ''' <summary>
-''' The message board. Received messages are listed newest first and kept in a board file, one
-''' line per message: date, then Base64 of sender, title and text, separated by tabs. Send posts
-''' the typed text to the room as control-to-msg.
+''' The message board. Received messages are listed newest first and kept in eKitPath's
+''' PostMsg.txt, one line per message: date, then Base64 of sender, title and text, separated by
+''' tabs. Send posts the typed text to the room as control-to-msg.
 ''' </summary>
 Public Class FormPostMsg
 
@@ -15,7 +15,7 @@ Public Class FormPostMsg
     End Sub
 
     Private Function boardFile() As String
-        Return Path.Combine(Path.GetTempPath(), "lorvaDex_PostMsg.txt")
+        Return frmForm1.g_ekitpath & "PostMsg.txt"
     End Function
 
     Private Sub addItem(ByVal msg As String, ByVal from As String, ByVal dt As String, ByVal title As String)
