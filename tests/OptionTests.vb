@@ -1,0 +1,114 @@
+Imports Microsoft.Win32
+
+''' <summary>Job 46: the options dialog shows the current settings and saves what the user changes.</summary>
+<Collection("program")>
+Public Class OptionTests
+
+    Private Shared ReadOnly Local As New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}}
+
+    ' A control of the dialog by its name (the fields are private to the form).
+    Private Shared Function Ctl(d As Form, name As String) As Object
+        Return d.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Function Reg(name As String) As String
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(Host.RegistryPath)
+            Return CStr(key.GetValue(name))
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub OptionsShowAndSave()
+        Host.Run(GetType(OptionTests), NameOf(OptionsShowAndSaveBody), Local)
+    End Sub
+
+    Public Shared Sub OptionsShowAndSaveBody_Prepare(key As RegistryKey)
+        For Each pair In {"ProxySetting=0", "ProxyAddr=http://127.0.0.1", "ProxyPort=3128", "Default_Line_Color=00FF00", "Default_Line_Width=2.5",
+                          "PrintMode=2", "PrintFontName=Serif", "PrintFontSize=12", "ScreenCaptureMode=3", "Thumbnail=1", "group=G1"}
+            key.SetValue(pair.Split("="c)(0), pair.Split("="c)(1))
+        Next
+    End Sub
+
+    Public Shared Sub OptionsShowAndSaveBody(f As lorvaDex.Form1)
+        Dim shown As String = Nothing, kit As String = f.g_ekitpath
+        Host.OnDialog = Sub(d)
+                            If shown IsNot Nothing OrElse Not TypeOf d Is lorvaDex.FormOption Then d.DialogResult = DialogResult.Cancel : Return
+                            shown = String.Join("|", Ctl(d, "TextBoxDropDown_WorkPath").Text, Ctl(d, "TextBoxX1").Text, Ctl(d, "ComboBoxEx2").SelectedIndex, Ctl(d, "CheckBox_active").Checked,
+                                                Ctl(d, "CheckBox_intopt").Checked, Ctl(d, "TextBox_Proxy_Addr").Text, Ctl(d, "ColorPickerButton_Line").SelectedColor.G, Ctl(d, "ColorPickerButton_Rect_BackColor").SelectedColor.IsEmpty,
+                                                Ctl(d, "DoubleInput_Line").Value, Ctl(d, "CheckBox_Thumbnail").Checked, Ctl(d, "TextBoxX_GroupName").Text)
+                            Ctl(d, "TextBoxX_GroupName").Text = "G2"
+                            Ctl(d, "Button1").PerformClick()
+                        End Sub
+        f.ButtonItem_Option.RaiseClick()
+        Assert.Equal(String.Join("|", kit, "Serif,12", 2, True, False, "http://127.0.0.1", 255, True, 2.5, True, "G1"), shown)
+        Assert.Equal("G2", Reg("group"))
+        Assert.Equal("G2", f.TextBoxItem_Group.Text)
+        Assert.Equal({"http://127.0.0.1", "00FF00", "2.5", "-1", "Serif", "12", "2", "3", "1", "0"},
+                     {Reg("ProxyAddr"), Reg("Default_Line_Color"), Reg("Default_Line_Width"), Reg("Default_Rectangle_BackColor"), Reg("PrintFontName"), Reg("PrintFontSize"), Reg("PrintMode"), Reg("ScreenCaptureMode"), Reg("Thumbnail"), Reg("ProxySetting")})
+        Assert.Equal("00FF00", f.g_Default_Line_Color)
+    End Sub
+
+    ''' <summary>The first start without a kit folder opens the options, where the folder is set.</summary>
+    <Fact>
+    Public Sub FirstStartSetsKitFolder()
+        Host.Run(GetType(OptionTests), NameOf(FirstStartSetsKitFolderBody), Local)
+    End Sub
+
+    Public Shared Sub FirstStartSetsKitFolderBody_Prepare(key As RegistryKey)
+        key.DeleteValue("eKitPath")
+        Directory.CreateDirectory(Path.Combine(Host.Work, "kit"))
+        Host.OnDialog = Sub(d)
+                            If Not TypeOf d Is lorvaDex.FormOption OrElse Ctl(d, "TextBoxDropDown_WorkPath").Text <> "" Then d.DialogResult = DialogResult.Cancel : Return
+                            Ctl(d, "TextBoxDropDown_WorkPath").Text = Path.Combine(Host.Work, "kit")
+                            Ctl(d, "Button1").PerformClick()
+                        End Sub
+    End Sub
+
+    Public Shared Sub FirstStartSetsKitFolderBody(f As lorvaDex.Form1)
+        Assert.Equal(Path.Combine(Host.Work, "kit") & "\", f.g_ekitpath)
+        Assert.Equal(f.g_ekitpath, Reg("eKitPath"))
+    End Sub
+
+    ''' <summary>
+    ''' The handlers' rules: the Internet options switch disables the proxy fields, and without it
+    ''' OK wants an address and sets the proxy; a colour picker's menu gets one "no colour" item,
+    ''' which clears the colour that OK then stores as "-1".
+    ''' </summary>
+    <Fact>
+    Public Sub ProxySwitchAndNoColour()
+        Host.Run(GetType(OptionTests), NameOf(ProxySwitchAndNoColourBody), Local)
+    End Sub
+
+    Public Shared Sub ProxySwitchAndNoColourBody(f As lorvaDex.Form1)
+        Dim log As New List(Of String), busy As Boolean
+        Host.OnDialog = Sub(d)
+                            If Not TypeOf d Is lorvaDex.FormOption Then log.Add("message") : d.DialogResult = DialogResult.OK : Return
+                            If Not busy Then busy = True : d.BeginInvoke(New Action(Sub() Answer(d, log)))
+                        End Sub
+        f.ButtonItem_Option.RaiseClick()
+        Assert.Equal({"False,False", "True,True", "message", "None", "11,No line", "11,No fill", "11,No line", "True"}, log.ToArray())
+        Assert.Equal({"0", "http://127.0.0.1", "3128", "-1"}, {Reg("ProxySetting"), Reg("ProxyAddr"), Reg("ProxyPort"), Reg("Default_Line_Color")})
+        Assert.Equal(New Uri("http://127.0.0.1:3128"), f.g_Proxy.Address)
+    End Sub
+
+    ' Runs in the dialog's own loop (not in Host's timer), so the messages it raises are answered too.
+    Private Shared Sub Answer(d As Form, log As List(Of String))
+        Dim addr = Ctl(d, "TextBox_Proxy_Addr")
+        log.Add(addr.Enabled & "," & Ctl(d, "CheckBoxX_ProxyDomain").Enabled)
+        Ctl(d, "CheckBox_intopt").Checked = False
+        log.Add(addr.Enabled & "," & Ctl(d, "CheckBoxX_ProxyDomain").Enabled)
+        Ctl(d, "Button1").PerformClick()
+        log.Add(d.DialogResult.ToString())
+        addr.Text = "http://127.0.0.1"
+        Ctl(d, "TextBox_Proxy_Port").Text = "3128"
+        Ctl(d, "TabControl1").SelectedTabIndex = 2
+        For Each name In {"ColorPickerButton_Line", "ColorPickerButton_Rect_BackColor", "ColorPickerButton_Line"}
+            Ctl(d, name).PerformClick()
+            log.Add(Ctl(d, name).SubItems.Count & "," & Ctl(d, name).SubItems(10).Text)
+        Next
+        Ctl(d, "ColorPickerButton_Line").SubItems(10).RaiseClick()
+        log.Add(Ctl(d, "ColorPickerButton_Line").SelectedColor.IsEmpty.ToString())
+        Ctl(d, "Button1").PerformClick()
+    End Sub
+
+End Class
