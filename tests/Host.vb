@@ -95,6 +95,7 @@ Public Module Host
         start.RedirectStandardError = True
         start.WorkingDirectory = dir
         start.EnvironmentVariables("HOME") = dir
+        start.EnvironmentVariables("TMPDIR") = dir
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         Using child As Process = Process.Start(start)
             Dim errors = child.StandardError.ReadToEndAsync()
