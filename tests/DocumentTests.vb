@@ -1,0 +1,76 @@
+Imports System.Reflection
+Imports Microsoft.Win32
+
+''' <summary>Document jobs of the main window and the document window: open, save, close, pages, zoom, full screen, search (issues 16 and 17).</summary>
+<Collection("program")>
+Public Class DocumentTests
+
+    Private Shared ReadOnly Local As New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}}
+
+    Private Sub Run(body As String)
+        Host.Run(GetType(DocumentTests), body, Local)
+    End Sub
+
+    ' Job 5 with the document window's panes: bookmarks, links, attachments.
+    <Fact>
+    Public Sub NewOpensPdfWithPanes()
+        Run(NameOf(NewOpensPdfWithPanesBody))
+    End Sub
+
+    Public Shared Sub NewOpensPdfWithPanesBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        Assert.Equal("book.pdf", doc.Text)
+        Assert.Equal(3, doc.PdfDocument1.PageCount)
+        Assert.Equal(" / 3", f.LabelItem_TotalPage.Text)
+        Assert.Equal(1, f.TabStrip1.Tabs.Count)
+        Dim marks = doc.PdfBookmarksView1.Nodes
+        Assert.Equal({"One", "Three"}, marks.Cast(Of TreeNode).Select(Function(n) n.Text))
+        doc.PdfBookmarksView1.SelectedNode = marks(1)
+        Assert.Equal(2, doc.PdfPageView1.PageNumber)
+        Assert.Equal("Three", f.LabelItem_Status.Text)
+        Assert.True(doc.TabItem6.Visible)
+        doc.TabControl1.SelectedTab = doc.TabItem6
+        Dim link = doc.AdvTree2.Nodes(0).Nodes(0)
+        doc.AdvTree2.SelectedNode = link
+        Assert.Equal(0, doc.PdfPageView1.PageNumber)
+        Assert.Equal("notes.txt", doc.PdfFileAttachmentsView1.Items(0).Text)
+    End Sub
+
+    ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
+    Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
+        Dim pdf As String = Copy(name)
+        Host.OnDialog = Sub(d) Choose(d, pdf)
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        Return f.GetFormDocument()
+    End Function
+
+    ''' <summary>Copies a PDF of tests/data or of the server stand-in's data into eKitPath.</summary>
+    Private Shared Function Copy(name As String) As String
+        Dim target As String = Path.Combine(Host.Work, "eKitPath", name)
+        Dim data As String = Path.Combine(Host.Root, "tests", "data", name)
+        If Not File.Exists(data) Then data = Directory.GetFiles(Path.Combine(Host.Root, "stubs", "Server", "data", "docs"), name, SearchOption.AllDirectories)(0)
+        File.Copy(data, target, True)
+        Return target
+    End Function
+
+    ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
+    Private Shared Sub Choose(d As Form, file As String)
+        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        CType(d.AcceptButton, Button).PerformClick()
+    End Sub
+
+    ''' <summary>Sends a key as the control receives it.</summary>
+    Private Shared Sub Key(c As Control, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>The text of Mono's message box.</summary>
+    Private Shared Function Message(d As Form) As String
+        Return CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+    End Function
+
+    Public Shared Sub ExploreBody(f As lorvaDex.Form1)
+    End Sub
+
+End Class
