@@ -139,7 +139,7 @@ Module Server
             ElseIf name.EndsWith(".pdf") OrElse name.EndsWith(".zip") OrElse (name.EndsWith(".xml") AndAlso Directory.Exists(DocDir(Path.GetFileNameWithoutExtension(segs.Last)))) Then
                 Doc(rq, rs, segs)
             Else
-                Send(rs, PathReply(name, q, form, parts))
+                Send(rs, PathReply(name, q, form, parts, If(segs.Length > 1, segs(0), "")))
             End If
         Catch ex As Exception
             Console.WriteLine(ex.ToString())
@@ -565,10 +565,12 @@ Module Server
     End Sub
 #End Region
 
-    Function PathReply(name As String, q As NameValueCollection, form As NameValueCollection, parts As List(Of Part)) As Object
+    ' folder: the first folder of the path; settings.txt "autoconfig.<folder>" adds its keys to that folder's autoconfig.php.
+    Function PathReply(name As String, q As NameValueCollection, form As NameValueCollection, parts As List(Of Part), folder As String) As Object
         Select Case name
             Case "autoconfig.php"
-                Return String.Join("|", Rows("autoconfig.txt").Select(Function(r) String.Join(",", r).Replace("{base}", baseUrl)))
+                Dim own = Setting("autoconfig." & folder)
+                Return String.Join("|", Rows("autoconfig.txt").Select(Function(r) String.Join(",", r).Replace("{base}", baseUrl))) & If(own = "", "", "|" & own)
             Case "autolist.php"
                 Return String.Join("|", {"version=" & Setting("serverversion")}.Concat(Rows("settings.txt").Where(Function(r) r(0) = "autolist").Select(Function(r) r(1) & ";" & r(2))))
             Case "clientconfig.php"
