@@ -36,6 +36,41 @@ Public Class DocumentTests
         Assert.Equal("notes.txt", doc.PdfFileAttachmentsView1.Items(0).Text)
     End Sub
 
+
+    ' Job 5: drag and drop and the recent-file buttons; a file already open is activated, a missing one reported, none listed twice.
+    <Fact>
+    Public Sub RecentAndDroppedFilesOpen()
+        Run(NameOf(RecentAndDroppedFilesOpenBody))
+    End Sub
+
+    Public Shared Sub RecentAndDroppedFilesOpenBody_Prepare(key As RegistryKey)
+        key.SetValue("FileList1", Path.Combine(Host.Work, "gone.pdf"))
+    End Sub
+
+    Public Shared Sub RecentAndDroppedFilesOpenBody(f As lorvaDex.Form1)
+        Dim shown As String = Nothing
+        Host.OnDialog = Sub(d)
+                            shown = Message(d)
+                            d.DialogResult = DialogResult.OK
+                        End Sub
+        f.ButtonItem_File1.RaiseClick()
+        Assert.NotNull(shown)
+        ' A file outside the temp folder goes into the recent list (tests/data, opened only).
+        Dim book As String = Path.Combine(Host.Root, "tests", "data", "book.pdf")
+        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {book}), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
+        GetType(Form).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {drop})
+        Assert.Equal(book, f.GetFormDocument().FileName)
+        Assert.Equal(3, f.GetFormDocument().PdfDocument1.PageCount)
+        Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
+        f.ButtonItem_Close.RaiseClick()
+        Assert.Empty(f.MdiChildren)
+        f.ButtonItem_File1.RaiseClick()
+        f.ButtonItem_File1.RaiseClick()
+        Assert.Equal(1, f.MdiChildren.Length)
+        Assert.Equal(book, f.GetFormDocument().FileName)
+        Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
@@ -70,7 +105,5 @@ Public Class DocumentTests
         Return CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
     End Function
 
-    Public Shared Sub ExploreBody(f As lorvaDex.Form1)
-    End Sub
 
 End Class

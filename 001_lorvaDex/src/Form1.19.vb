@@ -491,7 +491,7 @@ Partial Public Class Form1
             ButtonItem_File1.Tag = filename
             ButtonItem_File1.Enabled = True
         Else
-            If ButtonItem_File1.Text.Replace("&1 ", "") <> filename Then
+            If ButtonItem_File1.Tag <> filename Then
                 ' Slots shift down one place, 1 to 2, 2 to 3 and 3 to 4, and the old fourth entry
                 ' is dropped. The accelerator digit in each text is renumbered and the Tag path
                 ' moves with it.
