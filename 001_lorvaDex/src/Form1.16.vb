@@ -23,7 +23,7 @@ Partial Public Class Form1
 
         Dim pdf_Attachment As PDFFileAttachmentAnnotation = Nothing
         Dim pdf_stamp As PDFStampAnnotation = Nothing
-        Dim g_qu_arr(8) As Double
+        Dim g_qu_arr(7) As Double
         Dim a_op() As String
         Dim pdf_note_text_cnt As Integer = 0
         Dim s_Attachment As String = ""

@@ -263,9 +263,18 @@ Namespace O2S.Components.PDFView4NET.Annotations
     End Class
 
     ' QuadPoints: groups of eight numbers (x1 y1 x2 y2 x3 y3 x4 y4), upper edge first as in PDF.
+    ' The annotation keeps its own copy of the numbers it is given.
     Public MustInherit Class PDFTextMarkupAnnotation
         Inherits PDFMarkupAnnotation
-        Public Property QuadPoints As Double() = New Double() {}
+        Private _quads As Double() = New Double() {}
+        Public Property QuadPoints As Double()
+            Get
+                Return _quads
+            End Get
+            Set(value As Double())
+                _quads = CType(value.Clone(), Double())
+            End Set
+        End Property
         Public ReadOnly Property MarkupType As PDFAnnotationType
             Get
                 Return Type

@@ -1,0 +1,176 @@
+Imports System.Reflection
+Imports O2S.Components.PDFView4NET
+Imports O2S.Components.PDFView4NET.Annotations
+Imports O2S.Components.PDFView4NET.Graphics
+
+''' <summary>Jobs 16-29: the annotation tools, from the ribbon and the mouse to the saved file read back (issues 14, 16, 17).</summary>
+<Collection("program")>
+Public Class AnnotationTests
+
+    Private Shared ReadOnly Local As New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}}
+
+    Private Shared Sub Run(body As String)
+        Host.Run(GetType(AnnotationTests), body, Local)
+    End Sub
+
+    ''' <summary>Works offline and opens a copy of the sample PDF from the kit folder, as a recent-file entry does.</summary>
+    Private Shared Function Open(f As lorvaDex.Form1) As lorvaDex.FormDocument
+        f.g_Save_ServerSync = False
+        Dim pdf As String = Path.Combine(f.g_ekitpath, "intro.pdf")
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "intro.pdf"), pdf, True)
+        f.ButtonItem_File1.Tag = pdf
+        f.ButtonItem_File1.RaiseClick()
+        Host.Pump(300)
+        Return f.GetFormDocument()
+    End Function
+
+    Private Shared Sub Mouse(v As Control, name As String, p As Point, Optional clicks As Integer = 1)
+        v.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(v, {New MouseEventArgs(MouseButtons.Left, clicks, p.X, p.Y, 0)})
+    End Sub
+
+    Private Shared Function At(d As lorvaDex.FormDocument, x As Double, y As Double) As Point
+        Return d.PdfPageView1.ConvertPDFPointToScreenPoint(New PDFPoint(x, y))
+    End Function
+
+    ''' <summary>Drags the mouse over the page view between two page points, as the user draws.</summary>
+    Private Shared Sub Drag(d As lorvaDex.FormDocument, x1 As Double, y1 As Double, x2 As Double, y2 As Double)
+        Dim v = d.PdfPageView1
+        Dim a = At(d, x1, y1), b = At(d, x2, y2)
+        Mouse(v, "OnMouseDown", a)
+        For i As Integer = 1 To 4
+            Mouse(v, "OnMouseMove", New Point(a.X + (b.X - a.X) * i \ 4, a.Y + (b.Y - a.Y) * i \ 4))
+        Next
+        Mouse(v, "OnMouseUp", b)
+        Host.Pump(200)
+    End Sub
+
+    Private Shared Sub Click(d As lorvaDex.FormDocument, x As Double, y As Double, Optional clicks As Integer = 1)
+        Dim p = At(d, x, y)
+        Mouse(d.PdfPageView1, "OnMouseDown", p)
+        Mouse(d.PdfPageView1, "OnMouseUp", p)
+        If clicks = 2 Then Mouse(d.PdfPageView1, "OnMouseDoubleClick", p, 2)
+        Host.Pump(200)
+    End Sub
+
+    ''' <summary>Answers Mono's open file dialog with a path.</summary>
+    Private Shared Sub Choose(d As Form, file As String)
+        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        CType(d.AcceptButton, Button).PerformClick()
+    End Sub
+
+    ''' <summary>Saves with the ribbon's Save, closes the window and reopens the saved XML from the recent list.</summary>
+    Private Shared Function SaveAndReopen(f As lorvaDex.Form1) As lorvaDex.FormDocument
+        Dim d = f.GetFormDocument()
+        Dim xml As String = d.xmlFileName
+        f.ButtonItem_Save.RaiseClick()
+        Assert.True(File.Exists(xml), "no XML saved")
+        Assert.False(d.DocumentChange)
+        d.Close()
+        Host.Pump(300)
+        f.ButtonItem_File2.Tag = xml
+        f.ButtonItem_File2.RaiseClick()
+        Host.Pump(300)
+        Return f.GetFormDocument()
+    End Function
+
+    Private Shared Function Annots(d As lorvaDex.FormDocument) As PDFAnnotationCollection
+        Return d.PdfDocument1.Pages(0).Annotations
+    End Function
+
+    Private Shared Sub Near(expected As Double, actual As Double)
+        Assert.InRange(actual, expected - 3, expected + 3)
+    End Sub
+
+    Private Shared Function Rgb(c As PDFDeviceColor) As Color
+        Return lorvaDex.Common.convertPDFRgbColorToColor(c)
+    End Function
+
+    ' ---- J16 ----
+    <Fact>
+    Public Sub Markup()
+        Run(NameOf(MarkupBody))
+    End Sub
+
+    Public Shared Sub MarkupBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_HieghLight.RaiseClick()
+        Drag(d, 60, 760, 300, 740)
+        f.ButtonItem_Strike.RaiseClick()
+        Drag(d, 60, 700, 300, 690)
+        f.ButtonItem_Underline.RaiseClick()
+        Drag(d, 60, 650, 300, 640)
+        Assert.Equal(3, Annots(d).Count)
+        d = SaveAndReopen(f)
+        Assert.Equal({PDFAnnotationType.Highlight, PDFAnnotationType.StrikeOut, PDFAnnotationType.Underline}, Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Type).ToArray())
+        Assert.Equal(d.PdfPageView1.DefaultHighlightAnnotationColor.ToArgb(), Rgb(CType(Annots(d)(0), PDFHighlightAnnotation).Color).ToArgb())
+        Assert.Equal(8, CType(Annots(d)(1), PDFTextMarkupAnnotation).QuadPoints.Length)
+    End Sub
+
+    ' ---- J17 ----
+    <Fact>
+    Public Sub Pen()
+        Run(NameOf(PenBody))
+    End Sub
+
+    Public Shared Sub PenBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Pen.RaiseClick()
+        Drag(d, 100, 500, 200, 400)
+        Dim ink = Annots(SaveAndReopen(f)).OfType(Of PDFInkAnnotation).Single()
+        Assert.Equal(5, ink.Points(0).Length \ 2)
+        Near(100, ink.Points(0)(0))
+        Near(400, ink.Points(0)(9))
+    End Sub
+
+    ' ---- J18 ----
+    <Fact>
+    Public Sub Lines()
+        Run(NameOf(LinesBody))
+    End Sub
+
+    Public Shared Sub LinesBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Line.RaiseClick()
+        Drag(d, 100, 500, 300, 500)
+        f.ButtonItem_ArrowLine.RaiseClick()
+        Drag(d, 100, 400, 300, 300)
+        Dim lines = Annots(SaveAndReopen(f)).OfType(Of PDFLineAnnotation).ToList()
+        Assert.Equal(2, lines.Count)
+        Assert.Equal(PDFLineEndingStyle.None, lines(0).EndLineStyle)
+        Assert.Equal(PDFLineEndingStyle.OpenArrow, lines(1).EndLineStyle)
+        Near(300, lines(1).EndPoint.Y)
+        Near(300, lines(1).EndPoint.X)
+    End Sub
+
+    ' ---- J19 ----
+    <Fact>
+    Public Sub Rectangle()
+        Run(NameOf(RectangleBody))
+    End Sub
+
+    Public Shared Sub RectangleBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(d, 100, 700, 200, 600)
+        Dim r = Annots(SaveAndReopen(f)).OfType(Of PDFRectangleAnnotation).Single()
+        Near(100, r.PDFRectangle.LLX)
+        Near(700, r.PDFRectangle.URY)
+        Assert.Equal(d.PdfPageView1.DefaultRectangleAnnotationBorderColor.ToArgb(), Rgb(r.Color).ToArgb())
+    End Sub
+
+    ' ---- J20 ----
+    <Fact>
+    Public Sub Ellipse()
+        Run(NameOf(EllipseBody))
+    End Sub
+
+    Public Shared Sub EllipseBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Ellipse.RaiseClick()
+        Drag(d, 100, 300, 250, 200)
+        Dim r = Annots(SaveAndReopen(f)).OfType(Of PDFEllipseAnnotation).Single()
+        Near(250, r.PDFRectangle.URX)
+        Near(200, r.PDFRectangle.LLY)
+    End Sub
+
+End Class
