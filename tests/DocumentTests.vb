@@ -71,6 +71,64 @@ Public Class DocumentTests
         Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
     End Sub
 
+    ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again.
+    <Fact>
+    Public Sub SavedNotesOpenAgain()
+        Run(NameOf(SavedNotesOpenAgainBody))
+    End Sub
+
+    Public Shared Sub SavedNotesOpenAgainBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        doc.RichTextBox1.Text = "first note"
+        f.ButtonItem_Right.RaiseClick()
+        doc.RichTextBox1.Text = "second note"
+        Assert.True(f.ButtonItem_QuickSave.Enabled)
+        Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.None)
+        f.ButtonItem_Save.RaiseClick()
+        Assert.False(f.ButtonItem_QuickSave.Enabled)
+        Dim xml As String = Path.Combine(Host.Work, "eKitPath", "book.xml")
+        Assert.Contains(">second note</telnoNorView_Notes>", File.ReadAllText(xml))
+        f.ButtonItem_Close.RaiseClick()
+        Assert.Empty(f.MdiChildren)
+        Host.OnDialog = Sub(d) Choose(d, xml)
+        f.ButtonItem_Open.RaiseClick()
+        doc = f.GetFormDocument()
+        Assert.Equal(3, doc.PdfDocument1.PageCount)
+        Assert.Equal({"first note", "second note"}, {doc.notes_text(0), doc.notes_text(1)})
+        Assert.Equal("first note", doc.RichTextBox1.Text)
+    End Sub
+
+    ' Job 6's checks: a file that is not an annotation XML is refused; a PDF not in eKitPath is asked for.
+    <Fact>
+    Public Sub OpenChecksXmlAndAsksForPdf()
+        Run(NameOf(OpenChecksXmlAndAsksForPdfBody))
+    End Sub
+
+    Public Shared Sub OpenChecksXmlAndAsksForPdfBody(f As lorvaDex.Form1)
+        Dim other As String = Path.Combine(Host.Work, "other.xml")
+        File.WriteAllText(other, "<root><item/></root>")
+        Dim shown As New List(Of String)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then Choose(d, other) Else shown.Add(Message(d)) : d.DialogResult = DialogResult.OK
+                        End Sub
+        f.ButtonItem_Open.RaiseClick()
+        Assert.Single(shown)
+        Assert.Empty(f.MdiChildren)
+        Dim xml As String = Path.Combine(Host.Work, "moved.xml")
+        File.WriteAllText(xml, "<telnoNorView_View FileName=""moved.pdf"" CourseID="""" PageCount=""3""><telnoNorView_Page page=""3""><telnoNorView_Annotations /><telnoNorView_Notes>kept</telnoNorView_Notes></telnoNorView_Page></telnoNorView_View>")
+        Dim pdf As String = Path.Combine(Host.Work, "moved.pdf")
+        File.Copy(Copy("book.pdf"), pdf)
+        Dim files As New Queue(Of String)({xml, pdf})
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then Choose(d, files.Dequeue()) Else shown.Add(Message(d)) : d.DialogResult = DialogResult.Yes
+                        End Sub
+        f.ButtonItem_Open.RaiseClick()
+        Assert.Equal(2, shown.Count)
+        Dim doc = f.GetFormDocument()
+        Assert.Equal(pdf, doc.PdfDocument1.FilePath)
+        Assert.Equal("kept", doc.notes_text(2))
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
