@@ -48,14 +48,14 @@ Public Class OptionTests
         Assert.Equal("00FF00", f.g_Default_Line_Color)
     End Sub
 
-    ''' <summary>The first start without a kit folder opens the options, where the folder is set.</summary>
+    ''' <summary>The first start (no settings at all) opens the options, where the kit folder is set.</summary>
     <Fact>
     Public Sub FirstStartSetsKitFolder()
         Host.Run(GetType(OptionTests), NameOf(FirstStartSetsKitFolderBody), Local)
     End Sub
 
     Public Shared Sub FirstStartSetsKitFolderBody_Prepare(key As RegistryKey)
-        key.DeleteValue("eKitPath")
+        Registry.CurrentUser.DeleteSubKeyTree(Host.RegistryPath)
         Directory.CreateDirectory(Path.Combine(Host.Work, "kit"))
         Host.OnDialog = Sub(d)
                             If Not TypeOf d Is lorvaDex.FormOption OrElse Ctl(d, "TextBoxDropDown_WorkPath").Text <> "" Then d.DialogResult = DialogResult.Cancel : Return
