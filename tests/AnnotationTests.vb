@@ -173,4 +173,99 @@ Public Class AnnotationTests
         Near(200, r.PDFRectangle.LLY)
     End Sub
 
+    ' ---- J21 ----
+    <Fact>
+    Public Sub Texts()
+        Run(NameOf(TextsBody))
+    End Sub
+
+    ''' <summary>Types into the edit box that the page view shows and leaves it with Escape.</summary>
+    Private Shared Sub Type(d As lorvaDex.FormDocument, text As String)
+        Dim box = d.PdfPageView1.Controls.OfType(Of TextBox)().Last()
+        box.Text = text
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(Keys.Escape)})
+        GetType(Control).GetMethod("OnLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
+        Host.Pump(200)
+    End Sub
+
+    Public Shared Sub TextsBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Text.RaiseClick()
+        Drag(d, 100, 700, 250, 650)
+        Type(d, "note one")
+        f.ButtonItem_Freetext.RaiseClick()
+        Drag(d, 100, 500, 250, 450)
+        Type(d, "free two")
+        f.ButtonItem_Fusen.RaiseClick()
+        Drag(d, 100, 300, 250, 250)
+        Type(d, "sticky three")
+        Assert.Equal(3, Annots(d).Count)
+        d = SaveAndReopen(f)
+        Dim texts = Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Contents).ToArray()
+        Assert.Equal({"note one", "free two", "sticky three"}, texts)
+        Near(250, Annots(d)(1).PDFRectangle.URX)
+        Near(250, Annots(d)(2).PDFRectangle.LLY)
+    End Sub
+
+    ' ---- J22 ----
+    <Fact>
+    Public Sub Link()
+        Run(NameOf(LinkBody))
+    End Sub
+
+    Public Shared Sub LinkBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Link.RaiseClick()
+        Drag(d, 100, 700, 200, 650)
+        Assert.Equal(1, d.AdvTree2.Nodes.Count)
+        d = SaveAndReopen(f)
+        Dim l = Annots(d).OfType(Of PDFLinkAnnotation).Single()
+        Near(200, l.PDFRectangle.URX)
+        Assert.Same(d.PdfDocument1.Pages(0), CType(l.Action, Actions.PDFGoToAction).Destination.Page)
+        Assert.Equal(1, d.AdvTree2.Nodes.Count)
+    End Sub
+
+    ' ---- J23 ----
+    <Fact>
+    Public Sub Stamps()
+        Run(NameOf(StampsBody))
+    End Sub
+
+    Public Shared Sub StampsBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Draft.RaiseClick()
+        f.ButtonItem_Stamp.RaiseClick()
+        Click(d, 100, 700)
+        f.ButtonItem_custom2.RaiseClick()
+        f.ButtonItem_Stamp.RaiseClick()
+        Click(d, 100, 400)
+        d = SaveAndReopen(f)
+        Dim st = Annots(d).OfType(Of PDFStampAnnotation).ToList()
+        Assert.Equal(2, st.Count)
+        Assert.Equal(PDFStampAnnotationIcon.Draft, st(0).Icon)
+        Assert.Equal("telnoNorStamp2", st(1).IconName)
+        Near(100, st(1).PDFRectangle.LLX)
+        Near(400, st(1).PDFRectangle.URY)
+    End Sub
+
+    ' ---- J24 ----
+    <Fact>
+    Public Sub Attachment()
+        Run(NameOf(AttachmentBody))
+    End Sub
+
+    Public Shared Sub AttachmentBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        Dim file As String = Path.Combine(Host.Work, "memo.txt")
+        IO.File.WriteAllText(file, "attached memo")
+        Host.OnDialog = Sub(dlg) Choose(dlg, file)
+        f.ButtonItem_FileAtt.RaiseClick()
+        Click(d, 300, 500)
+        d = SaveAndReopen(f)
+        Dim a = Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single()
+        Assert.Equal("memo.txt", Path.GetFileName(a.FileName))
+        Assert.Equal("attached memo", System.Text.Encoding.ASCII.GetString(a.Data))
+        Near(300, a.PDFRectangle.LLX)
+    End Sub
+
 End Class
