@@ -1,0 +1,168 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+
+''' <summary>Jobs 32-35 and 48: a teacher's actions mirrored to a student's client (server messages, event stream, UDP).</summary>
+<Collection("program")>
+Public Class SyncTests
+
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "control-msg", "control-lockon"}
+    Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
+
+    ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
+    Private Shared Sub SignIn(user As String)
+        Dim seen As New HashSet(Of Form)
+        Host.OnDialog = Sub(d)
+                            If Not seen.Add(d) Then Return
+                            If TypeOf d Is lorvaDex.DialogLogin Then
+                                CType(d, lorvaDex.DialogLogin).TextBox_LoginID.Text = user
+                                CType(d, lorvaDex.DialogLogin).TextBox_Password.Text = user
+                                d.BeginInvoke(New Action(AddressOf CType(d, lorvaDex.DialogLogin).Button1.PerformClick))
+                            ElseIf TypeOf d Is lorvaDex.FormServerList Then
+                                CType(d, lorvaDex.FormServerList).ListViewEx1.Items(0).Selected = True
+                                d.BeginInvoke(New Action(AddressOf CType(d, lorvaDex.FormServerList).ButtonX_OK.PerformClick))
+                            Else
+                                d.DialogResult = If(TypeOf d Is lorvaDex.DialogEnroll, DialogResult.Cancel, DialogResult.Yes)
+                            End If
+                        End Sub
+    End Sub
+
+    ''' <summary>What the server holds for a listener of room R1 (reset empties it first).</summary>
+    Private Shared Function Recv(url As String, user As String, Optional reset As Boolean = False) As String()
+        Using c As New WebClient()
+            Return c.UploadString(url & "?mode=recv&from=" & user & "&group=R1" & If(reset, "&reset=yes", ""), "").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
+    ''' <summary>Posts a line to room R1 as the teacher's client does (mode=send).</summary>
+    Private Shared Sub Send(f As lorvaDex.Form1, line As String)
+        Using c As New WebClient()
+            c.UploadValues(f.serverMessage_URL & "?mode=send&from=T001&to=R1", New Specialized.NameValueCollection From {{"xml", line}})
+        End Using
+    End Sub
+
+    ''' <summary>Opens a two-page PDF (two.pdf in the test's folder) as a recent-file button does; returns its window.</summary>
+    Private Shared Function OpenTwoPages(f As lorvaDex.Form1) As lorvaDex.FormDocument
+        Dim objs = {"<</Type/Catalog/Pages 2 0 R>>", "<</Type/Pages/Kids[3 0 R 4 0 R]/Count 2>>", "<</Type/Page/Parent 2 0 R/MediaBox[0 0 612 792]>>", "<</Type/Page/Parent 2 0 R/MediaBox[0 0 612 792]>>"}
+        Dim pdf As New Text.StringBuilder("%PDF-1.4" & vbLf), offs As New List(Of Integer)
+        For i = 0 To objs.Length - 1
+            offs.Add(pdf.Length)
+            pdf.Append(i + 1 & " 0 obj" & objs(i) & "endobj" & vbLf)
+        Next
+        Dim xref = pdf.Length
+        pdf.Append("xref" & vbLf & "0 5" & vbLf & "0000000000 65535 f " & vbLf)
+        offs.ForEach(Sub(o) pdf.Append(o.ToString("D10") & " 00000 n " & vbLf))
+        pdf.Append("trailer<</Size 5/Root 1 0 R>>" & vbLf & "startxref" & vbLf & xref & vbLf & "%%EOF")
+        Dim p = Path.Combine(Host.Work, "two.pdf")
+        File.WriteAllText(p, pdf.ToString())
+        f.ButtonItem_New_Click(New DevComponents.DotNetBar.ButtonItem With {.Name = "ButtonItem_File1", .Tag = p}, Nothing)
+        Host.Pump(300)
+        Return CType(f.ActiveMdiChild, lorvaDex.FormDocument)
+    End Function
+
+    ''' <summary>A mouse drag on the page view, from one client point to another.</summary>
+    Private Shared Sub Drag(v As Control, x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
+        For Each m In {("OnMouseDown", x1, y1), ("OnMouseMove", (x1 + x2) \ 2, (y1 + y2) \ 2), ("OnMouseMove", x2, y2), ("OnMouseUp", x2, y2)}
+            GetType(Control).GetMethod(m.Item1, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.Left, 1, m.Item2, m.Item3, 0)})
+            Host.Pump(50)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TeacherActionsMirrorToStudent()
+        Recv(Host.ServerUrl & "ivserver/restmessage.php", "W1", True)
+        Host.Run(GetType(SyncTests), NameOf(TeacherActsBody), Teacher)
+        Host.Run(GetType(SyncTests), NameOf(StudentFollowsBody))
+    End Sub
+
+    Public Shared Sub TeacherActsBody_Prepare(key As Microsoft.Win32.RegistryKey)
+        SignIn("teacher")
+        key.SetValue("SyncScroll", "0")
+        key.SetValue("recfile", Path.Combine(Host.Work, "rec.txt"))
+    End Sub
+
+    Public Shared Sub TeacherActsBody(f As lorvaDex.Form1)
+        Dim d = OpenTwoPages(f), v = d.PdfPageView1
+        Console.WriteLine(d.PdfFileName & " " & d.PdfDocument1.Pages.Count)
+        f.CheckBoxItem_Sync.Checked = True
+        f.CheckBoxItem_Sync.RaiseClick()
+        f.ButtonItem_recaction.RaiseClick()
+        v.PageNumber = 1
+        f.ButtonItem_Pagelayout_Width.RaiseClick()
+        f.ButtonItem_Layout2.RaiseClick()
+        f.ButtonItem_ViewNote.RaiseClick()
+        f.ButtonItem_ViewTab.RaiseClick()
+        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.None, 0, 100, 100, -120)})
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(v, 100, 100, 200, 160)
+        f.ButtonItem_EditHand.RaiseClick()
+        Drag(v, 150, 130, 180, 150)
+        f.ButtonItem_Delete.RaiseClick()
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(v, 100, 100, 200, 160)
+        f.ButtonItem_Clear.RaiseClick()
+        f.ButtonItem_Pointer.RaiseClick()
+        Drag(v, 300, 300, 300, 300)
+        f.ButtonItem_EditHand.RaiseClick()
+        f.TextBoxItem_Msg.Text = "hello"
+        f.ButtonItem_SendMsg.RaiseClick()
+        f.TextBoxItem_LockPass.Text = "pw"
+        f.CheckBoxItem_Lock.Checked = True
+        f.CheckBoxItem_Lock.RaiseClick()
+        f.ButtonItem_recaction.RaiseClick()
+        ' The record holds each sent line (the lock without its password).
+        Dim rec = File.ReadAllLines(Path.Combine(Host.Work, "rec.txt")).Select(Function(l) l.Split("|"c)).ToArray()
+        Assert.All(rec, Sub(r) Assert.Equal("0", r(1)))
+        Assert.Equal(Kinds, rec.Select(Function(r) r(2).Split(","c)(0)).Distinct())
+    End Sub
+
+    Public Shared Sub StudentFollowsBody_Prepare(key As Microsoft.Win32.RegistryKey)
+        SignIn("student1")
+    End Sub
+
+    ''' <summary>Each line the teacher's client sent, posted in turn: the student's window follows over the event stream.</summary>
+    Public Shared Sub StudentFollowsBody(f As lorvaDex.Form1)
+        Dim d = OpenTwoPages(f), v = d.PdfPageView1, annots = d.PdfDocument1.Pages(0).Annotations
+        Dim moved As Double, page As Integer
+        Dim checks As New Dictionary(Of String, Func(Of Boolean)) From {
+            {"control-page", Function() v.PageNumber = page},
+            {"control-zoommode", Function() v.ZoomMode = O2S.Components.PDFView4NET.PDFZoomMode.FitWidth},
+            {"layout_twocolumnleft", Function() v.PageDisplayLayout = CType(3, O2S.Components.PDFView4NET.PDFPageDisplayLayout)},
+            {"view-note", Function() f.ButtonItem_ViewNote.Checked And d.ViewMode = "viewnote"},
+            {"view-tab", Function() f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"},
+            {"control-scroll", Function() v.ScrollPosition.Y <> 0},
+            {"annotation-rectangle", Function() annots.Count = 1},
+            {"annotation-move", Function() annots.Count = 1 AndAlso annots(0).PDFRectangle.LLX <> moved},
+            {"control-clear", Function() annots.Count = 0},
+            {"control-allclear", Function() annots.Count = 0},
+            {"control-pointer-set", Function() d.pointerimg IsNot Nothing},
+            {"control-pointer-reset", Function() d.pointerimg Is Nothing},
+            {"control-msg", Function() Application.OpenForms.OfType(Of lorvaDex.FormMessage)().Any(Function(m) m.TextBox1.Text = "hello")},
+            {"control-lockon", Function() Not f.Visible}}
+        ' The lines the teacher's client sent, as a listener of the room received them.
+        Dim sent = Recv(f.serverMessage_URL, "W1")
+        Assert.Equal(Kinds, sent.Select(Function(l) l.Split(","c)(0)).Distinct())
+        Host.Pump(1000)
+        For Each line In sent
+            Dim kind = line.Split(","c)(0)
+            If kind = "annotation-move" Then moved = annots(0).PDFRectangle.LLX
+            If kind = "control-page" Then page = CInt(line.Split(","c)(1))
+            Send(f, line)
+            Dim till = Now.AddSeconds(5)
+            Do Until checks(kind)() Or Now > till
+                Host.Pump(100)
+            Loop
+            Assert.True(checks(kind)(), line)
+        Next
+        ' The tray menu's unlock asks for the teacher's password; a wrong one leaves the window hidden.
+        For Each pw In {"x", "pw"}
+            f.ToolStripMenuItem_Unlock.PerformClick()
+            Dim dlg = Application.OpenForms.OfType(Of lorvaDex.DialogLockPass)().Single()
+            dlg.TextBoxX_Password.Text = pw
+            dlg.Button_Ok.PerformClick()
+            Host.Pump(200)
+            Assert.Equal(pw = "pw", f.Visible)
+        Next
+    End Sub
+
+End Class
