@@ -129,6 +129,73 @@ Public Class DocumentTests
         Assert.Equal("kept", doc.notes_text(2))
     End Sub
 
+    ' Job 8: the protected PDF copy (NewPDFasSave) beside the XML; not over a PDF that is open.
+    <Fact>
+    Public Sub SaveWritesProtectedCopy()
+        Run(NameOf(SaveWritesProtectedCopyBody))
+    End Sub
+
+    Public Shared Sub SaveWritesProtectedCopyBody_Prepare(key As RegistryKey)
+        key.SetValue("NewPDFasSave", "1")
+    End Sub
+
+    Public Shared Sub SaveWritesProtectedCopyBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        doc.RichTextBox1.Text = "note"
+        Dim target As String = doc.FileName
+        Dim shown As New List(Of String)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then
+                                Choose(d, target)
+                            ElseIf TypeOf d Is lorvaDex.DialogLogin Then
+                                d.DialogResult = DialogResult.Cancel
+                            Else
+                                shown.Add(Message(d)) : d.DialogResult = DialogResult.OK
+                            End If
+                        End Sub
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Single(shown)
+        Assert.DoesNotContain("/Encrypt", File.ReadAllText(target))
+        target = Path.Combine(Host.Work, "savePath", "copy.pdf")
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Single(shown)
+        Assert.Contains("/Encrypt", File.ReadAllText(target))
+        Assert.Contains(">note</telnoNorView_Notes>", File.ReadAllText(Path.ChangeExtension(doc.FileName, ".xml")))
+    End Sub
+
+    ' Job 8: QuickSaveAll saves every changed document; autosave keeps a copy in the temp folder; closing asks to save.
+    <Fact>
+    Public Sub QuickSaveAllAutosaveAndCloseQuestion()
+        Run(NameOf(QuickSaveAllAutosaveAndCloseQuestionBody))
+    End Sub
+
+    Public Shared Sub QuickSaveAllAutosaveAndCloseQuestionBody(f As lorvaDex.Form1)
+        Dim book = Open(f, "book.pdf")
+        Dim slides = Open(f, "slides.pdf")
+        book.RichTextBox1.Text = "book note"
+        slides.RichTextBox1.Text = "slides note"
+        Host.OnDialog = Sub(d) d.DialogResult = DialogResult.Cancel
+        f.ButtonItem_QuickSaveAll.RaiseClick()
+        Assert.Contains(">book note<", File.ReadAllText(Path.ChangeExtension(book.FileName, ".xml")))
+        Assert.Contains(">slides note<", File.ReadAllText(Path.ChangeExtension(slides.FileName, ".xml")))
+        Assert.False(f.ButtonItem_QuickSaveAll.Enabled)
+        slides.RichTextBox1.Text = "autosaved"
+        Assert.True(slides.Timer1.Enabled)
+        slides.Timer1.Interval = 50
+        Host.Pump(300)
+        Dim note As String = Path.Combine(Path.GetTempPath(), "slides.note")
+        Assert.Contains(">autosaved<", File.ReadAllText(note))
+        Assert.True(File.Exists(Path.ChangeExtension(note, ".sav")))
+        File.Delete(note)
+        File.Delete(Path.ChangeExtension(note, ".sav"))
+        f.ButtonItem_Close.RaiseClick()
+        Assert.Equal(2, f.MdiChildren.Length)
+        Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.Yes)
+        f.ButtonItem_Close.RaiseClick()
+        Assert.Single(f.MdiChildren)
+        Assert.Contains(">autosaved<", File.ReadAllText(Path.ChangeExtension(slides.FileName, ".xml")))
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)

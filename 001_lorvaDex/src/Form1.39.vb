@@ -191,6 +191,7 @@ Partial Public Class Form1
 
     Public Sub Document_Change(ByVal flag As Boolean, ByVal newForm As FormDocument)
         '文書変更の場合の処理
+        newForm.DocumentChange = flag
         ButtonItem_QuickSave.Enabled = flag
         If flag = True Then
             ButtonItem_QuickSaveAll.Enabled = flag
@@ -209,7 +210,6 @@ Partial Public Class Form1
 
         ButtonItem_Save.Enabled = flag
         If flag = False Then ButtonItem_Reset.Enabled = flag
-        newForm.DocumentChange = flag
         If flag = False Then newForm.admin_annotation = False
         If flag Then
             newForm.Timer1.Interval = g_AutoSave_Interval * 60 * 1000
