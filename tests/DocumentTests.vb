@@ -196,6 +196,42 @@ Public Class DocumentTests
         Assert.Contains(">autosaved<", File.ReadAllText(Path.ChangeExtension(slides.FileName, ".xml")))
     End Sub
 
+    ' Job 7: tabs switch documents, windows tile and maximise, the view modes stay with their document, Close closes.
+    <Fact>
+    Public Sub TabsWindowsViewModesAndClose()
+        Run(NameOf(TabsWindowsViewModesAndCloseBody))
+    End Sub
+
+    Public Shared Sub TabsWindowsViewModesAndCloseBody(f As lorvaDex.Form1)
+        Dim book = Open(f, "book.pdf")
+        Dim slides = Open(f, "slides.pdf")
+        Assert.Equal(2, f.TabStrip1.Tabs.Count)
+        f.ButtonItem_Window.RaiseClick()
+        Assert.True(f.ButtonItem_Window.Checked)
+        Assert.Equal(FormWindowState.Normal, slides.WindowState)
+        f.ButtonItem_Window.RaiseClick()
+        Assert.Equal(FormWindowState.Maximized, slides.WindowState)
+        f.TabStrip1.SelectedTabIndex = 0
+        Host.Pump(200)
+        Assert.Same(book, f.ActiveMdiChild)
+        Assert.Equal(" / 3", f.LabelItem_TotalPage.Text)
+        f.ButtonItem_ViewPdf.RaiseClick()
+        Assert.True(book.SplitContainer1.SplitterDistance > book.SplitContainer1.Height * 0.8)
+        f.TabStrip1.SelectedTabIndex = 1
+        Host.Pump(200)
+        Assert.True(f.ButtonItem_ViewTab.Checked)
+        f.ButtonItem_ViewNote.RaiseClick()
+        Assert.Equal(slides.SplitContainer2.Panel1MinSize, slides.SplitContainer2.SplitterDistance)
+        f.TabStrip1.SelectedTabIndex = 0
+        Host.Pump(200)
+        Assert.True(f.ButtonItem_ViewPdf.Checked)
+        Assert.False(f.ButtonItem_ViewNote.Checked)
+        f.ButtonItem_Close.RaiseClick()
+        Host.Pump(200)
+        Assert.Equal(1, f.TabStrip1.Tabs.Count)
+        Assert.Same(slides, f.ActiveMdiChild)
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)

@@ -226,7 +226,7 @@ Partial Public Class Form1
         Dim newForm As FormDocument
         newForm = GetFormDocument()
         If newForm Is Nothing Then Exit Sub
-        newForm.ViewMode = "viewnote"
+        newForm.ViewMode = "viewpdf"
         newForm.SplitContainer1.SplitterDistance = newForm.SplitContainer1.Height
         newForm.SplitContainer2.SplitterDistance = 0
         If (viewer_admin = True And CheckBoxItem_Sync.Checked = True) Then
