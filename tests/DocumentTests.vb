@@ -232,6 +232,63 @@ Public Class DocumentTests
         Assert.Same(slides, f.ActiveMdiChild)
     End Sub
 
+    ' Job 12: arrows, the page box and the page view's keys move pages, each page keeping its note.
+    <Fact>
+    Public Sub PagesMoveAndKeepTheirNotes()
+        Run(NameOf(PagesMoveAndKeepTheirNotesBody))
+    End Sub
+
+    Public Shared Sub PagesMoveAndKeepTheirNotesBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        Dim v = doc.PdfPageView1
+        Assert.False(f.ButtonItem_Left.Enabled)
+        doc.RichTextBox1.Text = "one"
+        f.ButtonItem_Right.RaiseClick()
+        Assert.Equal({"1", "2"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
+        doc.RichTextBox1.Text = "two"
+        f.TextBoxItem_currpage.Text = "3"
+        Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
+        Assert.Equal(2, v.PageNumber)
+        Assert.False(f.ButtonItem_Right.Enabled)
+        f.TextBoxItem_currpage.Text = "9"
+        Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
+        Assert.Equal({"2", "3"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
+        Key(v, Keys.Left)
+        Assert.Equal({"1", "2", "two"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text, doc.RichTextBox1.Text})
+        f.ButtonItem_Left.RaiseClick()
+        Assert.Equal("one", doc.RichTextBox1.Text)
+        Assert.Equal({"one", "two"}, doc.notes_text.Take(2))
+    End Sub
+
+    ' Job 13: 100 %, fit page, fit width, the zoom slider, one or two columns, the page turned by 90 degrees and back.
+    <Fact>
+    Public Sub ZoomLayoutAndRotation()
+        Run(NameOf(ZoomLayoutAndRotationBody))
+    End Sub
+
+    Public Shared Sub ZoomLayoutAndRotationBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        Dim v = doc.PdfPageView1
+        f.ButtonItem_PageLayout_100.RaiseClick()
+        Assert.Equal(100, v.Zoom)
+        Assert.Equal("100%", f.SliderItem_Zoom.Text)
+        f.ButtonItem_Pagelayout.RaiseClick()
+        ' A point is 4/3 of a pixel at 100 %.
+        Assert.True(842 * v.Zoom / 75 <= v.ClientSize.Height)
+        f.ButtonItem_Pagelayout_Width.RaiseClick()
+        Assert.InRange(595 * v.Zoom / 75, v.ClientSize.Width * 0.9, v.ClientSize.Width)
+        f.SliderItem_Zoom.Value = 60
+        Assert.Equal(60, v.Zoom)
+        f.ButtonItem_Layout2.RaiseClick()
+        Assert.Equal(O2S.Components.PDFView4NET.PDFPageDisplayLayout.ContinuousDoublePage, v.PageDisplayLayout)
+        f.ButtonItem_Layout1.RaiseClick()
+        Assert.Equal(O2S.Components.PDFView4NET.PDFPageDisplayLayout.SinglePage, v.PageDisplayLayout)
+        f.CheckBoxItem_Rotate90.Checked = True
+        Assert.Equal(90, CInt(doc.PdfDocument1.Pages(0).Rotation))
+        f.CheckBoxItem_Rotate90.Checked = False
+        Assert.Equal(0, CInt(doc.PdfDocument1.Pages(0).Rotation))
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
