@@ -6,20 +6,33 @@ Public Class ServerJobTests
 
     Shared ReadOnly busy As New HashSet(Of Form)
     Shared ReadOnly said As New List(Of String)
+    Shared ReadOnly Meeting As New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "meeting"}}
 
-    ' Clicks b once per showing of d; a dialog that opens another keeps its click on the stack meanwhile.
-    Shared Sub Press(d As Form, b As Button)
-        If Not busy.Add(d) Then Return
-        Try
-            b.PerformClick()
-        Finally
-            busy.Remove(d)
-        End Try
+    ' Clicks b once per showing of d, posted: a dialog that the click opens is answered meanwhile.
+    Shared Sub Press(d As Form, b As Control)
+        If busy.Add(d) Then d.BeginInvoke(Sub()
+                                              Try
+                                                  If TypeOf b Is Button Then CType(b, Button).PerformClick() Else GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
+                                              Finally
+                                                  busy.Remove(d)
+                                              End Try
+                                          End Sub)
     End Sub
+
+    ' Posts a REST call to the server stand-in as the program does; returns its answer.
+    Shared Function Rest(mode As String, ParamArray kv() As String) As String
+        Dim x As New XElement("XMLData")
+        For i = 0 To kv.Length - 2 Step 2
+            x.Add(New XElement(kv(i), kv(i + 1)))
+        Next
+        Using c As New Net.WebClient()
+            Return Text.Encoding.UTF8.GetString(c.UploadValues(Host.ServerUrl & "ivserver/RestViewer.php?mode=" & mode, New Specialized.NameValueCollection From {{"xml", x.ToString()}}))
+        End Using
+    End Function
 
     ' Answers the course sign-in (Dialog1, then DialogLogin as who), the server choice, and message boxes (kept in said).
     Shared Sub SignIn(d As Form, who As String, Optional pick As String = "C001")
-        Console.WriteLine("DLG " & d.GetType().Name & " " & d.Text)
+        Console.WriteLine("DLG " & d.GetType().Name & " " & d.Text & " " & String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
         If TypeOf d Is lorvaDex.DialogServer Then
             CType(d, lorvaDex.DialogServer).ListBox1.SelectedIndex = 0
             d.DialogResult = DialogResult.OK
@@ -36,6 +49,10 @@ Public Class ServerJobTests
             Dim l = CType(d, lorvaDex.FormServerList).ListViewEx1
             l.Items.Cast(Of ListViewItem).First(Function(i) i.Text = pick).Selected = True
             Press(d, CType(d, lorvaDex.FormServerList).ButtonX_OK)
+        ElseIf TypeOf d Is lorvaDex.DialogCourse Then
+            Dim l = CType(d, lorvaDex.DialogCourse).ListViewEx1
+            l.Items.Cast(Of ListViewItem).First(Function(i) i.Text = pick).Selected = True
+            Press(d, l)
         ElseIf TypeOf d Is lorvaDex.DialogEnroll Then
             Dim n = CType(d, lorvaDex.DialogEnroll)
             Press(d, If(n.Button_Enter.Enabled, n.Button_Enter, n.Button_Cancel))
@@ -63,6 +80,51 @@ Public Class ServerJobTests
         Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
         Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C001", "intro.pdf")))
         Assert.Contains("slides.pdf", File.ReadAllText(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")))
+    End Sub
+
+    ' Job 2 (and job 3 for a meeting): the meeting chosen at the start opens; Connect logs out and closes it, Connect again logs in and reopens it.
+    <Fact>
+    Public Sub ConnectLogsOutAndIn()
+        Host.Run(GetType(ServerJobTests), NameOf(ConnectLogsOutAndInBody), Meeting)
+    End Sub
+
+    Public Shared Sub ConnectLogsOutAndInBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student2", "C002")
+    End Sub
+
+    Public Shared Sub ConnectLogsOutAndInBody(f As lorvaDex.Form1)
+        Assert.Equal({"S002", "C002", "R2"}, {f.g_iesUserID, f.g_courseid, f.my_room})
+        Assert.Equal("Agenda", f.MdiChildren.Single().Text)
+        f.ButtonItem_Connect.RaiseClick()
+        Assert.False(f.g_iesSucess)
+        Assert.Empty(f.MdiChildren)
+        f.ButtonItem_Connect.RaiseClick()
+        Assert.True(f.g_iesSucess)
+        Assert.Equal("Agenda", f.MdiChildren.Single().Text)
+    End Sub
+
+    ' Job 4: Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp.
+    <Fact>
+    Public Sub ExitLeavesAndKeepsState()
+        Host.Run(GetType(ServerJobTests), NameOf(ExitLeavesAndKeepsStateBody), Meeting)
+        Assert.Equal("false", Rest("isjoin", "UserID", "S001", "CourseID", "C002", "RoomID", "R2"))
+    End Sub
+
+    Public Shared Sub ExitLeavesAndKeepsStateBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student1", "C002")
+    End Sub
+
+    Public Shared Sub ExitLeavesAndKeepsStateBody(f As lorvaDex.Form1)
+        Dim tmp = Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")
+        Assert.True(File.Exists(tmp))
+        Assert.Equal("true", Rest("isjoin", "UserID", "S001", "CourseID", "C002", "RoomID", "R2"))
+        f.WindowState = FormWindowState.Normal
+        f.Left = 37
+        f.ButtonItem_Exit.RaiseClick()
+        Assert.False(File.Exists(tmp))
+        Using key = Registry.CurrentUser.OpenSubKey(Host.RegistryPath)
+            Assert.Equal(37, key.GetValue("Left"))
+        End Using
     End Sub
 
 End Class

@@ -260,7 +260,7 @@ Partial Public Class Form1
 
         'レジストリ操作
         'HKEY_CURRENT_USERツリーのSoftwareサブキーを開く
-        Dim regkey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Northwind Labs\telnoNor Viewer")
+        Dim regkey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\System Technology i\telnoNor Viewer")
         'レジストリに書き込む
         If Me.WindowState = FormWindowState.Normal Then
             regkey.SetValue("Left", Me.Left)
