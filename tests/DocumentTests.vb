@@ -289,6 +289,30 @@ Public Class DocumentTests
         Assert.Equal(0, CInt(doc.PdfDocument1.Pages(0).Rotation))
     End Sub
 
+    ' Job 14 with FormFull: full screen and the slide show page on their own and with the document, show the pointer, and close on Escape.
+    <Fact>
+    Public Sub FullScreenAndSlideShow()
+        Run(NameOf(FullScreenAndSlideShowBody))
+    End Sub
+
+    Public Shared Sub FullScreenAndSlideShowBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        f.ButtonItem_Pointer.RaiseClick()
+        Dim seen As New List(Of String)
+        Host.OnDialog = Sub(d)
+                            Dim full = CType(d, lorvaDex.FormFull)
+                            Assert.Equal(Screen.PrimaryScreen.Bounds, full.Bounds)
+                            Key(full, Keys.Right)
+                            Dim up = GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            up.Invoke(full.PdfPageView1, {New MouseEventArgs(MouseButtons.Left, 1, 100, 200, 0)})
+                            seen.Add(full.PdfPageView1.PageNumber & "," & doc.PdfPageView1.PageNumber & "," & full.pointerimg.Left & "," & full.pointerimg.Top)
+                            Key(full.PdfPageView1, Keys.Escape)
+                        End Sub
+        f.ButtonItem_FullScreen.RaiseClick()
+        f.ButtonItem_ShowSlide.RaiseClick()
+        Assert.Equal({"1,1,81,200", "2,2,81,200"}, seen)
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)

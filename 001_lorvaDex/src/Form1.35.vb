@@ -557,6 +557,7 @@ Partial Public Class Form1
         full.Height = Screen.AllScreens(i).Bounds.Height
 
         full.PdfPageView1.Document = oFormDocument.PdfDocument1
+        full.newForm = oFormDocument
         full.PdfPageView1.ZoomMode = PDFZoomMode.Fit
         full.PdfPageView1.PageDisplayLayout = PDFPageDisplayLayout.SinglePage
         full.PdfPageView1.PageNumber = oFormDocument.PdfPageView1.PageNumber
