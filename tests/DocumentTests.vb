@@ -313,6 +313,44 @@ Public Class DocumentTests
         Assert.Equal({"1,1,81,200", "2,2,81,200"}, seen)
     End Sub
 
+    ' Job 15: find, find again, clear; the search tab lists the hits by page; selected text and a part of the page text are copied.
+    <Fact>
+    Public Sub SearchSelectAndCopyText()
+        Run(NameOf(SearchSelectAndCopyTextBody))
+    End Sub
+
+    Public Shared Sub SearchSelectAndCopyTextBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        Dim v = doc.PdfPageView1
+        f.TextBoxItem_FindString.Text = "apple"
+        f.ButtonItem_Find.RaiseClick()
+        f.ButtonItem_Find.RaiseClick()
+        Assert.Equal(1, v.PageNumber)
+        f.ButtonItem_ClsFind.RaiseClick()
+        f.ButtonItem_Find.RaiseClick()
+        Assert.Equal(1, v.PageNumber)
+        f.ButtonItem_NextFind.RaiseClick()
+        Assert.Same(doc.TabItem4, doc.TabControl1.SelectedTab)
+        doc.TextBox_Text.Text = "apple"
+        doc.Button_Find.PerformClick()
+        Assert.Equal({"One", "1"}, {doc.AdvTree1.Nodes(0).Text, CStr(doc.AdvTree1.Nodes(1).Tag)})
+        Assert.Equal(1, v.PageNumber)
+        doc.AdvTree1.SelectedNode = doc.AdvTree1.Nodes(0).Nodes(0)
+        Assert.Equal(0, v.PageNumber)
+        f.ButtonItem_SelectText.RaiseClick()
+        Drag(v, v.ConvertPDFPointToScreenPoint(New O2S.Components.PDFView4NET.PDFPoint(73, 768)), v.ConvertPDFPointToScreenPoint(New O2S.Components.PDFView4NET.PDFPoint(150, 768)))
+        Key(v, Keys.Control Or Keys.C)
+        Assert.StartsWith("Chapter", Clipboard.GetText())
+        Host.OnDialog = Sub(d)
+                            Dim x = CType(d, lorvaDex.FormExtract)
+                            Assert.Equal("Chapter one: the apple tree", x.TextBox_Extract.Text.Trim())
+                            x.TextBox_Extract.Select(8, 3)
+                            x.Button_Copy.PerformClick()
+                        End Sub
+        f.ButtonItem_Copy.RaiseClick()
+        Assert.Equal("one", Clipboard.GetText())
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
@@ -340,6 +378,14 @@ Public Class DocumentTests
     ''' <summary>Sends a key as the control receives it.</summary>
     Private Shared Sub Key(c As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>Drags the mouse over a control from one point to another.</summary>
+    Private Shared Sub Drag(c As Control, a As Point, b As Point)
+        For Each m In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+            Dim p As Point = If(m = "OnMouseDown", a, b)
+            GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+        Next
     End Sub
 
     ''' <summary>The text of Mono's message box.</summary>
