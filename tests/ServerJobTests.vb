@@ -47,7 +47,7 @@ Public Class ServerJobTests
             Press(d, l.Button1)
         ElseIf TypeOf d Is lorvaDex.FormServerList Then
             Dim l = CType(d, lorvaDex.FormServerList).ListViewEx1
-            l.Items.Cast(Of ListViewItem).First(Function(i) i.Text = pick).Selected = True
+            l.Items.Cast(Of ListViewItem).First(Function(i) i.Text = pick OrElse i.SubItems(1).Text = pick).Selected = True
             Press(d, CType(d, lorvaDex.FormServerList).ButtonX_OK)
         ElseIf TypeOf d Is lorvaDex.DialogCourse Then
             Dim l = CType(d, lorvaDex.DialogCourse).ListViewEx1
@@ -125,6 +125,60 @@ Public Class ServerJobTests
         Using key = Registry.CurrentUser.OpenSubKey(Host.RegistryPath)
             Assert.Equal(37, key.GetValue("Left"))
         End Using
+    End Sub
+
+    ' Jobs 8 and 9: Save stores the page note on the server; Share brings it back, and so does List's restore action.
+    <Fact>
+    Public Sub SavedNoteComesBackFromServer()
+        Host.Run(GetType(ServerJobTests), NameOf(SavedNoteComesBackFromServerBody))
+        Assert.Contains("Check the cable", File.ReadAllText(Directory.GetFiles(Path.Combine(Host.ServerData(), "store", "T001", "C001")).Single()))
+    End Sub
+
+    Public Shared Sub SavedNoteComesBackFromServerBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "teacher")
+    End Sub
+
+    Public Shared Sub SavedNoteComesBackFromServerBody(f As lorvaDex.Form1)
+        Dim doc = CType(f.ActiveMdiChild, lorvaDex.FormDocument)
+        doc.RichTextBox1.Text = "Check the cable"
+        f.ButtonItem_Save.RaiseClick()
+        doc.RichTextBox1.Text = ""
+        doc.notes_text(0) = ""
+        f.ButtonItem_Share.RaiseClick()
+        Assert.Equal("Check the cable", doc.RichTextBox1.Text)
+        doc.notes_text(0) = ""
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.FormServerList Then
+                                Dim l = CType(d, lorvaDex.FormServerList)
+                                l.ListViewEx1.Items(0).Selected = True
+                                l.ToolStripMenuItem_Restore.PerformClick()
+                            End If
+                            d.DialogResult = DialogResult.Cancel
+                        End Sub
+        f.ButtonItem_List.RaiseClick()
+        Assert.Equal("Check the cable", doc.notes_text(0))
+    End Sub
+
+    ' Job 10: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens another course's kit.
+    <Fact>
+    Public Sub ServerDocumentsDownload()
+        Host.Run(GetType(ServerJobTests), NameOf(ServerDocumentsDownloadBody))
+    End Sub
+
+    Public Shared Sub ServerDocumentsDownloadBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) d.DialogResult = DialogResult.Cancel
+    End Sub
+
+    Public Shared Sub ServerDocumentsDownloadBody(f As lorvaDex.Form1)
+        Assert.False(f.g_iesSucess)
+        Host.OnDialog = Sub(d) SignIn(d, "student2", "Slides")
+        f.ButtonItem_RefDoc.RaiseClick()
+        Assert.Equal("Slides", f.MdiChildren.Single().Text)
+        Host.OnDialog = Sub(d) SignIn(d, "student2", "C003")
+        f.ButtonItem_OpenSrv.RaiseClick()
+        Assert.Equal("C003", f.g_courseid)
+        Assert.Contains("Safety Rules", f.MdiChildren.Select(Function(c) c.Text))
+        Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C003", "safety.pdf")))
     End Sub
 
 End Class

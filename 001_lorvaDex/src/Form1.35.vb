@@ -106,6 +106,7 @@ Partial Public Class Form1
 
         If g_iesSucess = False Then 'ログインしてないなら
             Dim logindialog As New DialogLogin
+            logindialog.frmForm1 = Me
             If logindialog.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then ' ログイン出来たかどうか？
                 Exit Sub
             Else
