@@ -351,10 +351,50 @@ Public Class DocumentTests
         Assert.Equal("one", Clipboard.GetText())
     End Sub
 
+    ' FormDocument: a click on a link jumps to its page or to the document it names; FormPassword opens an encrypted PDF.
+    <Fact>
+    Public Sub LinksJumpAndPasswordOpens()
+        Run(NameOf(LinksJumpAndPasswordOpensBody))
+    End Sub
+
+    Public Shared Sub LinksJumpAndPasswordOpensBody(f As lorvaDex.Form1)
+        Dim slides = Open(f, "slides.pdf")
+        Dim doc = Open(f, "book.pdf")
+        Dim v = doc.PdfPageView1
+        f.ButtonItem_Hand.RaiseClick()
+        doc.RichTextBox1.Text = "before the jump"
+        Dim link As Point = v.ConvertPDFPointToScreenPoint(New O2S.Components.PDFView4NET.PDFPoint(150, 715))
+        Drag(v, link, link)
+        Assert.Equal({"2", "3", "before the jump"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text, doc.notes_text(0)})
+        f.ButtonItem_Left.RaiseClick()
+        f.ButtonItem_Hand.RaiseClick()
+        Drag(v, link, link)
+        Assert.Same(slides, f.ActiveMdiChild)
+        Dim answers As New Queue(Of String)({"wrong", "secret"})
+        Host.OnDialog = Sub(d)
+                            CType(d, lorvaDex.FormPassword).TextBoxX1.Text = answers.Dequeue()
+                            d.DialogResult = DialogResult.OK
+                        End Sub
+        Dim locked = Open(f, "locked.pdf", False)
+        Assert.Equal(3, locked.PdfDocument1.PageCount)
+        Assert.Empty(answers)
+        Dim shown As String = Nothing
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.FormPassword Then d.DialogResult = DialogResult.No Else shown = Message(d) : d.DialogResult = DialogResult.OK
+                        End Sub
+        locked.Close()
+        locked = Open(f, "locked.pdf", False)
+        Assert.NotNull(shown)
+        Assert.Equal(0, locked.PdfDocument1.PageCount)
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
-    Private Shared Function Open(f As lorvaDex.Form1, name As String) As lorvaDex.FormDocument
+    Private Shared Function Open(f As lorvaDex.Form1, name As String, Optional answer As Boolean = True) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
-        Host.OnDialog = Sub(d) Choose(d, pdf)
+        Dim other = Host.OnDialog
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then Choose(d, pdf) Else other(d)
+                        End Sub
         f.ButtonItem_New.RaiseClick()
         Host.Pump(300)
         Return f.GetFormDocument()
