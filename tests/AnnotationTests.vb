@@ -16,6 +16,10 @@ Public Class AnnotationTests
     ''' <summary>Works offline and opens a copy of the sample PDF from the kit folder, as a recent-file entry does.</summary>
     Private Shared Function Open(f As lorvaDex.Form1) As lorvaDex.FormDocument
         f.g_Save_ServerSync = False
+        Host.OnDialog = Sub(d)
+                            Console.WriteLine("unexpected " & d.Text & ": " & String.Join(" ", d.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & CStr(If(d.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(d), "")))
+                            d.DialogResult = DialogResult.Cancel
+                        End Sub
         Dim pdf As String = Path.Combine(f.g_ekitpath, "intro.pdf")
         File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "intro.pdf"), pdf, True)
         f.ButtonItem_File1.Tag = pdf

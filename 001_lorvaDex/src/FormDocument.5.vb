@@ -515,7 +515,8 @@ Partial Public Class FormDocument
 
         frmForm1.msg_mousedown = True
 
-        If frmForm1.g_freetextmode Then
+        ' The sticky note takes its text in the same edit box as the free text.
+        If frmForm1.g_freetextmode Or frmForm1.g_fusenmode Then
             If txtlbl Is Nothing Then
                 txtlbl = New TextBox()
                 AddHandler txtlbl.LostFocus, AddressOf TextBox_LostFocus

@@ -129,9 +129,18 @@ Namespace O2S.Components.PDFView4NET.Annotations
 
     Public Class PDFAnnotationAppearance
     End Class
+    ' The appearance keeps its own copy of the picture: callers dispose theirs once it is set.
     Public Class PDFImageAppearance
         Inherits PDFAnnotationAppearance
+        Private _image As Bitmap
         Public Property Image As Bitmap
+            Get
+                Return _image
+            End Get
+            Set(value As Bitmap)
+                _image = If(value Is Nothing, Nothing, New Bitmap(value))
+            End Set
+        End Property
         Public Sub New()
         End Sub
         Public Sub New(image As Bitmap)

@@ -769,8 +769,9 @@ Namespace O2S.Components.PDFView4NET
                     If small Then Return Nothing
                     a = New PDFLinkAnnotation With {.PDFRectangle = x.ToPage(dr), .BorderWidth = 1, .Action = New PDFGoToAction(New PDFPageDestination(page))}
                 Case UserInteractiveWorkMode.CreatePDFFreeTextAnnotations
+                    ' the text tool places a note: the program keeps its free texts as stamps
                     If small Then dr = New Rectangle(_down.X, _down.Y, CInt(150 * _scale), CInt(30 * _scale))
-                    a = New PDFFreeTextAnnotation With {.PDFRectangle = x.ToPage(dr)}
+                    a = New PDFTextAnnotation With {.PDFRectangle = x.ToPage(dr)}
                 Case UserInteractiveWorkMode.CreatePDFStampAnnotations
                     If small Then dr = New Rectangle(_down.X, _down.Y, CInt(120 * _scale), CInt(40 * _scale))
                     a = New PDFStampAnnotation With {.PDFRectangle = x.ToPage(dr)}
@@ -826,10 +827,10 @@ Namespace O2S.Components.PDFView4NET
             End If
             page.Annotations.Add(a)
             RaiseEvent AfterAnnotationAdd(Me, New AfterAnnotationAddEventArgs(a))
-            If TypeOf a Is PDFFreeTextAnnotation AndAlso String.IsNullOrEmpty(a.Contents) Then EditText(a)
+            If TypeOf a Is PDFTextAnnotation AndAlso String.IsNullOrEmpty(a.Contents) Then EditText(a)
         End Sub
 
-        ' An editor over a new free text annotation; leaving it keeps the typed text.
+        ' An editor over a new note; leaving it keeps the typed text.
         Private Sub EditText(a As PDFAnnotation)
             Dim x = Xform(_page)
             If x Is Nothing Then Return
