@@ -272,4 +272,118 @@ Public Class AnnotationTests
         Near(300, a.PDFRectangle.LLX)
     End Sub
 
+    ' ---- J25 ----
+    <Fact>
+    Public Sub PictureVideo()
+        Run(NameOf(PictureVideoBody))
+    End Sub
+
+    Public Shared Sub PictureVideoBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        Dim png As String = Path.Combine(Host.Work, "pic.png"), avi As String = Path.Combine(Host.Work, "clip.avi")
+        Using b As New Bitmap(60, 40)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        File.WriteAllBytes(avi, {1, 2, 3, 4})
+        Host.OnDialog = Sub(dlg) Choose(dlg, png)
+        f.ButtonItem_Picture.RaiseClick()
+        Click(d, 300, 600)
+        Host.OnDialog = Sub(dlg) Choose(dlg, avi)
+        f.ButtonItem_Video.RaiseClick()
+        Click(d, 100, 300)
+        d = SaveAndReopen(f)
+        Dim st = Annots(d).OfType(Of PDFStampAnnotation).ToList()
+        Assert.Equal({"Picture", "VideoFile"}, st.Select(Function(s) s.IconName).ToArray())
+        Near(300, st(0).PDFRectangle.LLX)
+        Near(600, st(0).PDFRectangle.URY)
+        Assert.Equal(60, CType(st(0).Appearance, PDFImageAppearance).Image.Width)
+        Near(100, st(1).PDFRectangle.LLX)
+        ' a double click plays the video restored beside the captures
+        Click(d, 120, 280, 2)
+        Dim player = Application.OpenForms.OfType(Of lorvaDex.FormVideoPlay)().Single()
+        Assert.Equal("clip.avi", player.Label_File.Text)
+        Assert.Equal({1, 2, 3, 4}, File.ReadAllBytes(Path.Combine(f.g_screencapturepath, "clip.avi")).Select(Function(x) CInt(x)).ToArray())
+    End Sub
+
+    ' ---- J27 ----
+    <Fact>
+    Public Sub Pointer()
+        Run(NameOf(PointerBody))
+    End Sub
+
+    Public Shared Sub PointerBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Pointer.RaiseClick()
+        Click(d, 200, 400)
+        Dim p = At(d, 200, 400)
+        Assert.Equal(New Point(p.X - 19, p.Y), d.pointerimg.Location)
+        Assert.Contains(d.pointerimg, d.PdfPageView1.Controls.Cast(Of Control))
+        f.ButtonItem_Hand.RaiseClick()
+        Assert.Null(d.pointerimg)
+    End Sub
+
+    ' ---- J28 ----
+    <Fact>
+    Public Sub EditAnnotation()
+        Run(NameOf(EditAnnotationBody))
+    End Sub
+
+    Public Shared Sub EditAnnotationBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(d, 100, 700, 200, 600)
+        f.ButtonItem_EditHand.RaiseClick()
+        ' move it 50 points to the right
+        Drag(d, 150, 650, 200, 650)
+        Dim r = Annots(d).OfType(Of PDFRectangleAnnotation).Single()
+        Near(150, r.PDFRectangle.LLX)
+        ' properties
+        Host.OnDialog = Sub(dlg)
+                            Dim p = CType(dlg, lorvaDex.Form2)
+                            p.TextBox_Contents.Text = "edited"
+                            p.ColorPicker_BorderColor.SelectedColor = Color.Blue
+                            p.TextBox_BorderWidth.Text = "3"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        Click(d, 170, 650, 2)
+        Assert.Equal("edited", r.Contents)
+        ' the fill colour from the ribbon goes to the selected annotation
+        f.ColorPicker_BackColor.SelectedColor = Color.Lime
+        f.ColorPicker_BackColor.RaiseClick()
+        ' a locked page selects nothing
+        f.CheckBoxItem_LockItem.Checked = True
+        Click(d, 170, 650)
+        Assert.Null(d.selected_annotation)
+        r = Annots(SaveAndReopen(f)).OfType(Of PDFRectangleAnnotation).Single()
+        Near(150, r.PDFRectangle.LLX)
+        Assert.Equal("edited", r.Contents)
+        Assert.Equal(3, r.BorderWidth)
+        Assert.Equal(Color.Blue.ToArgb(), Rgb(r.Color).ToArgb())
+        Assert.Equal(Color.Lime.ToArgb(), Rgb(r.InteriorColor).ToArgb())
+    End Sub
+
+    ' ---- J29 ----
+    <Fact>
+    Public Sub DeleteClearUndo()
+        Run(NameOf(DeleteClearUndoBody))
+    End Sub
+
+    Public Shared Sub DeleteClearUndoBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(d, 100, 700, 200, 600)
+        f.ButtonItem_Ellipse.RaiseClick()
+        Drag(d, 100, 400, 200, 300)
+        f.ButtonItem_EditHand.RaiseClick()
+        Click(d, 150, 650)
+        f.ButtonItem_Delete.RaiseClick()
+        Assert.Equal(PDFAnnotationType.Ellipse, Annots(d).Cast(Of PDFAnnotation).Single().Type)
+        f.ButtonItem_Reset.RaiseClick()
+        Assert.Equal(2, Annots(d).Count)
+        Assert.Equal(2, d.all_annotation_cnt(0))
+        f.ButtonItem_Clear.RaiseClick()
+        Assert.Equal(0, Annots(d).Count)
+        Assert.Equal(0, Annots(SaveAndReopen(f)).Count)
+    End Sub
+
 End Class
