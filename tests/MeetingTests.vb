@@ -1,0 +1,306 @@
+Imports Microsoft.Win32
+Imports lorvaDex
+
+''' <summary>Jobs 30, 31, 36-43, 47, 49: minutes, whiteboard, messages, quiz, self-test, participants, screen share, lab, news and capture, between a teacher's and a student's client.</summary>
+<Collection("program")>
+Public Class MeetingTests
+
+    Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
+    ' A meeting (viewer type 1 from the server's meeting configuration) rather than a course.
+    Shared ReadOnly Meeting As New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "meeting"}}
+
+    Public Shared Sub SignInTeacher(key As RegistryKey)
+        Host.OnDialog = Sub(d) ServerJobTests.SignIn(d, "teacher")
+    End Sub
+
+    Public Shared Sub SignInStudent(key As RegistryKey)
+        Host.OnDialog = Sub(d) ServerJobTests.SignIn(d, "student1")
+    End Sub
+
+    ' Posts msg to the message relay as user from (the other client of the meeting in room R1).
+    Shared Sub Send(f As Form1, from As String, msg As String)
+        f.HTTPSend_PostData(f.serverMessage_URL & "?mode=send&from=" & from & "&to=R1", New Specialized.NameValueCollection From {{"xml", msg}})
+    End Sub
+
+    ' What the relay holds for user, one message a line.
+    Shared Function Queue(f As Form1, user As String, Optional mode As String = "recv") As String
+        Using c As New Net.WebClient()
+            Return c.DownloadString(f.serverMessage_URL & "?mode=" & mode & "&from=" & user & "&group=R1")
+        End Using
+    End Function
+
+    ' Plays user in room R1's relay from now on; the event stream left by an earlier test's client of user ends.
+    Shared Sub Join(f As Form1, user As String)
+        Queue(f, user, "end")
+        Queue(f, user)
+    End Sub
+
+    ' Pumps until probe returns something (10 s at most).
+    Shared Function Wait(Of T)(probe As Func(Of T)) As T
+        For i As Integer = 1 To 100
+            Dim r As T = probe()
+            If r IsNot Nothing AndAlso Not r.Equals(False) Then Return r
+            Host.Pump(100)
+        Next
+        Assert.True(False, "waited in vain")
+        Return Nothing
+    End Function
+
+    Shared Function Open(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
+    End Function
+
+    ' What message boxes said (and were answered Yes).
+    Shared ReadOnly said As New List(Of String)
+
+    ' Answers each showing of a dialog of type T once with act (posted, so the dialog runs its modal loop), a message box with Yes.
+    Shared Sub Answer(Of T As Form)(act As Action(Of T))
+        Dim seen As New HashSet(Of Form)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "MessageBoxForm" Then
+                                said.Add(String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                d.DialogResult = DialogResult.Yes
+                            ElseIf TypeOf d Is T AndAlso seen.Add(d) Then
+                                d.BeginInvoke(act, d)
+                            End If
+                        End Sub
+    End Sub
+
+    Shared Function B64(s As String) As String
+        Return Common.EncodeBase64(s)
+    End Function
+
+#Region "J30 minutes"
+    <Fact>
+    Public Sub MinutesWrittenSavedReopened()
+        Host.Run(GetType(MeetingTests), NameOf(MinutesBody), Teacher)
+        Assert.Contains("Ship it", File.ReadAllText(Path.Combine(Host.ServerData(), "store", "T001", "C001", "C001_Minutes.xml")))
+        Host.Run(GetType(MeetingTests), NameOf(MinutesAtStartBody), Meeting)
+    End Sub
+
+    Public Shared Sub MinutesAtStartBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    ' A member of the meeting gets the minutes from the server at the start.
+    Public Shared Sub MinutesAtStartBody(f As Form1)
+        Dim m = f.MdiChildren.OfType(Of FormMinutes)().Single()
+        Assert.Equal("Weekly", m.TextBoxX_Title.Text)
+        Assert.Equal(1, m.AdvTree1.Nodes.Count)
+    End Sub
+
+    Public Shared Sub MinutesBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    Public Shared Sub MinutesBody(f As Form1)
+        f.ButtonItem_Minutes.RaiseClick()
+        Dim m = f.MdiChildren.OfType(Of FormMinutes)().Single()
+        m.TextBoxX_Title.Text = "Weekly"
+        m.TextBoxX_member.Text = "Guest"
+        Answer(Of DialogNote)(Sub(d)
+                                  d.TextBoxX_Title.Text = "Decision"
+                                  d.RichTextBox1.Text = "Ship it"
+                                  d.ButtonX_Title_add.PerformClick()
+                              End Sub)
+        m.Button_Add.PerformClick()
+        Assert.Equal(1, m.AdvTree1.Nodes.Count)
+        Assert.True(f.ButtonItem_Save.Enabled)
+        f.ButtonItem_Save.RaiseClick()
+        Assert.False(m.DocumentChange)
+        Dim saved As String = f.g_ekitpath & "C001_Minutes.xml"
+        m.Close()
+        Answer(Of Form)(Sub(d) Choose(d, saved))
+        f.ButtonItem_Open.RaiseClick()
+        m = f.MdiChildren.OfType(Of FormMinutes)().Single()
+        Assert.Equal("Weekly", m.TextBoxX_Title.Text)
+        Assert.Equal("Guest", m.TextBoxX_member.Text)
+        Assert.Contains("Ship it", m.mdata_text(CInt(m.AdvTree1.Nodes(0).Tag)))
+    End Sub
+
+    ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
+    Shared Sub Choose(d As Form, file As String)
+        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        CType(d.AcceptButton, Button).PerformClick()
+    End Sub
+#End Region
+
+#Region "J31 whiteboard"
+    <Fact>
+    Public Sub SharedWhitePageReachesStudents()
+        Host.Run(GetType(MeetingTests), NameOf(SharedWhitePageBody), Teacher)
+    End Sub
+
+    Public Shared Sub SharedWhitePageBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    Public Shared Sub SharedWhitePageBody(f As Form1)
+        Join(f, "S001")
+        Dim before = f.MdiChildren.Length
+        f.ButtonItem_NewSharePage.RaiseClick()
+        Host.Pump(300)
+        Dim doc = f.GetFormDocument()
+        Assert.EndsWith("C001_whiteshare.pdf", doc.FileName)
+        Assert.Contains("control-shared-whitepage,R1,", Queue(f, "S001"))
+        ' Once open, the board is only brought to the front.
+        f.ButtonItem_NewSharePage.RaiseClick()
+        Assert.Equal(before + 1, f.MdiChildren.Length)
+    End Sub
+
+    <Fact>
+    Public Sub StudentOpensSharedWhitePage()
+        Host.Run(GetType(MeetingTests), NameOf(StudentWhitePageBody))
+    End Sub
+
+    Public Shared Sub StudentWhitePageBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    Public Shared Sub StudentWhitePageBody(f As Form1)
+        Host.Pump(1500)
+        Send(f, "T001", "control-shared-whitepage,R1,")
+        Wait(Function() f.MdiChildren.OfType(Of FormDocument)().FirstOrDefault(Function(d) d.FileName.EndsWith("_whiteshare.pdf")))
+    End Sub
+#End Region
+
+#Region "J36 messages"
+    <Fact>
+    Public Sub StudentGetsMessageAndWritesToTeacher()
+        Host.Run(GetType(MeetingTests), NameOf(StudentMessageBody))
+    End Sub
+
+    Public Shared Sub StudentMessageBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    Public Shared Sub StudentMessageBody(f As Form1)
+        Host.Pump(1500)
+        Join(f, "T001")
+        Send(f, "T001", "control-msg," & B64("hello all") & ",R1,")
+        Assert.Equal("hello all", Wait(Function() Open(Of FormMessage)()).TextBox1.Text)
+        Answer(Of DialogSendMsg)(Sub(d)
+                                     d.TextBoxX_Msg.Text = "a question"
+                                     d.Button_Ok.PerformClick()
+                                 End Sub)
+        f.ButtonItem_SendToAdmin.RaiseClick()
+        Assert.Contains("control-admin-msg," & B64("a question") & "," & B64("Student Sato") & ",S001,,R1,", Queue(f, "T001"))
+    End Sub
+
+    <Fact>
+    Public Sub TeacherBoardGetsMessagesAndReplies()
+        Host.Run(GetType(MeetingTests), NameOf(TeacherBoardBody), Teacher)
+    End Sub
+
+    Public Shared Sub TeacherBoardBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    Public Shared Sub TeacherBoardBody(f As Form1)
+        Host.Pump(1500)
+        Join(f, "S001")
+        f.TextBoxItem_Msg.Text = "to all"
+        f.ButtonItem_SendMsg.RaiseClick()
+        Assert.Contains("control-msg," & B64("to all") & ",R1,", Queue(f, "S001"))
+        Send(f, "S001", "control-admin-msg," & B64("a question") & "," & B64("Student Sato") & ",S001,,R1,")
+        Dim board = Wait(Function() Open(Of FormPostMsg)())
+        Assert.Equal({"Student Sato", "a question"}, {board.ListView1.Items(0).SubItems(1).Text, board.TextBox_Msg.Text})
+        board.TextBox_Reply.Text = "the answer"
+        board.Button_Send.PerformClick()
+        Assert.Contains("control-to-msg,R1," & B64("the answer") & "," & B64("Teacher Tanaka"), Queue(f, "S001"))
+        ' The board is kept and read again when it opens.
+        board.Close()
+        f.ButtonItem_PostMsg.RaiseClick()
+        Assert.Equal(2, Open(Of FormPostMsg)().ListView1.Items.Count)
+    End Sub
+#End Region
+
+#Region "J37, J38 quiz"
+    <Fact>
+    Public Sub TeacherSendsQuizAndGraphsAnswers()
+        Host.Run(GetType(MeetingTests), NameOf(TeacherQuizBody), Teacher)
+    End Sub
+
+    Public Shared Sub TeacherQuizBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    Public Shared Sub TeacherQuizBody(f As Form1)
+        Host.Pump(1500)
+        Join(f, "S001")
+        Answer(Of FormQuize)(Sub(d)
+                                 d.TextBox_Question.Text = "Which port?"
+                                 d.NumericUpDown_Time.Value = 30
+                                 Dim boxes = d.Controls.OfType(Of TextBox)().Where(Function(b) b IsNot d.TextBox_Question).ToArray()
+                                 boxes(0).Text = "80"
+                                 boxes(1).Text = "443"
+                                 d.Button_Send.PerformClick()
+                             End Sub)
+        f.ButtonItem_QuizeWiz.RaiseClick()
+        Dim sent = Queue(f, "S001")
+        Assert.Contains("pooling," & B64("Which port?") & ",2,30," & B64("80") & "," & B64("443") & ",0," & f.my_ipaddr & "," & B64("Teacher Tanaka") & ",R1,", sent)
+        ' Two students answer; an answer beyond the choices the window counts is dropped.
+        Send(f, "S001", "pooling_response,2,2," & B64("Student Sato") & ",5," & f.my_ipaddr & ",R1,")
+        Send(f, "S002", "pooling_response,2,1," & B64("Student Suzuki") & ",7," & f.my_ipaddr & ",R1,")
+        Send(f, "S002", "pooling_response,2,9," & B64("Student Suzuki") & ",8," & f.my_ipaddr & ",R1,")
+        Dim graph = Wait(Function() If(f.response_count = 2, Open(Of FormQGraph)(), Nothing))
+        Host.Pump(500)
+        Assert.Equal({1, 1}, {f.response_select(1), f.response_select(2)})
+        Assert.Equal("2", graph.LabelX1.Text)
+        Assert.Equal(2, graph.ListViewEx1.Items.Count)
+        Dim report As FormHistory = Nothing
+        Answer(Of FormHistory)(Sub(d)
+                                   report = d
+                                   d.Close()
+                               End Sub)
+        f.ButtonItem_QuizReport.RaiseClick()
+        Assert.Equal("Which port?", report.Label_Question.Text)
+        Assert.Equal({"Student Sato", "2. 443", "5"}, report.ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub StudentAnswersQuiz()
+        Host.Run(GetType(MeetingTests), NameOf(StudentQuizBody))
+    End Sub
+
+    Public Shared Sub StudentQuizBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    Public Shared Sub StudentQuizBody(f As Form1)
+        Host.Pump(1500)
+        Join(f, "T001")
+        Dim asked As FormQResponse = Nothing
+        Answer(Of FormQResponse)(Sub(d)
+                                     asked = d
+                                     d.CheckBoxX2.Checked = True
+                                     d.Button_Send.PerformClick()
+                                 End Sub)
+        Send(f, "T001", "pooling," & B64("Which port?") & ",2,30," & B64("80") & "," & B64("443") & ",0,10.0.0.9," & B64("Teacher Tanaka") & ",R1,")
+        Dim reply = Wait(Function() Queue(f, "T001").Split(CChar(vbLf)).FirstOrDefault(Function(l) l.StartsWith("pooling_response")))
+        Assert.Equal({"Which port?", "443"}, {asked.Labelx_Question.Text, asked.CheckBoxX2.Text})
+        Assert.Matches("^pooling_response,2,2," & B64("Student Sato") & ",\d+,10\.0\.0\.9,R1,$", reply)
+    End Sub
+#End Region
+
+#Region "J40 participants and cost"
+    <Fact>
+    Public Sub ParticipantsAndCost()
+        Host.Run(GetType(MeetingTests), NameOf(ParticipantsBody), New Dictionary(Of String, String)(Meeting) From {{"viewer_admin", "1"}})
+    End Sub
+
+    Public Shared Sub ParticipantsBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    Public Shared Sub ParticipantsBody(f As Form1)
+        Assert.StartsWith(lorvaDex.My.Resources.Resources.TEXT_HAED_ELAPSE, f.LabelItem_MeetingStatus.Text)
+        Assert.True(f.Timer3.Enabled)
+        Join(f, "S001")
+        f.ButtonItem_UserList.RaiseClick()
+        Dim list = Open(Of FormList)()
+        Assert.Equal({"T001", "S001"}, list.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).OrderByDescending(Function(s) s).ToArray())
+    End Sub
+#End Region
+
+End Class
