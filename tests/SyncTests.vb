@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "control-msg", "control-lockon"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "control-msg", "control-lockon"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -83,7 +83,6 @@ Public Class SyncTests
 
     Public Shared Sub TeacherActsBody(f As lorvaDex.Form1)
         Dim d = OpenTwoPages(f), v = d.PdfPageView1
-        Console.WriteLine(d.PdfFileName & " " & d.PdfDocument1.Pages.Count)
         f.CheckBoxItem_Sync.Checked = True
         f.CheckBoxItem_Sync.RaiseClick()
         f.ButtonItem_recaction.RaiseClick()
@@ -93,13 +92,21 @@ Public Class SyncTests
         f.ButtonItem_ViewNote.RaiseClick()
         f.ButtonItem_ViewTab.RaiseClick()
         GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.None, 0, 100, 100, -120)})
+        ' Draw a rectangle, move it, colour it, resize it; an ellipse, a line and a pen stroke; delete the rectangle, clear the page.
         f.ButtonItem_Rectangle.RaiseClick()
         Drag(v, 100, 100, 200, 160)
         f.ButtonItem_EditHand.RaiseClick()
         Drag(v, 150, 130, 180, 150)
+        f.ColorPicker_BoxLine.SelectedColor = Color.Blue
+        Dim box = v.ConvertPDFRectangleToScreenRectangle(d.PdfDocument1.Pages(0).Annotations(0).PDFRectangle)
+        Drag(v, box.Right - 2, box.Bottom - 2, box.Right + 30, box.Bottom + 30)
+        For Each tool In {f.ButtonItem_Ellipse, f.ButtonItem_Line, f.ButtonItem_Pen}
+            tool.RaiseClick()
+            Drag(v, 20, 20, 90, 70)
+        Next
+        f.ButtonItem_EditHand.RaiseClick()
+        Drag(v, box.Left + 5, box.Top + 5, box.Left + 5, box.Top + 5)
         f.ButtonItem_Delete.RaiseClick()
-        f.ButtonItem_Rectangle.RaiseClick()
-        Drag(v, 100, 100, 200, 160)
         f.ButtonItem_Clear.RaiseClick()
         f.ButtonItem_Pointer.RaiseClick()
         Drag(v, 300, 300, 300, 300)
@@ -123,36 +130,40 @@ Public Class SyncTests
     ''' <summary>Each line the teacher's client sent, posted in turn: the student's window follows over the event stream.</summary>
     Public Shared Sub StudentFollowsBody(f As lorvaDex.Form1)
         Dim d = OpenTwoPages(f), v = d.PdfPageView1, annots = d.PdfDocument1.Pages(0).Annotations
-        Dim moved As Double, page As Integer
-        Dim checks As New Dictionary(Of String, Func(Of Boolean)) From {
-            {"control-page", Function() v.PageNumber = page},
-            {"control-zoommode", Function() v.ZoomMode = O2S.Components.PDFView4NET.PDFZoomMode.FitWidth},
-            {"layout_twocolumnleft", Function() v.PageDisplayLayout = CType(3, O2S.Components.PDFView4NET.PDFPageDisplayLayout)},
-            {"view-note", Function() f.ButtonItem_ViewNote.Checked And d.ViewMode = "viewnote"},
-            {"view-tab", Function() f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"},
-            {"control-scroll", Function() v.ScrollPosition.Y <> 0},
-            {"annotation-rectangle", Function() annots.Count = 1},
-            {"annotation-move", Function() annots.Count = 1 AndAlso annots(0).PDFRectangle.LLX <> moved},
-            {"control-clear", Function() annots.Count = 0},
-            {"control-allclear", Function() annots.Count = 0},
-            {"control-pointer-set", Function() d.pointerimg IsNot Nothing},
-            {"control-pointer-reset", Function() d.pointerimg Is Nothing},
-            {"control-msg", Function() Application.OpenForms.OfType(Of lorvaDex.FormMessage)().Any(Function(m) m.TextBox1.Text = "hello")},
-            {"control-lockon", Function() Not f.Visible}}
+        Dim n As Integer
+        Dim done = Function(ss As String())
+                       Dim q = ss(1).Split(ChrW(1))
+                       Select Case ss(0)
+                           Case "control-page" : Return v.PageNumber = CInt(ss(1))
+                           Case "control-zoommode" : Return v.ZoomMode = O2S.Components.PDFView4NET.PDFZoomMode.FitWidth
+                           Case "layout_twocolumnleft" : Return v.PageDisplayLayout = CType(3, O2S.Components.PDFView4NET.PDFPageDisplayLayout)
+                           Case "view-note" : Return f.ButtonItem_ViewNote.Checked And d.ViewMode = "viewnote"
+                           Case "view-tab" : Return f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"
+                           Case "control-scroll" : Return v.ScrollPosition.Y = CInt(ss(2))
+                           Case "annotation-move", "annotation-resize" : Return Math.Abs(annots(0).PDFRectangle.URX - CDbl(q(8))) < 0.01
+                           Case "annotation-rectangle-modify" : Return CType(CType(annots(0), O2S.Components.PDFView4NET.Annotations.PDFMarkupAnnotation).Color, O2S.Components.PDFView4NET.Graphics.PDFRgbColor).B = 255
+                           Case "control-clear" : Return annots.Count = n - 1
+                           Case "control-allclear" : Return annots.Count = 0
+                           Case "control-pointer-set" : Return d.pointerimg IsNot Nothing
+                           Case "control-pointer-reset" : Return d.pointerimg Is Nothing
+                           Case "control-msg" : Return Application.OpenForms.OfType(Of lorvaDex.FormMessage)().Any(Function(m) m.TextBox1.Text = "hello")
+                           Case "control-lockon" : Return Not f.Visible
+                       End Select
+                       Return annots.Count = n + 1
+                   End Function
         ' The lines the teacher's client sent, as a listener of the room received them.
         Dim sent = Recv(f.serverMessage_URL, "W1")
         Assert.Equal(Kinds, sent.Select(Function(l) l.Split(","c)(0)).Distinct())
         Host.Pump(1000)
         For Each line In sent
-            Dim kind = line.Split(","c)(0)
-            If kind = "annotation-move" Then moved = annots(0).PDFRectangle.LLX
-            If kind = "control-page" Then page = CInt(line.Split(","c)(1))
+            Dim ss = line.Split(","c)
+            n = annots.Count
             Send(f, line)
             Dim till = Now.AddSeconds(5)
-            Do Until checks(kind)() Or Now > till
+            Do Until done(ss) Or Now > till
                 Host.Pump(100)
             Loop
-            Assert.True(checks(kind)(), line)
+            Assert.True(done(ss), line)
         Next
         ' The tray menu's unlock asks for the teacher's password; a wrong one leaves the window hidden.
         For Each pw In {"x", "pw"}
