@@ -331,7 +331,7 @@ Partial Public Class Form1
             g_screencapturekey = CType(reg1.GetValue("ScreenCaptureKey", "1"), String)
             g_screencapturepath = CType(reg1.GetValue("ScreenCapturePath", System.IO.Path.GetTempPath()), String)
             g_screencapturemode = CType(reg1.GetValue("ScreenCaptureMode", "1"), String)
-            If Mid(g_screencapturepath, g_screencapturepath.Length, 1) <> "\" Then g_screencapturepath = g_screencapturepath & "\"
+            If Mid(g_screencapturepath, g_screencapturepath.Length, 1) <> IO.Path.DirectorySeparatorChar Then g_screencapturepath = g_screencapturepath & IO.Path.DirectorySeparatorChar
 
 
             If reg1.GetValue("SaveServerSync", "1") = "1" Then

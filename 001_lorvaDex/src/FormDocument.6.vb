@@ -256,7 +256,7 @@ Partial Public Class FormDocument
                 Dim rotatedRec As New PDFRectangle
                 Dim recImg As Rectangle
                 recImg.Y = mouse_down_y
-                recImg.X = mouse_down_y
+                recImg.X = mouse_down_x
                 ' The stamp takes the image's pixel size as its on-screen size.
                 recImg.Width = p_img.Width
                 recImg.Height = p_img.Height
@@ -348,7 +348,7 @@ Partial Public Class FormDocument
                 Dim rotatedRec As New PDFRectangle
                 Dim recImg As Rectangle
                 recImg.Y = mouse_down_y
-                recImg.X = mouse_down_y
+                recImg.X = mouse_down_x
                 ' A video stamp always gets a fixed 320x240 on-screen box showing the video icon.
                 recImg.Width = 320
                 recImg.Height = 240

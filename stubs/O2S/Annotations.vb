@@ -138,7 +138,7 @@ Namespace O2S.Components.PDFView4NET.Annotations
                 Return _image
             End Get
             Set(value As Bitmap)
-                _image = If(value Is Nothing, Nothing, New Bitmap(value))
+                _image = If(value Is Nothing, Nothing, CType(value.Clone(), Bitmap))
             End Set
         End Property
         Public Sub New()
