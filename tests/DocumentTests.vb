@@ -388,6 +388,48 @@ Public Class DocumentTests
         Assert.Equal(0, locked.PdfDocument1.PageCount)
     End Sub
 
+
+
+    ' Job 44: printing is refused while unsaved; then all pages, rendered by the PDFRender4NET stand-in with the notes beside them (PrintMode 1), go to a file.
+    <Fact>
+    Public Sub PrintRendersPagesWithNotes()
+        Run(NameOf(PrintRendersPagesWithNotesBody))
+    End Sub
+
+    Public Shared Sub PrintRendersPagesWithNotesBody_Prepare(key As RegistryKey)
+        key.SetValue("PrintMode", 1)
+    End Sub
+
+    Public Shared Sub PrintRendersPagesWithNotesBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        doc.RichTextBox1.Text = "Remember"
+        Dim shown As New List(Of String)
+        Dim ps As String = Path.Combine(Host.Work, "printed.ps")
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.DialogLogin Then
+                                d.DialogResult = DialogResult.Cancel
+                            ElseIf d.GetType().Name = "MessageBoxForm" Then
+                                shown.Add(Message(d)) : d.DialogResult = DialogResult.Yes
+                            ElseIf d.Controls.OfType(Of ComboBox).Any(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown) Then
+                                Choose(d, ps)
+                            Else
+                                d.Controls.OfType(Of GroupBox)().SelectMany(Function(g) g.Controls.OfType(Of CheckBox)()).First(Function(c) c.Text.StartsWith("Print to")).Checked = True
+                                d.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                            End If
+                        End Sub
+        f.ButtonItem_Print.RaiseClick()
+        Assert.Single(shown)
+        Assert.False(File.Exists(ps))
+        f.ButtonItem_Save.RaiseClick()
+        f.ButtonItem_Print.RaiseClick()
+        Assert.Equal(2, shown.Count)
+        Dim pages = File.ReadAllText(ps).Split({"%%Page:"}, StringSplitOptions.None).Skip(1).Select(Function(p) String.Concat(Text.RegularExpressions.Regex.Matches(p, "\((.*?)\)").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))).ToArray()
+        Assert.Equal(3, pages.Length)
+        Assert.Contains("Chapterone", pages(0))
+        Assert.Contains("Remember", pages(0))
+        Assert.Contains("mountain", pages(2))
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String, Optional answer As Boolean = True) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
