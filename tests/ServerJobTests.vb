@@ -181,4 +181,28 @@ Public Class ServerJobTests
         Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C003", "safety.pdf")))
     End Sub
 
+    ' Job 11: the course provider adds a document to the meeting (it opens, joins the course on the server and the recovery list); Reload opens the meeting again with it.
+    <Fact>
+    Public Sub AddedDocumentJoinsMeeting()
+        Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentJoinsMeetingBody), Meeting)
+    End Sub
+
+    Public Shared Sub AddedDocumentJoinsMeetingBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "teacher", "C003")
+    End Sub
+
+    Public Shared Sub AddedDocumentJoinsMeetingBody(f As lorvaDex.Form1)
+        Dim extra = Path.Combine(Host.Work, "extra.pdf")
+        File.Copy(Directory.GetFiles(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C002"), "*.pdf")(0), extra)
+        f.OpenFileDialog1.FileName = extra
+        Host.OnDialog = Sub(d)
+                            If d.Text = "Add a document" Then Press(d, d.Controls.OfType(Of Button).First(Function(b) b.Text = "Open")) Else SignIn(d, "teacher", "C003")
+                        End Sub
+        f.ButtonItem_AddDoc.RaiseClick()
+        Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+        Assert.Equal(2, File.ReadAllLines(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")).Length)
+        f.ButtonItem_ReloadDoc.RaiseClick()
+        Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+    End Sub
+
 End Class

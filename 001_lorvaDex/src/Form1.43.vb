@@ -86,8 +86,8 @@ Partial Public Class Form1
         ' The per-user folder is the Base64 of the UTF-8 user name, e.g. "ab" gives "YWI=". The
         ' folder must already exist.
         Dim userID As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(g_username))
-        ' Opened before any download and overwritten, not appended.
-        Dim sw As StreamWriter = New StreamWriter(localPath & userID & "\" & "course.tmp", False, System.Text.Encoding.UTF8)
+        ' Opened before any download; the added file joins the list.
+        Dim sw As StreamWriter = New StreamWriter(localPath & userID & "\" & "course.tmp", True, System.Text.Encoding.UTF8)
         If pdfZip(count) IsNot Nothing And pdfZip(count) = "true" Then
             strAddtionPDF = doc_url & g_pdffiles.Item(count)
             If g_servertype = 2 Then
