@@ -386,4 +386,56 @@ Public Class AnnotationTests
         Assert.Equal(0, Annots(SaveAndReopen(f)).Count)
     End Sub
 
+    ' ---- J26 ----
+    <Fact>
+    Public Sub PaintProgram()
+        Run(NameOf(PaintProgramBody))
+    End Sub
+
+    Public Shared Sub PaintProgramBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        Host.OnDialog = Sub(dlg)
+                            Dim p = CType(dlg, lorvaDex.Dialog2)
+                            p.TextBoxX1.Text = "drawing"
+                            p.CheckBox_InFile.Checked = True
+                            p.CheckBox_InPage.Checked = True
+                            p.ButtonX_OK.PerformClick()
+                        End Sub
+        f.ButtonItem_Paint.RaiseClick()
+        Click(d, 300, 500)
+        d = SaveAndReopen(f)
+        Dim a = Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single()
+        Assert.Equal("drawing.png", Path.GetFileName(a.FileName))
+        Near(300, a.PDFRectangle.LLX)
+        Assert.Equal("drawing.png", d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment).Single().FileName)
+        ' the paint program drew its red frame on the blank page
+        Using img As New Bitmap(New MemoryStream(a.Data))
+            Assert.Equal(Color.Red.ToArgb(), img.GetPixel(10, 300).ToArgb())
+            Assert.Equal(Color.White.ToArgb(), img.GetPixel(100, 20).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tablet()
+        Run(NameOf(TabletBody))
+    End Sub
+
+    Public Shared Sub TabletBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_PaintInLine.RaiseClick()
+        Dim pb = Application.OpenForms.OfType(Of lorvaDex.FormTablet)().Single().PictureBox1
+        Mouse(pb, "OnMouseDown", New Point(20, 20))
+        Mouse(pb, "OnMouseMove", New Point(120, 80))
+        Mouse(pb, "OnMouseUp", New Point(120, 80))
+        f.ButtonItem_Paint_Close.RaiseClick()
+        Assert.Empty(Application.OpenForms.OfType(Of lorvaDex.FormTablet)())
+        Dim st = Annots(d).OfType(Of PDFStampAnnotation).Single()
+        Dim name As String = st.IconName
+        st = Annots(SaveAndReopen(f)).OfType(Of PDFStampAnnotation).Single()
+        Assert.Equal(name, st.IconName)
+        Dim img = CType(st.Appearance, PDFImageAppearance).Image
+        Assert.Equal(pb.Width, img.Width)
+        Assert.Equal(Color.Black.ToArgb(), img.GetPixel(70, 50).ToArgb())
+    End Sub
+
 End Class
