@@ -123,6 +123,77 @@ Public Class SyncTests
         Assert.Equal(Kinds, rec.Select(Function(r) r(2).Split(","c)(0)).Distinct())
     End Sub
 
+    Private Shared Sub WaitFor(cond As Func(Of Boolean), what As String)
+        Dim till = Now.AddSeconds(10)
+        Do Until cond() Or Now > till
+            Host.Pump(100)
+        Loop
+        Assert.True(cond(), what)
+    End Sub
+
+    ''' <summary>A student's client with vnc_connect receives over UDP on vnc_port: not its own datagrams, not another room's, none while "no receive" is checked.</summary>
+    <Fact>
+    Public Sub StudentReceivesOverUdp()
+        Host.Run(GetType(SyncTests), NameOf(StudentUdpBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}, {"vnc_connect", "127.0.0.2"}})
+    End Sub
+
+    Public Shared Sub StudentUdpBody(f As lorvaDex.Form1)
+        Dim v = OpenTwoPages(f).PdfPageView1
+        Using other As New UdpClient(New IPEndPoint(IPAddress.Parse("127.0.0.2"), 0)), own As New UdpClient(New IPEndPoint(IPAddress.Parse(f.localhost_ip), 0))
+            Dim send = Sub(c As UdpClient, line As String) c.Send(Text.Encoding.ASCII.GetBytes(line), line.Length, "127.0.0.1", f.vnc_port)
+            f.CheckBoxItem_NoRecive.Checked = True
+            send(other, "control-page,1,two.pdf,R1,")
+            Host.Pump(3500)
+            f.CheckBoxItem_NoRecive.Checked = False
+            send(own, "control-page,1,two.pdf,R1,")
+            send(other, "control-page,1,two.pdf,R2,")
+            send(other, "control-zoommode,1,two.pdf,R1,")
+            WaitFor(Function() v.ZoomMode = O2S.Components.PDFView4NET.PDFZoomMode.FitWidth, "zoom over UDP")
+            Assert.Equal(0, v.PageNumber)
+            send(other, "control-page,1,two.pdf,R1,")
+            WaitFor(Function() v.PageNumber = 1, "page over UDP")
+        End Using
+    End Sub
+
+    ''' <summary>Two program processes: the teacher's client (its UDP address and ports from the config) and a student's client.</summary>
+    <Fact>
+    Public Sub TeacherMirrorsToStudentOverUdp()
+        Dim local = Function(extra As String(,))
+                        Dim s As New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}}
+                        For i = 0 To extra.GetLength(0) - 1
+                            s(extra(i, 0)) = extra(i, 1)
+                        Next
+                        Return s
+                    End Function
+        File.Delete(Path.Combine(Path.GetTempPath(), "lorvaDexTests", "udp_student_ready"))
+        Dim student = Task.Run(Function() Host.Run(GetType(SyncTests), NameOf(UdpStudentBody), local({{"vnc_connect", "127.0.0.2"}})))
+        Host.Run(GetType(SyncTests), NameOf(UdpTeacherBody), local({{"viewer_admin", "1"}, {"broadcast_address", "127.0.0.2"}, {"room_info1", """R1," & Environment.MachineName & ",11001,,11201"""}}))
+        student.Wait()
+    End Sub
+
+    Private Shared ReadOnly Property Ready As String
+        Get
+            Return Path.Combine(Path.GetDirectoryName(Host.Work), "udp_student_ready")
+        End Get
+    End Property
+
+    Public Shared Sub UdpTeacherBody(f As lorvaDex.Form1)
+        Dim v = OpenTwoPages(f).PdfPageView1
+        WaitFor(Function() File.Exists(Ready), "the student's start")
+        File.Delete(Ready)
+        f.CheckBoxItem_Sync.Checked = True
+        f.CheckBoxItem_Sync.RaiseClick()
+        v.PageNumber = 1
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(v, 100, 100, 200, 160)
+    End Sub
+
+    Public Shared Sub UdpStudentBody(f As lorvaDex.Form1)
+        Dim d = OpenTwoPages(f)
+        File.WriteAllText(Ready, "")
+        WaitFor(Function() d.PdfPageView1.PageNumber = 1 And d.PdfDocument1.Pages(1).Annotations.Count = 1, "page and rectangle from the teacher")
+    End Sub
+
     Public Shared Sub StudentFollowsBody_Prepare(key As Microsoft.Win32.RegistryKey)
         SignIn("student1")
     End Sub
