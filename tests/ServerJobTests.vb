@@ -5,7 +5,6 @@ Imports Microsoft.Win32
 Public Class ServerJobTests
 
     Shared ReadOnly busy As New HashSet(Of Form)
-    Shared ReadOnly said As New List(Of String)
     Shared ReadOnly Meeting As New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "meeting"}}
 
     ' Clicks b once per showing of d, posted: a dialog that the click opens is answered meanwhile.
@@ -30,7 +29,7 @@ Public Class ServerJobTests
         End Using
     End Function
 
-    ' Answers the course sign-in (Dialog1, then DialogLogin as who), the server choice, and message boxes (kept in said).
+    ' Answers the course sign-in (Dialog1, then DialogLogin as who), the server choice, and message boxes (Yes or OK).
     Shared Sub SignIn(d As Form, who As String, Optional pick As String = "C001")
         Console.WriteLine("DLG " & d.GetType().Name & " " & d.Text & " " & String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
         If TypeOf d Is lorvaDex.DialogServer Then
@@ -57,8 +56,7 @@ Public Class ServerJobTests
             Dim n = CType(d, lorvaDex.DialogEnroll)
             Press(d, If(n.Button_Enter.Enabled, n.Button_Enter, n.Button_Cancel))
         ElseIf d.GetType().Name = "MessageBoxForm" Then
-            said.Add(String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-            d.DialogResult = DialogResult.OK
+            Press(d, d.Controls.OfType(Of Button).OrderBy(Function(b) If(b.Text = "Yes", 0, 1)).First())
         Else
             d.DialogResult = DialogResult.Cancel
         End If
@@ -203,6 +201,38 @@ Public Class ServerJobTests
         Assert.Equal(2, File.ReadAllLines(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")).Length)
         f.ButtonItem_ReloadDoc.RaiseClick()
         Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+    End Sub
+
+    ' Job 45: the on-demand print order zips the open documents and uploads them with the address; the payment page follows.
+    <Fact>
+    Public Sub PrintOrderUploads()
+        Host.Run(GetType(ServerJobTests), NameOf(PrintOrderUploadsBody))
+        Dim order = Path.Combine(Host.ServerData(), "print", "000001")
+        Assert.Contains("<Dist_Zip>100-0001</Dist_Zip>", File.ReadAllText(order & ".xml"))
+        Assert.Contains("slides.pdf", File.ReadAllText(order & ".zip"))
+    End Sub
+
+    Public Shared Sub PrintOrderUploadsBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student2")
+    End Sub
+
+    Public Shared Sub PrintOrderUploadsBody(f As lorvaDex.Form1)
+        Dim paid As Boolean
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.FormOnPrint Then
+                                Dim p = CType(d, lorvaDex.FormOnPrint)
+                                p.TextBoxX_Zip.Text = "100-0001"
+                                p.TextBoxX_Addr1.Text = "1 Main St"
+                                p.TextBoxX_Tel.Text = "03-0000"
+                                p.DateTimeInput_Deliver.Value = Today.AddDays(3)
+                                Press(d, p.ButtonX1)
+                            Else
+                                paid = paid OrElse TypeOf d Is lorvaDex.FormWebBrowser
+                                SignIn(d, "student2")
+                            End If
+                        End Sub
+        f.ButtonItem_OnDemandPrint.RaiseClick()
+        Assert.True(paid)
     End Sub
 
 End Class
