@@ -430,6 +430,62 @@ Public Class DocumentTests
         Assert.Contains("mountain", pages(2))
     End Sub
 
+    ' FormFileShow: a picture the presenter shows (annotation-showfile) fills the student's screen; Escape or annotation-showend closes it.
+    <Fact>
+    Public Sub PictureShownFullScreen()
+        Host.Run(GetType(DocumentTests), NameOf(PictureShownFullScreenBody))
+    End Sub
+
+    Public Shared Sub PictureShownFullScreenBody_Prepare(key As RegistryKey)
+        Dim seen As New HashSet(Of Form)
+        Host.OnDialog = Sub(d)
+                            If Not seen.Add(d) Then Return
+                            If TypeOf d Is lorvaDex.DialogLogin Then
+                                CType(d, lorvaDex.DialogLogin).TextBox_LoginID.Text = "student1"
+                                CType(d, lorvaDex.DialogLogin).TextBox_Password.Text = "student1"
+                                d.BeginInvoke(New Action(AddressOf CType(d, lorvaDex.DialogLogin).Button1.PerformClick))
+                            ElseIf TypeOf d Is lorvaDex.FormServerList Then
+                                CType(d, lorvaDex.FormServerList).ListViewEx1.Items(0).Selected = True
+                                d.BeginInvoke(New Action(AddressOf CType(d, lorvaDex.FormServerList).ButtonX_OK.PerformClick))
+                            Else
+                                d.DialogResult = If(TypeOf d Is lorvaDex.DialogEnroll, DialogResult.Cancel, DialogResult.Yes)
+                            End If
+                        End Sub
+    End Sub
+
+    Public Shared Sub PictureShownFullScreenBody(f As lorvaDex.Form1)
+        ' The presenter's picture, put on the relay as a client uploads it.
+        Dim png As New MemoryStream()
+        Using b As New Bitmap(40, 20)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        Dim head = Text.Encoding.ASCII.GetBytes("--b" & vbCrLf & "Content-Disposition: form-data; name=""room""" & vbCrLf & vbCrLf & "R1" & vbCrLf & "--b" & vbCrLf & "Content-Disposition: form-data; name=""upfile""; filename=""pic.png""" & vbCrLf & "Content-Type: image/png" & vbCrLf & vbCrLf)
+        Using c As New Net.WebClient()
+            c.Headers.Add("Content-Type", "multipart/form-data; boundary=b")
+            c.UploadData(f.serverRelayURL & "/upload.php", head.Concat(png.ToArray()).Concat(Text.Encoding.ASCII.GetBytes(vbCrLf & "--b--" & vbCrLf)).ToArray())
+        End Using
+        Dim show = Function(line As String) As lorvaDex.FormFileShow
+                       Using c As New Net.WebClient()
+                           c.UploadValues(f.serverMessage_URL & "?mode=send&from=T001&to=R1", New Specialized.NameValueCollection From {{"xml", line}})
+                       End Using
+                       Dim till = Now.AddSeconds(5)
+                       Do
+                           Host.Pump(100)
+                       Loop Until Application.OpenForms.OfType(Of lorvaDex.FormFileShow).Any() Xor line.StartsWith("annotation-showend") Or Now > till
+                       Return Application.OpenForms.OfType(Of lorvaDex.FormFileShow).FirstOrDefault()
+                   End Function
+        Dim url = f.serverRelayURL & "/getfile.php?room=R1&file=pic.png"
+        Dim fs = show("annotation-showfile," & url & ",R1,")
+        Assert.Equal(Screen.PrimaryScreen.Bounds, fs.Bounds)
+        Assert.Equal(New Size(40, 20), fs.PictureBox1.Image.Size)
+        Assert.Equal(New Size(fs.Height * 2, fs.Height), fs.PictureBox1.Size)
+        Key(fs, Keys.Escape)
+        Host.Pump(200)
+        Assert.True(fs.IsDisposed)
+        show("annotation-showfile," & url & ",R1,")
+        Assert.Null(show("annotation-showend,,R1,"))
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String, Optional answer As Boolean = True) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
