@@ -235,4 +235,27 @@ Public Class ServerJobTests
         Assert.True(paid)
     End Sub
 
+    ' Job 3, crash recovery: the .sav copy of an interrupted session and its page notes reopen after the login.
+    <Fact>
+    Public Sub InterruptedSessionRecovers()
+        Host.Run(GetType(ServerJobTests), NameOf(InterruptedSessionRecoversBody))
+    End Sub
+
+    Public Shared Sub InterruptedSessionRecoversBody_Prepare(key As RegistryKey)
+        Dim d = Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Student Sato")))
+        Directory.CreateDirectory(d)
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "intro.pdf"), Path.Combine(d, "rec.sav"))
+        File.WriteAllText(Path.Combine(d, "rec.note"), "<telnoNorView_View><telnoNorView_Page page=""1""><telnoNorView_Notes>Half done</telnoNorView_Notes></telnoNorView_Page></telnoNorView_View>")
+        File.WriteAllText(Path.Combine(d, "course.tmp"), Path.Combine(d, "rec.tmp") & ",intro.pdf,Recovered")
+        File.WriteAllText(Path.Combine(d, "coursex.tmp"), "C001,101")
+        Host.OnDialog = Sub(x) SignIn(x, "student1")
+    End Sub
+
+    Public Shared Sub InterruptedSessionRecoversBody(f As lorvaDex.Form1)
+        Assert.Equal("Recovered", f.MdiChildren.Single().Text)
+        Assert.Equal("Half done", CType(f.MdiChildren(0), lorvaDex.FormDocument).RichTextBox1.Text)
+        Assert.Equal({"C001", "101"}, {f.g_courseid, f.g_courseschid})
+        Assert.Empty(Directory.GetFiles(Path.Combine(Path.GetTempPath(), f.username_64), "*.sav"))
+    End Sub
+
 End Class
