@@ -623,7 +623,8 @@ Partial Public Class Form1
                         pdf_stamp.Subject = reader.GetAttribute("Subject")
                         pdf_stamp.PDFRectangle = convertXMLRECT(reader)
                         pdf_stamp.Contents = reader.ReadString()
-                        If CInt(reader.GetAttribute("Icon")) <> 14 Or change_flag Then
+                        ' Read from the stamp: ReadString has moved the reader past its attributes.
+                        If CInt(pdf_stamp.Icon) <> 14 Or change_flag Then
                             newForm.ha_annotation_indexid.Add(pdf_stamp.ID, pdf_stamp.ID)
                             newForm.PdfDocument1.Pages(j_page - 1).Annotations.Add(pdf_stamp)
                         End If

@@ -5,7 +5,7 @@ Imports WinTabDotnet
 Public Class FormTablet
     Dim gx As Graphics
     Dim g As Drawing.Graphics
-    Dim MyPen As Pen
+    Dim MyPen As New Pen(Color.Black)
     Dim EraserPen As Pen
     Dim sw_pen As Boolean
     Dim px As Integer 'prior down point
@@ -114,7 +114,7 @@ Public Class FormTablet
     End Sub
 
     ''' <summary>
-    ''' MyPen must already hold a Pen before the form loads.
+    ''' Sets up the pen and the main window's place on its monitor.
     ''' </summary>
     Private Sub FormTablet_Load(sender As Object, e As EventArgs) Handles Me.Load
         MyPen.DashStyle = Drawing2D.DashStyle.Solid

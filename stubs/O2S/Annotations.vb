@@ -117,7 +117,8 @@ Namespace O2S.Components.PDFView4NET.Annotations
         ForPublicRelease = 13
         Custom = 14
         Note = 15
-        Paragraph = 16
+        ' the program's painted stamps carry this icon and are read back as picture stamps (14)
+        Paragraph = 14
         Celebration = 17
         Grief = 18
         Missing = 19
