@@ -486,6 +486,39 @@ Public Class DocumentTests
         Assert.Null(show("annotation-showend,,R1,"))
     End Sub
 
+    ' FormDocument's panes follow the page and its note: thumbnails (Thumbnail option), bookmark icons; the note's cut and paste menu.
+    <Fact>
+    Public Sub PanesFollowPageAndNote()
+        Run(NameOf(PanesFollowPageAndNoteBody))
+    End Sub
+
+    Public Shared Sub PanesFollowPageAndNoteBody_Prepare(key As RegistryKey)
+        key.SetValue("Thumbnail", "True")
+    End Sub
+
+    Public Shared Sub PanesFollowPageAndNoteBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        Dim marks = doc.PdfBookmarksView1.Nodes
+        Assert.True(doc.TabItem5.Visible)
+        Assert.Equal({2, 0}, {marks(0).ImageIndex, marks(1).ImageIndex})
+        doc.RichTextBox1.Text = "apple note"
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_Right.RaiseClick()
+        Assert.Equal({2}, doc.PdfPageThumbnailView1.SelectedPages)
+        doc.RichTextBox1.Text = "mountain note"
+        Assert.Equal({4, 6}, {marks(0).ImageIndex, marks(1).ImageIndex})
+        doc.RichTextBox1.Select(0, 9)
+        ' Mono's clipboard gives no data object while it is empty, which the menu's Opening does not expect.
+        Clipboard.SetText("x")
+        doc.ContextMenuStrip2.Show(doc.RichTextBox1, Point.Empty)
+        Assert.True(doc.ToolStripMenuItem_Cut.Enabled)
+        doc.ToolStripMenuItem_Cut.PerformClick()
+        doc.RichTextBox1.Select(doc.RichTextBox1.TextLength, 0)
+        doc.ToolStripMenuItem_Past.PerformClick()
+        doc.ContextMenuStrip2.Close()
+        Assert.Equal("notemountain", doc.notes_text(2).Trim())
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String, Optional answer As Boolean = True) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)
