@@ -124,7 +124,7 @@ Namespace DevComponents.DotNetBar.Controls
             Height = _box.PreferredHeight
             ButtonCustom.Changed = Sub()
                                        _btn.Visible = ButtonCustom.Visible
-                                       _btn.Text = If(ButtonCustom.Text, "...")
+                                       _btn.Text = If(String.IsNullOrEmpty(ButtonCustom.Text), "...", ButtonCustom.Text)
                                        _btn.Image = ButtonCustom.Image
                                    End Sub
             AddHandler _btn.Click, Sub(s, e) RaiseEvent ButtonCustomClick(Me, e)

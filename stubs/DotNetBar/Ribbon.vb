@@ -77,19 +77,33 @@ Namespace DevComponents.DotNetBar
     ' The tab's page: its bars from left to right.
     Public Class RibbonPanel
         Inherits FlowLayoutPanel
+        Private _h As Integer
+
         Public Sub New()
             WrapContents = False
             AutoScroll = True
+            HorizontalScroll.SmallChange = 60
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If ClientSize.Height = _h Then Return
+            _h = ClientSize.Height
+            For Each b In Controls.OfType(Of RibbonBar)()
+                b.RecalcLayout()
+            Next
         End Sub
     End Class
 
+    ' Its items in rows above its caption.
     Public Class RibbonBar
         Inherits Panel
-        Private ReadOnly _strip As New ItemStrip With {.Dock = DockStyle.Fill}
-        Private ReadOnly _caption As New Label With {.Dock = DockStyle.Bottom, .TextAlign = ContentAlignment.MiddleCenter, .Height = 16}
+        Private ReadOnly _strip As New ItemStrip
+        Private ReadOnly _rows As New List(Of ItemStrip)
+        Private _all As List(Of ToolStripItem)
+        Private ReadOnly _caption As New Label With {.Dock = DockStyle.Bottom, .TextAlign = ContentAlignment.MiddleCenter, .Height = 14}
 
         Public Sub New()
-            Controls.Add(_strip)
             Controls.Add(_caption)
             BorderStyle = BorderStyle.FixedSingle
             _strip.Rebuilt = AddressOf RecalcLayout
@@ -112,19 +126,65 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
-            MyBase.OnVisibleChanged(e)
-            If Visible Then RecalcLayout()
+        Protected Overrides Sub OnParentChanged(e As EventArgs)
+            MyBase.OnParentChanged(e)
+            RecalcLayout()
         End Sub
 
+        ' The rows are as few as the panel's height takes, in the narrowest width that gives them.
+        ' The items are made anew each time: Mono shows an item badly once it has left a strip.
         Public Sub RecalcLayout()
-            Dim w = _strip.Padding.Horizontal + 8
-            For Each t As ToolStripItem In _strip.Items
-                If t.Available Then w += Math.Max(t.Width, t.GetPreferredSize(Size.Empty).Width) + t.Margin.Horizontal
+            For Each r In _rows
+                r.Items.Clear()
             Next
-            w = Math.Max(w, TextRenderer.MeasureText(_caption.Text, _caption.Font).Width + 8)
-            Size = New Size(w + 4, Math.Max(_strip.GetPreferredSize(Size.Empty).Height, 60) + _caption.Height + 4)
+            Dim made As New ToolStrip
+            BaseItem.Fill(made.Items, Items, False)
+            _all = made.Items.Cast(Of ToolStripItem)().ToList()
+            made.Items.Clear()
+            Dim avail = If(Parent Is Nothing, 100, Parent.ClientSize.Height - SystemInformation.HorizontalScrollBarHeight - Margin.Vertical) - _caption.Height - 4
+            Dim w = 0, total = 0
+            For Each t In _all
+                If t.Available Then w = Math.Max(w, Wide(t)) : total += Wide(t)
+            Next
+            Do While Split(w).Sum(Function(r) High(r)) > avail AndAlso w < total
+                w += 16
+            Loop
+            SuspendLayout()
+            Dim y = 0, lines = Split(w)
+            For i = 0 To Math.Max(lines.Count, _rows.Count) - 1
+                If i = _rows.Count Then
+                    _rows.Add(New ItemStrip With {.Dock = DockStyle.None, .AutoSize = False, .Rebuilt = AddressOf RecalcLayout})
+                    Controls.Add(_rows(i))
+                End If
+                If i >= lines.Count Then _rows(i).Visible = False : Continue For
+                _rows(i).Items.AddRange(lines(i).ToArray())
+                _rows(i).Bounds = New Rectangle(0, y, w + 8, High(lines(i)))
+                _rows(i).Visible = True
+                y += High(lines(i))
+            Next
+            Size = New Size(Math.Max(w + 10, TextRenderer.MeasureText(_caption.Text, _caption.Font).Width + 8), Math.Max(y, 22) + _caption.Height + 4)
+            ResumeLayout()
         End Sub
+
+        Private Shared Function Wide(t As ToolStripItem) As Integer
+            Return t.GetPreferredSize(Size.Empty).Width + t.Margin.Horizontal
+        End Function
+
+        Private Shared Function High(line As List(Of ToolStripItem)) As Integer
+            Return line.Where(Function(t) t.Available).Select(Function(t) t.GetPreferredSize(Size.Empty).Height + t.Margin.Vertical).DefaultIfEmpty(0).Max()
+        End Function
+
+        ' The items in rows of width w; hidden items go with the row they fall in.
+        Private Function Split(w As Integer) As List(Of List(Of ToolStripItem))
+            Dim lines As New List(Of List(Of ToolStripItem)) From {New List(Of ToolStripItem)}
+            Dim x = 0
+            For Each t In _all
+                If t.Available AndAlso x > 0 AndAlso x + Wide(t) > w Then lines.Add(New List(Of ToolStripItem)) : x = 0
+                If t.Available Then x += Wide(t)
+                lines.Last().Add(t)
+            Next
+            Return lines
+        End Function
     End Class
 
     ' A toolbar of items.
@@ -149,6 +209,11 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub OnVisibleChanged(e As EventArgs)
             MyBase.OnVisibleChanged(e)
             If Visible Then RecalcLayout()
+        End Sub
+
+        Protected Overrides Sub OnParentChanged(e As EventArgs)
+            MyBase.OnParentChanged(e)
+            RecalcLayout()
         End Sub
 
         Public Sub RecalcLayout()
