@@ -398,7 +398,7 @@ Partial Public Class Form1
         'レジストリの書き込み
         Dim regKey As RegistryKey = _
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey( _
-            "Software\PririLix\telnoNor Viewer")
+            "Software\System Technology i\telnoNor Viewer")
         'SubKey に値を書き込む
         regKey.SetValue("RSSShow", "1")
         '閉じる
