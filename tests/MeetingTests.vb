@@ -303,4 +303,111 @@ Public Class MeetingTests
     End Sub
 #End Region
 
+#Region "J41, J42 screen share"
+    <Fact>
+    Public Sub TeacherSharesScreen()
+        Host.Run(GetType(MeetingTests), NameOf(TeacherSharesBody), New Dictionary(Of String, String)(Teacher) From {{"vnc_pass", "vncpw"}})
+    End Sub
+
+    Public Shared Sub TeacherSharesBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    ' VNC goes out by UDP (over HTTP only with vnc_global), RDP's invitation through the relay too.
+    Public Shared Sub TeacherSharesBody(f As Form1)
+        Join(f, "S001")
+        Using udp As New Net.Sockets.UdpClient(f.vnc_port)
+            udp.Client.ReceiveTimeout = 5000
+            f.ButtonItem_VNC.RaiseClick()
+            Dim server As FormVNCServer = GetType(Form1).GetField("formVNCServer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+            Assert.Equal("VNC server on", server.AxCSC_ServerXControl1.Text)
+            Assert.Equal("vnc-on," & f.my_ipaddr & ",vncpw," & f.ComboBoxItem_Monitor.SelectedIndex & ",R1,", Text.Encoding.ASCII.GetString(udp.Receive(Nothing)))
+            f.ButtonItem_VNC.RaiseClick()
+            Assert.True(server.IsDisposed)
+            Assert.Equal("vnc-off,,R1,", Text.Encoding.ASCII.GetString(udp.Receive(Nothing)))
+        End Using
+        Assert.DoesNotContain("vnc-on", Queue(f, "S001"))
+        f.ButtonItem_RDP.RaiseClick()
+        Assert.Matches("^rdo-on," & f.ComboBoxItem_Monitor.SelectedIndex & ",rdp://[^,]+,R1,$", Queue(f, "S001"))
+        f.ButtonItem_RDP.RaiseClick()
+        Assert.Equal("rdp-off,,R1,", Queue(f, "S001"))
+    End Sub
+
+    <Fact>
+    Public Sub StudentViewsSharedScreen()
+        Host.Run(GetType(MeetingTests), NameOf(StudentViewsBody))
+    End Sub
+
+    Public Shared Sub StudentViewsBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    Public Shared Sub StudentViewsBody(f As Form1)
+        Host.Pump(1500)
+        Send(f, "T001", "vnc-on,10.0.0.9,vncpw,0,R1,")
+        Dim vnc = Wait(Function() Open(Of FormVNC)())
+        Assert.Equal({"10.0.0.9", "vncpw"}, {vnc.AxCSC_ViewerXControl1.HostIP, vnc.AxCSC_ViewerXControl1.Password})
+        Assert.True(vnc.AxCSC_ViewerXControl1.Connected)
+        Send(f, "T001", "vnc-off,,R1,")
+        Wait(Function() Open(Of FormVNC)() Is Nothing)
+        Send(f, "T001", "rdo-on,0,rdp://teacher/x,R1,")
+        Assert.Equal("RDP Viewer1: rdp://teacher/x", Wait(Function() Open(Of FormRDP)()).AxRDPViewer1.Text)
+        Send(f, "T001", "rdp-off,,R1,")
+        Wait(Function() Open(Of FormRDP)() Is Nothing)
+    End Sub
+#End Region
+
+#Region "J47 news and voice meeting"
+    <Fact>
+    Public Sub NewsAndVoiceMeeting()
+        Host.Run(GetType(MeetingTests), NameOf(NewsBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing},
+                 {"rss_url", New Uri(Path.Combine(Host.Root, "tests", "data", "news.xml")).AbsoluteUri}})
+    End Sub
+
+    Public Shared Sub NewsBody_Prepare(key As RegistryKey)
+        key.SetValue("RSSShow", "0")
+        key.SetValue("voicemeeting_url", Host.ServerUrl & "voice")
+    End Sub
+
+    ' Opening the news remembers to show it at the next start, in the key the start reads.
+    Public Shared Sub NewsBody(f As Form1)
+        Assert.Null(Open(Of FormRSS)())
+        f.ButtonItem_RSS.RaiseClick()
+        Dim rss = Wait(Function() If(Open(Of FormRSS)()?.ListView1.Items.Count > 0, Open(Of FormRSS)(), Nothing))
+        Assert.Equal({"Newer", "Older"}, rss.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
+        rss.ListView1.Items(1).Selected = True
+        Assert.Equal("Older" & vbCrLf & "Old news" & vbCrLf & "http://news.example/1", rss.TextBox1.Text)
+        Assert.Equal("1", Registry.CurrentUser.OpenSubKey(Host.RegistryPath).GetValue("RSSShow"))
+        f.ButtonItem_VoiceMeeting.RaiseClick()
+        ' Mono's browser control takes the address and shows nothing.
+        Assert.True(Open(Of FormVoiceMeeting)().Visible)
+    End Sub
+#End Region
+
+#Region "J49 screen capture"
+    <Fact>
+    Public Sub ScreenCaptureByButtonAndHotKey()
+        Host.Run(GetType(MeetingTests), NameOf(CaptureBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
+    End Sub
+
+    Public Shared Sub CaptureBody_Prepare(key As RegistryKey)
+        key.SetValue("ScreenCaptureKey", "ALT+F12")
+        key.SetValue("ScreenCaptureMode", "3")
+    End Sub
+
+    Public Shared Sub CaptureBody(f As Form1)
+        Dim folder = Path.Combine(Host.Work, "ScreenCapturePath")
+        f.ButtonItem_ScreenShot.RaiseClick()
+        Dim shot = Directory.GetFiles(folder, "capture*.png").Single()
+        Using b As New Bitmap(shot)
+            Assert.Equal(f.Bounds.Size, b.Size)
+        End Using
+        File.Delete(shot)
+        ' WM_HOTKEY with the registered key in LParam.
+        Dim m = Message.Create(f.Handle, &H312, IntPtr.Zero, New IntPtr((Keys.F12 << 16) Or Form1.KeyModifiers.Alt))
+        GetType(Form).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {m})
+        Assert.Single(Directory.GetFiles(folder, "capture*.png"))
+    End Sub
+#End Region
+
 End Class
