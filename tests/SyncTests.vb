@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "control-msg", "control-lockon"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "control-msg", "control-lockon"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -92,7 +92,7 @@ Public Class SyncTests
         f.ButtonItem_ViewNote.RaiseClick()
         f.ButtonItem_ViewTab.RaiseClick()
         GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.None, 0, 100, 100, -120)})
-        ' Draw a rectangle, move it, colour it, resize it; an ellipse, a line and a pen stroke; delete the rectangle, clear the page.
+        ' Draw a rectangle, move it, colour it, resize it; then each other tool; delete the rectangle, clear the page.
         f.ButtonItem_Rectangle.RaiseClick()
         Drag(v, 100, 100, 200, 160)
         f.ButtonItem_EditHand.RaiseClick()
@@ -100,9 +100,10 @@ Public Class SyncTests
         f.ColorPicker_BoxLine.SelectedColor = Color.Blue
         Dim box = v.ConvertPDFRectangleToScreenRectangle(d.PdfDocument1.Pages(0).Annotations(0).PDFRectangle)
         Drag(v, box.Right - 2, box.Bottom - 2, box.Right + 30, box.Bottom + 30)
-        For Each tool In {f.ButtonItem_Ellipse, f.ButtonItem_Line, f.ButtonItem_Pen}
-            tool.RaiseClick()
-            Drag(v, 20, 20, 90, 70)
+        Dim tools = {f.ButtonItem_Ellipse, f.ButtonItem_Line, f.ButtonItem_Pen, f.ButtonItem_Stamp1, f.ButtonItem_HieghLight, f.ButtonItem_Strike, f.ButtonItem_Underline, f.ButtonItem_ArrowLine, f.ButtonItem_Text}
+        For i = 0 To tools.Length - 1
+            tools(i).RaiseClick()
+            Drag(v, 20, 20 + i * 4, 90, 70 + i * 4)
         Next
         f.ButtonItem_EditHand.RaiseClick()
         Drag(v, box.Left + 5, box.Top + 5, box.Left + 5, box.Top + 5)
