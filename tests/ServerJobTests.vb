@@ -5,6 +5,8 @@ Imports Microsoft.Win32
 Public Class ServerJobTests
 
     Shared ReadOnly busy As New HashSet(Of Form)
+    Shared ReadOnly script As New Queue(Of Action(Of lorvaDex.DialogLogin))
+    Shared ReadOnly seen As New List(Of Object)
     Shared ReadOnly Meeting As New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "meeting"}}
 
     ' Clicks b once per showing of d, posted: a dialog that the click opens is answered meanwhile.
@@ -256,6 +258,55 @@ Public Class ServerJobTests
         Assert.Equal("Half done", CType(f.MdiChildren(0), lorvaDex.FormDocument).RichTextBox1.Text)
         Assert.Equal({"C001", "101"}, {f.g_courseid, f.g_courseschid})
         Assert.Empty(Directory.GetFiles(Path.Combine(Path.GetTempPath(), f.username_64), "*.sav"))
+    End Sub
+
+    ' The login dialog's rules: a wrong password keeps it open with the server's message; several organisations ask for one;
+    ' the login ID is remembered for the next dialog; a required new password must be confirmed, then the server keeps it.
+    <Fact>
+    Public Sub LoginRules()
+        Host.Run(GetType(ServerJobTests), NameOf(LoginRulesBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"loginid_remain", "1"}})
+        Assert.Contains("newuser,fresh1,N001", File.ReadAllText(Path.Combine(Host.ServerData(), "users.txt")))
+    End Sub
+
+    Shared Sub Answer(d As lorvaDex.DialogLogin, look As Object, Optional id As String = Nothing, Optional pw As String = Nothing, Optional new1 As String = Nothing, Optional new2 As String = Nothing)
+        seen.Add(look)
+        If id IsNot Nothing Then d.TextBox_LoginID.Text = id
+        If pw IsNot Nothing Then d.TextBox_Password.Text = pw
+        If new1 IsNot Nothing Then d.TextBox_Password_New.Text = new1
+        If new2 IsNot Nothing Then d.TextBox_Password_New2.Text = new2
+        Press(d, d.Button1)
+    End Sub
+
+    Public Shared Sub LoginRulesBody_Prepare(key As RegistryKey)
+        Registry.CurrentUser.CreateSubKey("Software\PririLix\telnoNor Viewer").Close()
+        script.Enqueue(Sub(d) Answer(d, Nothing, "multi", "wrong"))
+        script.Enqueue(Sub(d) Answer(d, d.Label_Message.Text, pw:="multi"))
+        script.Enqueue(Sub(d)
+                           d.ComboBox_CustCD.SelectedIndex = 1
+                           Answer(d, d.ComboBox_CustCD.Items.Count)
+                       End Sub)
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.DialogLogin Then
+                                If Not busy.Contains(d) AndAlso script.Count > 0 Then script.Dequeue()(d)
+                            ElseIf TypeOf d Is lorvaDex.FormServerList Then
+                                d.DialogResult = DialogResult.Cancel
+                            Else
+                                SignIn(d, "")
+                            End If
+                        End Sub
+    End Sub
+
+    Public Shared Sub LoginRulesBody(f As lorvaDex.Form1)
+        Assert.Equal({"The login ID or password is wrong.", 2}, seen.Skip(1))
+        Assert.Equal({"M002", "C02"}, {f.g_iesUserID, f.g_iesCustCD})
+        f.g_iesSucess = False
+        script.Enqueue(Sub(d) Answer(d, d.TextBox_LoginID.Text, "newuser", "newuser"))
+        script.Enqueue(Sub(d) Answer(d, d.TextBox_Password_New.Visible, new1:="fresh1", new2:="other"))
+        script.Enqueue(Sub(d) Answer(d, d.TextBox_Password_New.Visible, new2:="fresh1"))
+        f.ButtonItem_OpenSrv.RaiseClick()
+        Assert.Equal(New Object() {"multi", True, True}, seen.Skip(3))
+        Assert.Equal("N001", f.g_iesUserID)
+        Assert.True(f.g_iesSucess)
     End Sub
 
 End Class
