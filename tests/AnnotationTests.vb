@@ -438,4 +438,82 @@ Public Class AnnotationTests
         Assert.Equal(Color.Black.ToArgb(), img.GetPixel(70, 50).ToArgb())
     End Sub
 
+    ' ---- FormDocument: the annotation's context menu and the Delete key ----
+    <Fact>
+    Public Sub ContextMenu()
+        Run(NameOf(ContextMenuBody))
+    End Sub
+
+    Public Shared Sub ContextMenuBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(d, 100, 700, 200, 600)
+        f.ButtonItem_Ellipse.RaiseClick()
+        Drag(d, 100, 400, 200, 300)
+        f.ButtonItem_EditHand.RaiseClick()
+        Click(d, 150, 650)
+        Host.OnDialog = Sub(dlg)
+                            CType(dlg, lorvaDex.Form2).TextBox_Contents.Text = "from the menu"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        d.ToolStripMenuItem_Property.PerformClick()
+        f.g_recfile = Path.Combine(Host.Work, "actions.rec")
+        f.ButtonItem_recaction.RaiseClick()
+        d.ToolStripMenuItem_SendTo.PerformClick()
+        f.ButtonItem_recaction.RaiseClick()
+        Dim sent = File.ReadAllText(f.g_recfile)
+        Assert.Contains("|0|annotation-rectangle,", sent)
+        Assert.Contains(lorvaDex.Common.EncodeBase64("from the menu"), sent)
+        Click(d, 150, 350)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(d.PdfPageView1, {New KeyEventArgs(Keys.Delete)})
+        Assert.Equal(1, Annots(d).Count)
+        Dim r = Annots(SaveAndReopen(f)).OfType(Of PDFRectangleAnnotation).Single()
+        Assert.Equal("from the menu", r.Contents)
+    End Sub
+
+    ' ---- FormDocument: attachments edited in the paint program, previewed and deleted ----
+    <Fact>
+    Public Sub Attachments()
+        Run(NameOf(AttachmentsBody))
+    End Sub
+
+    Public Shared Sub AttachmentsBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        Host.OnDialog = Sub(dlg)
+                            Dim p = CType(dlg, lorvaDex.Dialog2)
+                            p.TextBoxX1.Text = "drawing"
+                            p.CheckBox_InFile.Checked = True
+                            p.CheckBox_InPage.Checked = True
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        f.ButtonItem_Paint.RaiseClick()
+        Click(d, 300, 500)
+        Dim att = d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment).Single()
+        Assert.Same(att, d.PdfFileAttachmentsView1.SelectedFileAttachment)
+        ' edit: the paint program opens it, Dialog2 takes the new description
+        Host.OnDialog = Sub(dlg)
+                            CType(dlg, lorvaDex.Dialog2).TextBoxX2.Text = "edited drawing"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        d.ToolStripMenuItem_EditFile.PerformClick()
+        Assert.Equal("edited drawing", att.Description)
+        ' preview of the placed picture on this screen
+        Dim shown As Size
+        Host.OnDialog = Sub(dlg)
+                            shown = CType(dlg, lorvaDex.Form3).PictureBox1.Image.Size
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        f.ButtonItem_EditHand.RaiseClick()
+        Click(d, 305, 495)
+        d.ToolStripMenuItem_Preview.PerformClick()
+        Assert.Equal(New Size(800, 600), shown)
+        ' delete the document's attachment
+        Host.OnDialog = Sub(dlg) dlg.DialogResult = DialogResult.OK
+        d.ToolStripMenuItem_DeleteFile.PerformClick()
+        Assert.Empty(d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment))
+        d = SaveAndReopen(f)
+        Assert.Empty(d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment))
+        Assert.Equal("drawing.png", Path.GetFileName(Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single().FileName))
+    End Sub
+
 End Class
