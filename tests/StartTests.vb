@@ -23,4 +23,22 @@ Public Class StartTests
         Assert.True(f.RibbonTabItem_Entry.Visible)
     End Sub
 
+    ' The window place and the recent files kept by the last exit come back; the message socket binds to the address set.
+    <Fact>
+    Public Sub StartRestoresRegistrySettings()
+        Host.Run(GetType(StartTests), NameOf(StartRestoresRegistrySettingsBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
+    End Sub
+
+    Public Shared Sub StartRestoresRegistrySettingsBody_Prepare(key As RegistryKey)
+        For Each v In {"WindowState", "0", "Left", "40", "Top", "30", "Width", "900", "Height", "600", "FileList1", "/tmp/a/notes.pdf", "VNCServer_IP", "127.0.0.1"}.Select(Function(x, i) New With {x, i}).GroupBy(Function(p) p.i \ 2)
+            key.SetValue(v(0).x, v(1).x)
+        Next
+    End Sub
+
+    Public Shared Sub StartRestoresRegistrySettingsBody(f As lorvaDex.Form1)
+        Assert.Equal({40, 30}, {f.Left, f.Top})
+        Assert.Equal("notes.pdf", f.ButtonItem_File1.Text)
+        Assert.Equal("127.0.0.1", CType(f.broadcast.Client.LocalEndPoint, Net.IPEndPoint).Address.ToString())
+    End Sub
+
 End Class

@@ -1165,7 +1165,7 @@ Partial Public Class Form1
 
                 If g_VNCServer_IPAddress <> "" Then
                     Dim receivePt2 As System.Net.IPEndPoint
-                    receivePt2 = New IPEndPoint(IPAddress.Parse(""), 0)
+                    receivePt2 = New IPEndPoint(IPAddress.Parse(g_VNCServer_IPAddress), 0)
                     broadcast = New UdpClient(receivePt2)
                 Else
                     broadcast = New UdpClient(vnc_port_admin)
