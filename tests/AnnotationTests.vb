@@ -516,4 +516,57 @@ Public Class AnnotationTests
         Assert.Equal("drawing.png", Path.GetFileName(Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single().FileName))
     End Sub
 
+    ' ---- rules: every kind of annotation through the XML and restoreAnnotation ----
+    <Fact>
+    Public Sub RoundTripEveryKind()
+        Run(NameOf(RoundTripEveryKindBody))
+    End Sub
+
+    Private Shared Function Signature(a As PDFAnnotation) As String
+        Dim o As Object = a
+        Return a.Type & "|" & Math.Round(a.PDFRectangle.LLX) & "," & Math.Round(a.PDFRectangle.URY) & "|" & a.Contents & "|" & lorvaDex.Common.ColorToHext(o.Color)
+    End Function
+
+    Public Shared Sub RoundTripEveryKindBody(f As lorvaDex.Form1)
+        Dim d = Open(f)
+        Dim r = Function(x As Double, y As Double) New PDFRectangle(x, y, x + 80, y + 30)
+        Dim blue = New PDFRgbColor(0, 0, 255)
+        Dim ink As New PDFInkAnnotation With {.PDFRectangle = r(300, 100), .Color = blue, .InkWidth = 3}
+        ink.Points.Add({300.0, 100, 380, 130})
+        Dim line As New PDFLineAnnotation With {.PDFRectangle = r(300, 200), .Color = blue, .Contents = "l", .EndLineStyle = PDFLineEndingStyle.OpenArrow}
+        line.SetLinePoints(New PDFPoint(300, 200), New PDFPoint(380, 230))
+        Dim added As PDFAnnotation() = {
+            New PDFHighlightAnnotation With {.PDFRectangle = r(50, 700), .Color = blue, .QuadPoints = {50, 730, 130, 730, 50, 700, 130, 700}, .Contents = "h"},
+            New PDFStrikeOutAnnotation With {.PDFRectangle = r(50, 650), .Color = blue, .QuadPoints = {50, 680, 130, 680, 50, 650, 130, 650}},
+            New PDFUnderlineAnnotation With {.PDFRectangle = r(50, 600), .Color = blue, .QuadPoints = {50, 630, 130, 630, 50, 600, 130, 600}},
+            New PDFRectangleAnnotation With {.PDFRectangle = r(50, 550), .Color = blue, .InteriorColor = New PDFRgbColor(0, 255, 0), .BorderWidth = 2, .Contents = "r"},
+            New PDFEllipseAnnotation With {.PDFRectangle = r(50, 500), .Color = blue, .Contents = "e"},
+            New PDFTextAnnotation With {.PDFRectangle = r(50, 450), .Color = blue, .Contents = "note"},
+            New PDFLinkAnnotation With {.PDFRectangle = r(50, 400), .Color = blue, .Action = New Actions.PDFUriAction("https://example.org/")},
+            New PDFStampAnnotation With {.PDFRectangle = r(50, 350), .Icon = PDFStampAnnotationIcon.Final, .Contents = "s"},
+            New PDFFileAttachmentAnnotation With {.PDFRectangle = r(50, 300), .Color = blue, .FileName = "a.txt", .Data = {65, 66}, .Contents = "f"},
+            ink, line}
+        For Each a In added
+            a.Author = f.g_username
+            Annots(d).Add(a)
+        Next
+        f.save_AnnotationInfo(0, d)
+        f.MakeFreeText("free", "DejaVu Sans", 14, 1, Color.Yellow, Color.Blue, Color.Red, 100, 100, 150, 40, 1, d)
+        Dim before = Annots(d).Cast(Of PDFAnnotation).Select(AddressOf Signature).ToList()
+        d = SaveAndReopen(f)
+        Assert.Equal(before, Annots(d).Cast(Of PDFAnnotation).Select(AddressOf Signature).ToList())
+        Dim back = Annots(d).Cast(Of PDFAnnotation).ToList()
+        Assert.Equal("https://example.org/", CType(CType(back(6), PDFLinkAnnotation).Action, Actions.PDFUriAction).URI)
+        Assert.Equal(PDFStampAnnotationIcon.Final, CType(back(7), PDFStampAnnotation).Icon)
+        Assert.Equal({65, 66}, CType(back(8), PDFFileAttachmentAnnotation).Data.Select(Function(x) CInt(x)).ToArray())
+        Assert.Equal({300.0, 100, 380, 130}, CType(back(9), PDFInkAnnotation).Points(0))
+        Assert.Equal(3, CType(back(9), PDFInkAnnotation).InkWidth)
+        Assert.Equal(PDFLineEndingStyle.OpenArrow, CType(back(10), PDFLineAnnotation).EndLineStyle)
+        Assert.Equal(230, CType(back(10), PDFLineAnnotation).EndPoint.Y)
+        Assert.Equal(2, CType(back(3), PDFRectangleAnnotation).BorderWidth)
+        Dim free = CType(back(11), PDFStampAnnotation)
+        Assert.Equal("14", d.ha_fontsize(free.ID))
+        Assert.Equal(Color.Blue.ToArgb(), lorvaDex.Common.convertPDFRgbColorToColor(CType(d.ha_annotation(free.ID), lorvaDex.iViewerPDFFreeTextAnnotation).TextColor).ToArgb())
+    End Sub
+
 End Class
