@@ -283,6 +283,52 @@ Public Class MeetingTests
     End Sub
 #End Region
 
+#Region "J39 self-test and reports"
+    <Fact>
+    Public Sub SelfTestAndReports()
+        Host.Run(GetType(MeetingTests), NameOf(SelfTestBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
+    End Sub
+
+    ' The page's quiz (quiz_2.xml attached to the PDF) opens when the page is turned to; the answer is marked, kept in the history and reported.
+    Public Shared Sub SelfTestBody(f As Form1)
+        Dim pdf = Path.Combine(Host.Work, "eKitPath", "quiz.pdf")
+        File.Copy(Path.Combine(Host.Root, "tests", "data", "quiz.pdf"), pdf)
+        Dim rows As New List(Of String)
+        Dim seen As New HashSet(Of Form)
+        Host.OnDialog = Sub(d)
+                            If Not seen.Add(d) Then Return
+                            If TypeOf d Is FormExam Then
+                                Dim x = CType(d, FormExam)
+                                d.BeginInvoke(Sub()
+                                                  x.CheckBoxX2.Checked = True
+                                                  x.ButtonX2.PerformClick()
+                                              End Sub)
+                            ElseIf TypeOf d Is FormExamResult Or TypeOf d Is FormExamReport Then
+                                Dim lv = d.Controls.OfType(Of ListView)().Single()
+                                rows.AddRange(lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))))
+                                d.Close()
+                            Else
+                                Choose(d, pdf)
+                            End If
+                        End Sub
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        f.ButtonItem_Right.RaiseClick()
+        Assert.Contains("Q1,Which port does HTTPS use?,b,0,b," & lorvaDex.My.Resources.Resources.TEXT_MARK & ",", File.ReadAllText(Path.Combine(Host.Work, "eKitPath", "quiz.pdf.history.log")))
+        ' Taken once: the button shows the results again; then the history report.
+        f.ButtonItem_SelfTest.RaiseClick()
+        f.ButtonItem_ReportSelfTest.RaiseClick()
+        Dim mark = lorvaDex.My.Resources.Resources.TEXT_MARK
+        Assert.Equal(3, rows.Count)
+        Assert.Equal(rows(0), rows(1))
+        Assert.StartsWith("1|Which port does HTTPS use?|b|b|" & mark & "|", rows(0))
+        Assert.StartsWith("Q1|Which port does HTTPS use?|b|" & mark & "|", rows(2))
+        f.ButtonItem_CommentReport.RaiseClick()
+        ' The comment report's page (Mono's browser control shows nothing).
+        Assert.Equal(lorvaDex.My.Resources.Resources.TEXT_REPORT_TITLE & " - quiz.pdf", f.MdiChildren.OfType(Of FormWebBrowser)().Single().Text)
+    End Sub
+#End Region
+
 #Region "J40 participants and cost"
     <Fact>
     Public Sub ParticipantsAndCost()
