@@ -31,6 +31,12 @@ Public Class ServerJobTests
         End Using
     End Function
 
+    ' Chooses file in a file dialog.
+    Shared Sub PickFile(d As Form, file As String)
+        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        Press(d, CType(d.AcceptButton, Button))
+    End Sub
+
     ' Answers the course sign-in (Dialog1, then DialogLogin as who), the server choice, and message boxes (Yes or OK).
     Shared Sub SignIn(d As Form, who As String, Optional pick As String = "C001")
         Console.WriteLine("DLG " & d.GetType().Name & " " & d.Text & " " & String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
@@ -194,9 +200,8 @@ Public Class ServerJobTests
     Public Shared Sub AddedDocumentJoinsMeetingBody(f As lorvaDex.Form1)
         Dim extra = Path.Combine(Host.Work, "extra.pdf")
         File.Copy(Directory.GetFiles(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C002"), "*.pdf")(0), extra)
-        f.OpenFileDialog1.FileName = extra
         Host.OnDialog = Sub(d)
-                            If d.Text = "Add a document" Then Press(d, d.Controls.OfType(Of Button).First(Function(b) b.Text = "Open")) Else SignIn(d, "teacher", "C003")
+                            If d.GetType().Name = "DialogForm" Then PickFile(d, extra) Else SignIn(d, "teacher", "C003")
                         End Sub
         f.ButtonItem_AddDoc.RaiseClick()
         Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
@@ -307,6 +312,39 @@ Public Class ServerJobTests
         Assert.Equal(New Object() {"multi", True, True}, seen.Skip(3))
         Assert.Equal("N001", f.g_iesUserID)
         Assert.True(f.g_iesSucess)
+    End Sub
+
+    ' Job 8 without a course: saving a PDF from disk asks for the training company and the course, then stores the note under that course.
+    <Fact>
+    Public Sub SaveAsksForCourse()
+        Host.Run(GetType(ServerJobTests), NameOf(SaveAsksForCourseBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}})
+        Assert.Contains("Before the meeting", File.ReadAllText(Path.Combine(Host.ServerData(), "store", "T001", "C003", "agenda.pdf.xml")))
+    End Sub
+
+    Public Shared Sub SaveAsksForCourseBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.DialogLogin Then SignIn(d, "teacher") Else d.DialogResult = DialogResult.Cancel
+                        End Sub
+    End Sub
+
+    Public Shared Sub SaveAsksForCourseBody(f As lorvaDex.Form1)
+        Dim pdf = Path.Combine(Host.Work, "eKitPath", "agenda.pdf")
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C002", "agenda.pdf"), pdf)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then
+                                PickFile(d, pdf)
+                            ElseIf TypeOf d Is lorvaDex.FormSelTrCorp Then
+                                Press(d, CType(d, lorvaDex.FormSelTrCorp).ButtonX2)
+                            Else
+                                If TypeOf d Is lorvaDex.FormServerList Then seen.Add(CType(d, lorvaDex.FormServerList).ListViewEx1.Items.Count)
+                                SignIn(d, "teacher", "C003")
+                            End If
+                        End Sub
+        f.ButtonItem_New.RaiseClick()
+        CType(f.ActiveMdiChild, lorvaDex.FormDocument).RichTextBox1.Text = "Before the meeting"
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Equal(New Object() {4}, seen)
+        Assert.Equal("C003", f.g_courseid)
     End Sub
 
 End Class
