@@ -70,11 +70,13 @@ Public Class ServerJobTests
         End If
     End Sub
 
-    ' Job 3: the course kit chosen after the login downloads, unzips into the kit folder and opens; the enrolment is recorded.
+    ' Job 3: the course kit chosen after the login downloads, unzips into the kit folder and opens; the enrolment is recorded, and the exit withdraws it.
     <Fact>
     Public Sub CourseKitOpensAtStart()
         Host.Run(GetType(ServerJobTests), NameOf(CourseKitOpensAtStartBody))
-        Assert.Contains("S001,C001,101," & Today.ToString("yyyy/MM/dd") & ",1,", File.ReadAllText(Path.Combine(Host.ServerData(), "store", "attendance.txt")))
+        Dim att = File.ReadAllText(Path.Combine(Host.ServerData(), "store", "attendance.txt"))
+        Assert.Contains("S001,C001,101," & Today.ToString("yyyy/MM/dd") & ",1,", att)
+        Assert.Contains("S001,C001,101," & Today.ToString("yyyy/MM/dd") & ",2,", att)
     End Sub
 
     Public Shared Sub CourseKitOpensAtStartBody_Prepare(key As RegistryKey)
@@ -86,6 +88,8 @@ Public Class ServerJobTests
         Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
         Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C001", "intro.pdf")))
         Assert.Contains("slides.pdf", File.ReadAllText(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")))
+        Host.OnDialog = Sub(d) Press(d, CType(d, lorvaDex.DialogEnroll).Button_Exit)
+        f.ButtonItem_Exit.RaiseClick()
     End Sub
 
     ' Job 2 (and job 3 for a meeting): the meeting chosen at the start opens; Connect logs out and closes it, Connect again logs in and reopens it.
@@ -109,10 +113,10 @@ Public Class ServerJobTests
         Assert.Equal("Agenda", f.MdiChildren.Single().Text)
     End Sub
 
-    ' Job 4: Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp.
+    ' Job 4 (after a meeting start with its start page): Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp.
     <Fact>
     Public Sub ExitLeavesAndKeepsState()
-        Host.Run(GetType(ServerJobTests), NameOf(ExitLeavesAndKeepsStateBody), Meeting)
+        Host.Run(GetType(ServerJobTests), NameOf(ExitLeavesAndKeepsStateBody), New Dictionary(Of String, String)(Meeting) From {{"startpage_url", Host.ServerUrl & "start.html"}})
         Assert.Equal("false", Rest("isjoin", "UserID", "S001", "CourseID", "C002", "RoomID", "R2"))
     End Sub
 
@@ -122,6 +126,7 @@ Public Class ServerJobTests
 
     Public Shared Sub ExitLeavesAndKeepsStateBody(f As lorvaDex.Form1)
         Dim tmp = Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")
+        Assert.IsType(Of lorvaDex.FormWebBrowser)(f.MdiChildren(0))
         Assert.True(File.Exists(tmp))
         Assert.Equal("true", Rest("isjoin", "UserID", "S001", "CourseID", "C002", "RoomID", "R2"))
         f.WindowState = FormWindowState.Normal

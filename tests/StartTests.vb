@@ -41,4 +41,25 @@ Public Class StartTests
         Assert.Equal("127.0.0.1", CType(f.broadcast.Client.LocalEndPoint, Net.IPEndPoint).Address.ToString())
     End Sub
 
+    ' A configuration server that does not answer: the start says so and stops before the login.
+    <Fact>
+    Public Sub StartStopsWithoutConfigServer()
+        Host.Run(GetType(StartTests), NameOf(StartStopsWithoutConfigServerBody), New Dictionary(Of String, String) From {{"configserver_url", "http://127.0.0.1:1/ivserver3"}})
+    End Sub
+
+    Shared ReadOnly shown As New List(Of String)
+
+    Public Shared Sub StartStopsWithoutConfigServerBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d)
+                            shown.Add(d.GetType().Name)
+                            d.DialogResult = DialogResult.OK
+                        End Sub
+    End Sub
+
+    Public Shared Sub StartStopsWithoutConfigServerBody(f As lorvaDex.Form1)
+        Assert.Equal({"MessageBoxForm"}, shown.Distinct())
+        Assert.False(f.g_iesSucess)
+        Assert.Empty(f.MdiChildren)
+    End Sub
+
 End Class
