@@ -569,4 +569,67 @@ Public Class AnnotationTests
         Assert.Equal(Color.Blue.ToArgb(), lorvaDex.Common.convertPDFRgbColorToColor(CType(d.ha_annotation(free.ID), lorvaDex.iViewerPDFFreeTextAnnotation).TextColor).ToArgb())
     End Sub
 
+    ' ---- rules: the refusals and questions the tools rest on ----
+    <Fact>
+    Public Sub RefusalsAndQuestions()
+        Run(NameOf(RefusalsAndQuestionsBody))
+    End Sub
+
+    Private Shared Function MessageOf(d As Form) As String
+        Return CStr(d.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(d))
+    End Function
+
+    Public Shared Sub RefusalsAndQuestionsBody(f As lorvaDex.Form1)
+        Dim res = lorvaDex.My.Resources.Resources.ResourceManager
+        Dim d = Open(f)
+        Dim said As New List(Of String)
+        Dim answer As DialogResult = DialogResult.OK
+        Dim names As New Queue(Of String)({"", "my drawing", "drawing"})
+        Dim waiting As Boolean = False
+        Host.OnDialog = Sub(dlg)
+                            If TypeOf dlg Is lorvaDex.Dialog2 Then
+                                If waiting Then Return
+                                waiting = True
+                                CType(dlg, lorvaDex.Dialog2).TextBoxX1.Text = names.Dequeue()
+                                dlg.BeginInvoke(New Action(AddressOf CType(dlg, lorvaDex.Dialog2).ButtonX_OK.PerformClick))
+                            ElseIf dlg.GetType().Name = "MessageBoxForm" Then
+                                said.Add(MessageOf(dlg))
+                                waiting = False
+                                dlg.DialogResult = answer
+                            Else
+                                Choose(dlg, Path.Combine(Host.Work, "my pic.png"))
+                            End If
+                        End Sub
+        ' no selection: the menu says so
+        d.ToolStripMenuItem_Delete.PerformClick()
+        ' a picture path with a space is refused
+        File.WriteAllBytes(Path.Combine(Host.Work, "my pic.png"), {0})
+        f.ButtonItem_Picture.RaiseClick()
+        Assert.False(f.g_picturemode)
+        ' Dialog2 wants a name without spaces
+        f.ButtonItem_Paint.RaiseClick()
+        Assert.True(File.Exists(Path.Combine(f.g_screencapturepath, "drawing.png")))
+        ' no paint program
+        f.g_PaintPath = Path.Combine(Host.Work, "none.exe")
+        f.ButtonItem_Paint.RaiseClick()
+        Assert.Equal({res.GetString("MSG_ERROR_NOSELECT_ANNOTATIN"), res.GetString("MSG_ERROR_PICTURE2"), res.GetString("MSG_NAME_REQ"), res.GetString("MSG_SPACE_FILENAME_ERR"), res.GetString("MSG_ERR_PAINTTOOL")}, said)
+        ' clearing the page asks before it removes other people's annotations
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(d, 100, 700, 200, 600)
+        Annots(d).Add(New PDFRectangleAnnotation With {.PDFRectangle = New PDFRectangle(300, 300, 400, 400), .Author = "someone else"})
+        f.save_AnnotationInfo(0, d)
+        answer = DialogResult.Cancel
+        f.ButtonItem_Clear.RaiseClick()
+        Assert.Equal(2, Annots(d).Count)
+        answer = DialogResult.No
+        f.ButtonItem_Clear.RaiseClick()
+        Assert.Equal("someone else", Annots(d).Cast(Of PDFAnnotation).Single().Author)
+        Assert.Equal(res.GetString("MSG_CONF_DELALL"), said.Last())
+        ' the tablet closed without drawing leaves the page as it was
+        f.ButtonItem_PaintInLine.RaiseClick()
+        f.ButtonItem_Paint_Close.RaiseClick()
+        Assert.Equal(1, Annots(d).Count)
+        Assert.Empty(Application.OpenForms.OfType(Of lorvaDex.FormTablet)())
+    End Sub
+
 End Class
