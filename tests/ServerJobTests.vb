@@ -143,6 +143,25 @@ Public Class ServerJobTests
     Public Sub SavedNoteComesBackFromServer()
         Host.Run(GetType(ServerJobTests), NameOf(SavedNoteComesBackFromServerBody))
         Assert.Contains("Check the cable", File.ReadAllText(Directory.GetFiles(Path.Combine(Host.ServerData(), "store", "T001", "C001")).Single()))
+        Host.Run(GetType(ServerJobTests), NameOf(TeacherNoteReachesStudentBody))
+    End Sub
+
+    Public Shared Sub TeacherNoteReachesStudentBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student1")
+    End Sub
+
+    ' The course provider's set is public: a student's List shows it and restores it into the same document.
+    Public Shared Sub TeacherNoteReachesStudentBody(f As lorvaDex.Form1)
+        Dim doc = CType(f.MdiChildren.First(Function(c) c.Text = "Introduction"), lorvaDex.FormDocument)
+        doc.Activate()
+        Host.OnDialog = Sub(d)
+                            Dim l = CType(d, lorvaDex.FormServerList)
+                            l.ListViewEx1.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(5).Text = "Teacher Tanaka").Selected = True
+                            l.ToolStripMenuItem_Restore.PerformClick()
+                            d.DialogResult = DialogResult.Cancel
+                        End Sub
+        f.ButtonItem_List.RaiseClick()
+        Assert.Equal("Check the cable", doc.notes_text(0))
     End Sub
 
     Public Shared Sub SavedNoteComesBackFromServerBody_Prepare(key As RegistryKey)
