@@ -104,7 +104,13 @@ Public Class AnnotationTests
         f.ButtonItem_Underline.RaiseClick()
         Drag(d, 60, 650, 300, 640)
         Assert.Equal(3, Annots(d).Count)
+        ' the line colour of the ribbon recolours the selected underline
+        f.ButtonItem_EditHand.RaiseClick()
+        Dim u = Annots(d)(2).PDFRectangle
+        Click(d, (u.LLX + u.URX) / 2, (u.LLY + u.URY) / 2)
+        f.ColorPicker_Line.SelectedColor = Color.Green
         d = SaveAndReopen(f)
+        Assert.Equal(Color.Green.ToArgb(), Rgb(CType(Annots(d)(2), PDFUnderlineAnnotation).Color).ToArgb())
         Assert.Equal({PDFAnnotationType.Highlight, PDFAnnotationType.StrikeOut, PDFAnnotationType.Underline}, Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Type).ToArray())
         Assert.Equal(d.PdfPageView1.DefaultHighlightAnnotationColor.ToArgb(), Rgb(CType(Annots(d)(0), PDFHighlightAnnotation).Color).ToArgb())
         Assert.Equal(8, CType(Annots(d)(1), PDFTextMarkupAnnotation).QuadPoints.Length)
