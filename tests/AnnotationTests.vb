@@ -249,9 +249,12 @@ Public Class AnnotationTests
         f.ButtonItem_custom2.RaiseClick()
         f.ButtonItem_Stamp.RaiseClick()
         Click(d, 100, 400)
+        f.ButtonItem_Stamp3.RaiseClick()
+        Click(d, 300, 200)
         d = SaveAndReopen(f)
         Dim st = Annots(d).OfType(Of PDFStampAnnotation).ToList()
-        Assert.Equal(2, st.Count)
+        Assert.Equal(3, st.Count)
+        Assert.Equal("telnoNorStamp3", st(2).IconName)
         Assert.Equal(PDFStampAnnotationIcon.Draft, st(0).Icon)
         Assert.Equal("telnoNorStamp2", st(1).IconName)
         Near(100, st(1).PDFRectangle.LLX)
@@ -343,6 +346,9 @@ Public Class AnnotationTests
         Drag(d, 150, 650, 200, 650)
         Dim r = Annots(d).OfType(Of PDFRectangleAnnotation).Single()
         Near(150, r.PDFRectangle.LLX)
+        ' and drag its corner out to 300, 550
+        Drag(d, 249, 601, 300, 550)
+        Near(300, r.PDFRectangle.URX)
         ' properties
         Host.OnDialog = Sub(dlg)
                             Dim p = CType(dlg, lorvaDex.Form2)
@@ -362,6 +368,7 @@ Public Class AnnotationTests
         Assert.Null(d.selected_annotation)
         r = Annots(SaveAndReopen(f)).OfType(Of PDFRectangleAnnotation).Single()
         Near(150, r.PDFRectangle.LLX)
+        Near(550, r.PDFRectangle.LLY)
         Assert.Equal("edited", r.Contents)
         Assert.Equal(3, r.BorderWidth)
         Assert.Equal(Color.Blue.ToArgb(), Rgb(r.Color).ToArgb())
@@ -381,6 +388,15 @@ Public Class AnnotationTests
         f.ButtonItem_Ellipse.RaiseClick()
         Drag(d, 100, 400, 200, 300)
         f.ButtonItem_EditHand.RaiseClick()
+        ' undo of a property edit
+        Host.OnDialog = Sub(dlg)
+                            CType(dlg, lorvaDex.Form2).TextBox_Contents.Text = "changed"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        Click(d, 150, 650, 2)
+        Assert.Equal("changed", Annots(d)(0).Contents)
+        f.ButtonItem_Reset.RaiseClick()
+        Assert.Equal("", Annots(d)(0).Contents)
         Click(d, 150, 650)
         f.ButtonItem_Delete.RaiseClick()
         Assert.Equal(PDFAnnotationType.Ellipse, Annots(d).Cast(Of PDFAnnotation).Single().Type)
