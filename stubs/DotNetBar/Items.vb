@@ -71,6 +71,10 @@ Namespace DevComponents.DotNetBar
             Upd()
         End Sub
 
+        Public Overrides Function ToString() As String
+            Return Text
+        End Function
+
         ' Shows the new state; the bar is laid out again when the item appears or goes.
         Friend Overridable Sub Upd()
             If Tsi Is Nothing Then Return
