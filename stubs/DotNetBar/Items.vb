@@ -538,7 +538,7 @@ Namespace DevComponents.DotNetBar
         Inherits ControlItem
         Private ReadOnly _bar As New TrackBar With {.AutoSize = False, .Height = 24, .Width = 100, .TickStyle = TickStyle.None, .Maximum = 100, .Dock = DockStyle.Fill}
         Private ReadOnly _lbl As New Label With {.AutoSize = True, .Dock = DockStyle.Right, .TextAlign = ContentAlignment.MiddleLeft}
-        Private _value As Integer
+        Private _value As Integer, _setting As Boolean
         Public Event ValueChanged As EventHandler
 
         Public Sub New()
@@ -546,7 +546,7 @@ Namespace DevComponents.DotNetBar
             p.Controls.Add(_bar)
             p.Controls.Add(_lbl)
             Host = New FixedHost(p)
-            AddHandler _bar.ValueChanged, Sub() Value = _bar.Value
+            AddHandler _bar.ValueChanged, Sub() If Not _setting Then Value = _bar.Value
         End Sub
 
         Public Property Minimum As Integer
@@ -554,7 +554,10 @@ Namespace DevComponents.DotNetBar
                 Return _bar.Minimum
             End Get
             Set(value As Integer)
+                _setting = True
                 _bar.Minimum = value
+                _bar.Value = Math.Max(value, Math.Min(_bar.Maximum, _value))
+                _setting = False
             End Set
         End Property
 
@@ -563,7 +566,10 @@ Namespace DevComponents.DotNetBar
                 Return _bar.Maximum
             End Get
             Set(value As Integer)
+                _setting = True
                 _bar.Maximum = value
+                _bar.Value = Math.Max(_bar.Minimum, Math.Min(value, _value))
+                _setting = False
             End Set
         End Property
 
@@ -574,7 +580,9 @@ Namespace DevComponents.DotNetBar
             Set(value As Integer)
                 If value = _value Then Return
                 _value = value
+                _setting = True
                 _bar.Value = Math.Max(_bar.Minimum, Math.Min(_bar.Maximum, value))
+                _setting = False
                 RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
