@@ -210,9 +210,16 @@ Public Class AnnotationTests
         Drag(d, 100, 300, 250, 250)
         Type(d, "sticky three")
         Assert.Equal(3, Annots(d).Count)
+        ' the free text's properties
+        f.ButtonItem_Hand.RaiseClick()
+        Host.OnDialog = Sub(dlg)
+                            CType(dlg, lorvaDex.Form2).TextBox_Contents.Text = "free edited"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        Click(d, 175, 475, 2)
         d = SaveAndReopen(f)
         Dim texts = Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Contents).ToArray()
-        Assert.Equal({"note one", "free two", "sticky three"}, texts)
+        Assert.Equal({"note one", "free edited", "sticky three"}, texts)
         Near(250, Annots(d)(1).PDFRectangle.URX)
         Near(250, Annots(d)(2).PDFRectangle.LLY)
     End Sub
