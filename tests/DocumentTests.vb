@@ -519,6 +519,33 @@ Public Class DocumentTests
         Assert.Equal("notemountain", doc.notes_text(2).Trim())
     End Sub
 
+    ' FormDocument's annotation list shows the document's annotations and filters them by their text on Enter.
+    <Fact>
+    Public Sub AnnotationListFilters()
+        Run(NameOf(AnnotationListFiltersBody))
+    End Sub
+
+    Public Shared Sub AnnotationListFiltersBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        Dim v = doc.PdfPageView1
+        For Each t In {"apple pie", "pear tart"}
+            f.ButtonItem_Freetext.RaiseClick()
+            Drag(v, New Point(100, 300), New Point(200, 340))
+            Dim box = v.Controls.OfType(Of TextBox)().Single()
+            box.Text = t
+            Key(box, Keys.Escape)
+        Next
+        doc.TabControl1.SelectedTab = doc.TabItem2
+        Dim list = doc.ListViewEx_Annotation
+        Host.Pump(300)
+        Assert.Equal(2, list.VirtualListSize)
+        doc.TextBoxX_Fillter.Text = "pear"
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
+        Host.Pump(300)
+        Assert.Equal(1, list.VirtualListSize)
+        Assert.EndsWith("pear tart", list.Items(0).SubItems(1).Text)
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String, Optional answer As Boolean = True) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)

@@ -195,6 +195,32 @@ Namespace DevComponents.DotNetBar.Controls
         Inherits ListView
         Public ReadOnly Property Border As New ElementStyle
         Public Property DisabledBackColor As Color
+
+        Private _retrieving As Boolean
+
+        Protected Overrides Sub OnRetrieveVirtualItem(e As RetrieveVirtualItemEventArgs)
+            _retrieving = True
+            Try
+                MyBase.OnRetrieveVirtualItem(e)
+            Finally
+                _retrieving = False
+            End Try
+        End Sub
+
+        ' A size set while an item is asked for takes effect after the paint: Mono's painting keeps the count it started with.
+        Public Shadows Property VirtualListSize As Integer
+            Get
+                Return MyBase.VirtualListSize
+            End Get
+            Set(value As Integer)
+                If value = MyBase.VirtualListSize Then Return
+                If _retrieving AndAlso IsHandleCreated Then BeginInvoke(New Action(Of Integer)(AddressOf SetSize), value) Else SetSize(value)
+            End Set
+        End Property
+
+        Private Sub SetSize(value As Integer)
+            MyBase.VirtualListSize = value
+        End Sub
     End Class
 
     Public Class ProgressBarX
