@@ -371,4 +371,22 @@ Public Class ServerJobTests
         Assert.Equal("C003", f.g_courseid)
     End Sub
 
+    ' Job 3 on a plain course server: the room's course from control.xml, the sign-in with a name, the zipped PDFs unpacked with the kit password; the login comes with the first document.
+    <Fact>
+    Public Sub RoomCourseDownloads()
+        Host.Run(GetType(ServerJobTests), NameOf(RoomCourseDownloadsBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}})
+    End Sub
+
+    Public Shared Sub RoomCourseDownloadsBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.Dialog1 Then CType(d, lorvaDex.Dialog1).TextBox_Name.Text = "Guest Ito"
+                            SignIn(d, "student1")
+                        End Sub
+    End Sub
+
+    Public Shared Sub RoomCourseDownloadsBody(f As lorvaDex.Form1)
+        Assert.Equal({"C001", "R1", "S001"}, {f.g_courseid, f.my_room, f.g_iesUserID})
+        Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+    End Sub
+
 End Class
