@@ -50,7 +50,7 @@ Public Class MeetingTests
         Return Application.OpenForms.OfType(Of T)().LastOrDefault()
     End Function
 
-    ' What message boxes said (and were answered Yes).
+    ' What message boxes said (Mono's message box keeps its text in a field); each was answered Yes.
     Shared ReadOnly said As New List(Of String)
 
     ' Answers each showing of a dialog of type T once with act (posted, so the dialog runs its modal loop), a message box with Yes.
@@ -58,7 +58,7 @@ Public Class MeetingTests
         Dim seen As New HashSet(Of Form)
         Host.OnDialog = Sub(d)
                             If d.GetType().Name = "MessageBoxForm" Then
-                                said.Add(String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                said.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d)))
                                 d.DialogResult = DialogResult.Yes
                             ElseIf TypeOf d Is T AndAlso seen.Add(d) Then
                                 d.BeginInvoke(act, d)
@@ -243,8 +243,13 @@ Public Class MeetingTests
         Send(f, "S001", "pooling_response,2,2," & B64("Student Sato") & ",5," & f.my_ipaddr & ",R1,")
         Send(f, "S002", "pooling_response,2,1," & B64("Student Suzuki") & ",7," & f.my_ipaddr & ",R1,")
         Send(f, "S002", "pooling_response,2,9," & B64("Student Suzuki") & ",8," & f.my_ipaddr & ",R1,")
-        Dim graph = Wait(Function() If(f.response_count = 2, Open(Of FormQGraph)(), Nothing))
-        Host.Pump(500)
+        ' Answers to another asker or in another room are not counted.
+        Send(f, "S002", "pooling_response,2,1," & B64("Student Suzuki") & ",8,10.0.0.9,R1,")
+        Send(f, "S002", "pooling_response,2,1," & B64("Student Suzuki") & ",8," & f.my_ipaddr & ",R2,")
+        ' The relay keeps the order: once this message shows, the answers before it are in.
+        Send(f, "S002", "control-msg," & B64("done") & ",R1,")
+        Wait(Function() Open(Of FormMessage)())
+        Dim graph = Open(Of FormQGraph)()
         Assert.Equal({1, 1}, {f.response_select(1), f.response_select(2)})
         Assert.Equal("2", graph.LabelX1.Text)
         Assert.Equal(2, graph.ListViewEx1.Items.Count)
@@ -280,6 +285,59 @@ Public Class MeetingTests
         Dim reply = Wait(Function() Queue(f, "T001").Split(CChar(vbLf)).FirstOrDefault(Function(l) l.StartsWith("pooling_response")))
         Assert.Equal({"Which port?", "443"}, {asked.Labelx_Question.Text, asked.CheckBoxX2.Text})
         Assert.Matches("^pooling_response,2,2," & B64("Student Sato") & ",\d+,10\.0\.0\.9,R1,$", reply)
+    End Sub
+    ' A question and two choices are needed before anything is sent.
+    <Fact>
+    Public Sub QuizNeedsQuestionAndTwoChoices()
+        Host.Run(GetType(MeetingTests), NameOf(QuizRulesBody), Teacher)
+    End Sub
+
+    Public Shared Sub QuizRulesBody_Prepare(key As RegistryKey)
+        SignInTeacher(key)
+    End Sub
+
+    Public Shared Sub QuizRulesBody(f As Form1)
+        Join(f, "S001")
+        said.Clear()
+        Answer(Of FormQuize)(Sub(d)
+                                 d.Button_Send.PerformClick()
+                                 d.TextBox_Question.Text = "Which port?"
+                                 d.Controls.OfType(Of TextBox)().First(Function(b) b IsNot d.TextBox_Question).Text = "80"
+                                 d.Button_Send.PerformClick()
+                                 d.Close()
+                             End Sub)
+        f.ButtonItem_QuizeWiz.RaiseClick()
+        Assert.Equal(2, said.Count)
+        Assert.Contains(lorvaDex.My.Resources.Resources.MSG_TITLE_REQ, said(0))
+        Assert.Contains(lorvaDex.My.Resources.Resources.MSG_ERR_ADD_MUST2, said(1))
+        Assert.Equal("", Queue(f, "S001"))
+    End Sub
+
+    ' Quizzes and messages for another room are not shown; a quiz left unanswered closes when its time is up and sends nothing.
+    <Fact>
+    Public Sub StudentSeesOwnRoomOnlyAndQuizTimesOut()
+        Host.Run(GetType(MeetingTests), NameOf(StudentRulesBody))
+    End Sub
+
+    Public Shared Sub StudentRulesBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    Public Shared Sub StudentRulesBody(f As Form1)
+        Host.Pump(1500)
+        Join(f, "T001")
+        said.Clear()
+        Answer(Of FormQResponse)(Sub(d) Return)
+        Send(f, "T001", "control-msg," & B64("for R2") & ",R2,")
+        Send(f, "T001", "pooling," & B64("R2?") & ",2,30," & B64("a") & "," & B64("b") & ",0,10.0.0.9," & B64("T") & ",R2,")
+        Send(f, "T001", "pooling," & B64("Quick?") & ",2,2," & B64("a") & "," & B64("b") & ",0,10.0.0.9," & B64("T") & ",R1,")
+        Wait(Function() said.FirstOrDefault())
+        Assert.Contains(lorvaDex.My.Resources.Resources.TEXT_OVERTIME, said(0))
+        Send(f, "T001", "control-msg," & B64("for R1") & ",R1,")
+        Assert.Equal("for R1", Wait(Function() Open(Of FormMessage)()).TextBox1.Text)
+        Assert.Single(Application.OpenForms.OfType(Of FormMessage)())
+        Assert.Null(Open(Of FormQResponse)())
+        Assert.Equal("", Queue(f, "T001"))
     End Sub
 #End Region
 
@@ -455,6 +513,12 @@ Public Class MeetingTests
         Dim m = Message.Create(f.Handle, &H312, IntPtr.Zero, New IntPtr((Keys.F12 << 16) Or Form1.KeyModifiers.Alt))
         GetType(Form).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {m})
         Assert.Single(Directory.GetFiles(folder, "capture*.png"))
+        ' No capture folder: the error is told.
+        Directory.Delete(folder, True)
+        said.Clear()
+        Answer(Of Form)(Nothing)
+        f.ButtonItem_ScreenShot.RaiseClick()
+        Assert.StartsWith(lorvaDex.My.Resources.Resources.MSG_CAPTURE_ERR, said.Single())
     End Sub
 #End Region
 
