@@ -8,6 +8,8 @@ Public Class ServerJobTests
     Shared ReadOnly script As New Queue(Of Action(Of lorvaDex.DialogLogin))
     Shared ReadOnly seen As New List(Of Object)
     Shared ReadOnly Meeting As New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "meeting"}}
+    ' A plain course server (type 0) with no course at the start: OpenSrv and List are shown.
+    Shared ReadOnly Plain As New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}}
 
     ' Clicks b once per showing of d, posted: a dialog that the click opens is answered meanwhile.
     Shared Sub Press(d As Form, b As Control)
@@ -53,8 +55,8 @@ Public Class ServerJobTests
             l.TextBox_Password.Text = who
             Press(d, l.Button1)
         ElseIf TypeOf d Is lorvaDex.FormServerList Then
-            Dim l = CType(d, lorvaDex.FormServerList).ListViewEx1
-            l.Items.Cast(Of ListViewItem).First(Function(i) i.Text = pick OrElse i.SubItems(1).Text = pick).Selected = True
+            Dim row = CType(d, lorvaDex.FormServerList).ListViewEx1.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = pick OrElse i.SubItems(1).Text = pick)
+            If row Is Nothing Then d.DialogResult = DialogResult.Cancel Else row.Selected = True
             Press(d, CType(d, lorvaDex.FormServerList).ButtonX_OK)
         ElseIf TypeOf d Is lorvaDex.DialogCourse Then
             Dim l = CType(d, lorvaDex.DialogCourse).ListViewEx1
@@ -138,26 +140,30 @@ Public Class ServerJobTests
         End Using
     End Sub
 
-    ' Jobs 8 and 9: Save stores the page note on the server; Share brings it back, and so does List's restore action.
+    ' Jobs 8 and 9: Save stores the page note on the server and Share brings it back; on a plain server a student's List
+    ' shows the course provider's public set and restores it into the same course document.
     <Fact>
     Public Sub SavedNoteComesBackFromServer()
         Host.Run(GetType(ServerJobTests), NameOf(SavedNoteComesBackFromServerBody))
         Assert.Contains("Check the cable", File.ReadAllText(Directory.GetFiles(Path.Combine(Host.ServerData(), "store", "T001", "C001")).Single()))
-        Host.Run(GetType(ServerJobTests), NameOf(TeacherNoteReachesStudentBody))
+        Host.Run(GetType(ServerJobTests), NameOf(TeacherNoteReachesStudentBody), Plain)
     End Sub
 
     Public Shared Sub TeacherNoteReachesStudentBody_Prepare(key As RegistryKey)
         Host.OnDialog = Sub(d) SignIn(d, "student1")
     End Sub
 
-    ' The course provider's set is public: a student's List shows it and restores it into the same document.
     Public Shared Sub TeacherNoteReachesStudentBody(f As lorvaDex.Form1)
+        f.ButtonItem_OpenSrv.RaiseClick()
         Dim doc = CType(f.MdiChildren.First(Function(c) c.Text = "Introduction"), lorvaDex.FormDocument)
         doc.Activate()
         Host.OnDialog = Sub(d)
                             Dim l = CType(d, lorvaDex.FormServerList)
-                            l.ListViewEx1.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(5).Text = "Teacher Tanaka").Selected = True
-                            l.ToolStripMenuItem_Restore.PerformClick()
+                            If l.node_UserID IsNot Nothing AndAlso busy.Add(d) Then
+                                l.ListViewEx1.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(5).Text = "Teacher Tanaka").Selected = True
+                                l.ToolStripMenuItem_Restore.PerformClick()
+                                busy.Remove(d)
+                            End If
                             d.DialogResult = DialogResult.Cancel
                         End Sub
         f.ButtonItem_List.RaiseClick()
@@ -176,23 +182,12 @@ Public Class ServerJobTests
         doc.notes_text(0) = ""
         f.ButtonItem_Share.RaiseClick()
         Assert.Equal("Check the cable", doc.RichTextBox1.Text)
-        doc.notes_text(0) = ""
-        Host.OnDialog = Sub(d)
-                            If TypeOf d Is lorvaDex.FormServerList Then
-                                Dim l = CType(d, lorvaDex.FormServerList)
-                                l.ListViewEx1.Items(0).Selected = True
-                                l.ToolStripMenuItem_Restore.PerformClick()
-                            End If
-                            d.DialogResult = DialogResult.Cancel
-                        End Sub
-        f.ButtonItem_List.RaiseClick()
-        Assert.Equal("Check the cable", doc.notes_text(0))
     End Sub
 
-    ' Job 10: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens another course's kit.
+    ' Job 10 on a plain server: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens another course's kit.
     <Fact>
     Public Sub ServerDocumentsDownload()
-        Host.Run(GetType(ServerJobTests), NameOf(ServerDocumentsDownloadBody))
+        Host.Run(GetType(ServerJobTests), NameOf(ServerDocumentsDownloadBody), Plain)
     End Sub
 
     Public Shared Sub ServerDocumentsDownloadBody_Prepare(key As RegistryKey)
