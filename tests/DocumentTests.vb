@@ -37,7 +37,7 @@ Public Class DocumentTests
     End Sub
 
 
-    ' Job 5: drag and drop and the recent-file buttons; a file already open is activated, a missing one reported, none listed twice.
+    ' Job 5: drag and drop and the recent-file buttons; a file already open is activated, a missing one or a name not single-byte reported, none listed twice.
     <Fact>
     Public Sub RecentAndDroppedFilesOpen()
         Run(NameOf(RecentAndDroppedFilesOpenBody))
@@ -55,6 +55,16 @@ Public Class DocumentTests
                         End Sub
         f.ButtonItem_File1.RaiseClick()
         Assert.NotNull(shown)
+        ' New refuses a name that is not single-byte.
+        shown = Nothing
+        Dim wide As String = Path.Combine(Host.Work, "eKitPath", "資料.pdf")
+        File.Copy(Copy("slides.pdf"), wide)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then Choose(d, wide) Else shown = Message(d) : d.DialogResult = DialogResult.OK
+                        End Sub
+        f.ButtonItem_New.RaiseClick()
+        Assert.NotNull(shown)
+        Assert.Empty(f.MdiChildren)
         ' A file outside the temp folder goes into the recent list (tests/data, opened only).
         Dim book As String = Path.Combine(Host.Root, "tests", "data", "book.pdf")
         Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {book}), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
