@@ -195,6 +195,47 @@ Public Class SyncTests
         WaitFor(Function() d.PdfPageView1.PageNumber = 1 And d.PdfDocument1.Pages(1).Annotations.Count = 1, "page and rectangle from the teacher")
     End Sub
 
+    ''' <summary>A server before version 3: the student polls (Timer2); tab, full screen, note, lock and unlock, server message.</summary>
+    <Fact>
+    Public Sub StudentPollsOlderServer()
+        Dim conf = Path.Combine(Host.ServerData(), "autoconfig.txt"), text = File.ReadAllText(conf)
+        File.WriteAllText(conf, text.Replace("version=3", "version=2"))
+        Try
+            Host.Run(GetType(SyncTests), NameOf(StudentPollsBody))
+        Finally
+            File.WriteAllText(conf, text)
+        End Try
+    End Sub
+
+    Public Shared Sub StudentPollsBody_Prepare(key As Microsoft.Win32.RegistryKey)
+        SignIn("student2")
+    End Sub
+
+    Public Shared Sub StudentPollsBody(f As lorvaDex.Form1)
+        Assert.True(f.Timer2.Enabled)
+        WaitFor(Function() f.g_messagefirst, "the first poll (it resets the queue)")
+        Dim docs = f.MdiChildren.OfType(Of lorvaDex.FormDocument)().ToArray(), other = docs.First(Function(x) x IsNot f.ActiveMdiChild)
+        Send(f, "control-tab," & other.PdfFileName & ",R1,")
+        WaitFor(Function() f.ActiveMdiChild Is other, "tab")
+        Send(f, "control-fullscreen," & other.PdfFileName & ",R1,")
+        WaitFor(Function() Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any(), "full screen")
+        Send(f, "control-normalscreen,R1,")
+        WaitFor(Function() Not Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any(), "normal screen")
+        Send(f, "note_text," & lorvaDex.Common.EncodeBase64("<<teacher>>" & vbCrLf & "read page 1") & "," & other.PdfFileName & ",0,R1,")
+        WaitFor(Function() other.RichTextBox1.Text.Contains("read page 1"), "note")
+        Send(f, "control-lockon," & lorvaDex.Common.EncodeBase64("pw") & ",R1,")
+        WaitFor(Function() Not f.Visible, "lock")
+        Send(f, "control-lockoff,R1,")
+        WaitFor(Function() f.Visible, "unlock")
+        Dim shown As String = Nothing
+        Host.OnDialog = Sub(d)
+                            shown = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                            d.DialogResult = DialogResult.OK
+                        End Sub
+        Send(f, "message,class starts")
+        WaitFor(Function() shown = "message,class starts", "server message")
+    End Sub
+
     Public Shared Sub StudentFollowsBody_Prepare(key As Microsoft.Win32.RegistryKey)
         SignIn("student1")
     End Sub
