@@ -94,7 +94,7 @@ Public Class DocumentTests
         doc.RichTextBox1.Text = "second note"
         Assert.True(f.ButtonItem_QuickSave.Enabled)
         Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.None)
-        f.ButtonItem_Save.RaiseClick()
+        f.ButtonItem_QuickSave.RaiseClick()
         Assert.False(f.ButtonItem_QuickSave.Enabled)
         Dim xml As String = Path.Combine(Host.Work, "eKitPath", "book.xml")
         Assert.Contains(">second note</telnoNorView_Notes>", File.ReadAllText(xml))
@@ -260,6 +260,10 @@ Public Class DocumentTests
         Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
         Assert.Equal(2, v.PageNumber)
         Assert.False(f.ButtonItem_Right.Enabled)
+        ' The page box takes digits only; a number past the end shows the last page and stays.
+        Dim letter As New KeyPressEventArgs("x"c)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TextBoxItem_currpage.TextBox, {letter})
+        Assert.True(letter.Handled)
         f.TextBoxItem_currpage.Text = "9"
         Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
         Assert.Equal({"2", "3"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
