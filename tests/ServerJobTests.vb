@@ -7,6 +7,7 @@ Public Class ServerJobTests
     Shared ReadOnly busy As New HashSet(Of Form)
     Shared ReadOnly script As New Queue(Of Action(Of lorvaDex.DialogLogin))
     Shared ReadOnly seen As New List(Of Object)
+    Shared ReadOnly said As New List(Of String)
     Shared ReadOnly Meeting As New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "meeting"}}
     ' A plain course server (type 0) with no course at the start: OpenSrv and List are shown.
     Shared ReadOnly Plain As New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}}
@@ -41,7 +42,6 @@ Public Class ServerJobTests
 
     ' Answers the course sign-in (Dialog1, then DialogLogin as who), the server choice, and message boxes (Yes or OK).
     Shared Sub SignIn(d As Form, who As String, Optional pick As String = "C001")
-        Console.WriteLine("DLG " & d.GetType().Name & " " & d.Text & " " & String.Join("|", d.Controls.Cast(Of Control).Select(Function(c) c.Text)))
         If TypeOf d Is lorvaDex.DialogServer Then
             CType(d, lorvaDex.DialogServer).ListBox1.SelectedIndex = 0
             d.DialogResult = DialogResult.OK
@@ -66,6 +66,7 @@ Public Class ServerJobTests
             Dim n = CType(d, lorvaDex.DialogEnroll)
             Press(d, If(n.Button_Enter.Enabled, n.Button_Enter, n.Button_Cancel))
         ElseIf d.GetType().Name = "MessageBoxForm" Then
+            If Not busy.Contains(d) Then said.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)))
             Press(d, d.Controls.OfType(Of Button).OrderBy(Function(b) If(b.Text = "Yes", 0, 1)).First())
         Else
             d.DialogResult = DialogResult.Cancel
@@ -366,7 +367,7 @@ Public Class ServerJobTests
         Assert.Equal("C003", f.g_courseid)
     End Sub
 
-    ' Job 3 on a plain course server: the room's course from control.xml, the sign-in with a name, the zipped PDFs unpacked with the kit password; the login comes with the first document.
+    ' Job 3 on a plain course server: the room's course from control.xml, the sign-in with a name (a blank one is refused), the zipped PDFs unpacked with the kit password; the login comes with the first document.
     <Fact>
     Public Sub RoomCourseDownloads()
         Host.Run(GetType(ServerJobTests), NameOf(RoomCourseDownloadsBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}})
@@ -374,14 +375,42 @@ Public Class ServerJobTests
 
     Public Shared Sub RoomCourseDownloadsBody_Prepare(key As RegistryKey)
         Host.OnDialog = Sub(d)
-                            If TypeOf d Is lorvaDex.Dialog1 Then CType(d, lorvaDex.Dialog1).TextBox_Name.Text = "Guest Ito"
+                            If TypeOf d Is lorvaDex.Dialog1 AndAlso Not busy.Contains(d) Then
+                                CType(d, lorvaDex.Dialog1).TextBox_Name.Text = If(said.Count = 0, " ", "Guest Ito")
+                            End If
                             SignIn(d, "student1")
                         End Sub
     End Sub
 
     Public Shared Sub RoomCourseDownloadsBody(f As lorvaDex.Form1)
+        Assert.Single(said)
         Assert.Equal({"C001", "R1", "S001"}, {f.g_courseid, f.my_room, f.g_iesUserID})
         Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+    End Sub
+
+    ' Sign-in errors: a meeting sign-in cancelled locks the document tools; a refused document server says why and opens nothing.
+    <Fact>
+    Public Sub SignInErrors()
+        Host.Run(GetType(ServerJobTests), NameOf(SignInCancelledBody), Meeting)
+        Host.Run(GetType(ServerJobTests), NameOf(DocumentServerRefusesBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}, {"password", "wrong"}})
+    End Sub
+
+    Public Shared Sub SignInCancelledBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) d.DialogResult = DialogResult.Cancel
+    End Sub
+
+    Public Shared Sub SignInCancelledBody(f As lorvaDex.Form1)
+        Assert.False(f.ButtonItem_New.Enabled Or f.ButtonItem_RefDoc.Enabled Or f.g_iesSucess)
+        Assert.Empty(f.MdiChildren)
+    End Sub
+
+    Public Shared Sub DocumentServerRefusesBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student1")
+    End Sub
+
+    Public Shared Sub DocumentServerRefusesBody(f As lorvaDex.Form1)
+        Assert.StartsWith(lorvaDex.My.Resources.Resources.MSG_ERR_EKITSERVER1, said.Single())
+        Assert.Empty(f.MdiChildren)
     End Sub
 
 End Class
