@@ -234,6 +234,14 @@ Public Class SyncTests
                         End Sub
         Send(f, "message,class starts")
         WaitFor(Function() shown = "message,class starts", "server message")
+        ' With "no receive" checked nothing is polled; the OA board button fetches the room's last control.
+        f.CheckBoxItem_NoRecive.Checked = True
+        Dim first = docs.First(Function(x) x IsNot other)
+        Send(f, "control-tab," & first.PdfFileName & ",R1,")
+        Host.Pump(2500)
+        Assert.Same(other, f.ActiveMdiChild)
+        f.ButtonItem_OABoard.RaiseClick()
+        Assert.Same(first, f.ActiveMdiChild)
     End Sub
 
     Public Shared Sub StudentFollowsBody_Prepare(key As Microsoft.Win32.RegistryKey)
