@@ -32,7 +32,7 @@ Partial Public Class Form1
         ' Sharing needs both admin rights and the sync box. A form titled as the share page always
         ' shares, whatever those settings are.
         Dim syncFlag As Boolean = viewer_admin And CheckBoxItem_Sync.Checked
-        If Me.Text = My.Resources.TEXT_SHAREPAGE Then syncFlag = True
+        If newForm.Text = My.Resources.TEXT_SHAREPAGE Then syncFlag = True
         AfterAnnotation(e.Annotation, syncFlag, newForm)
 
         newForm.ha_annotation_indexid.Add(e.Annotation.ID, e.Annotation.ID)
