@@ -162,6 +162,35 @@ Public Class MeetingTests
         Send(f, "T001", "control-shared-whitepage,R1,")
         Wait(Function() f.MdiChildren.OfType(Of FormDocument)().FirstOrDefault(Function(d) d.FileName.EndsWith("_whiteshare.pdf")))
     End Sub
+    ' The meeting's shared page (kept on the server) opens at the start; what a student draws on it goes to everyone.
+    <Fact>
+    Public Sub StudentDrawsOnSharedPage()
+        Dim store = Path.Combine(Host.ServerData(), "store", "T001", "C001")
+        Directory.CreateDirectory(store)
+        File.WriteAllText(Path.Combine(store, "C001_whiteshare.xml"), "<telnoNorView_View FileName=""C001_whiteshare.pdf"" Title=""" & lorvaDex.My.Resources.Resources.TEXT_SHAREPAGE & """ PageCount=""1"" />")
+        Host.Run(GetType(MeetingTests), NameOf(SharedPageBody), Meeting)
+    End Sub
+
+    Public Shared Sub SharedPageBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    Public Shared Sub SharedPageBody(f As Form1)
+        Join(f, "T001")
+        Dim doc = f.MdiChildren.OfType(Of FormDocument)().Single(Function(d) d.Text = lorvaDex.My.Resources.Resources.TEXT_SHAREPAGE)
+        f.TabStrip1.SelectedTabIndex = Array.IndexOf(f.MdiChildren, doc)
+        f.ButtonItem_Rectangle.RaiseClick()
+        Dim v = doc.PdfPageView1
+        Dim a = v.ConvertPDFPointToScreenPoint(New O2S.Components.PDFView4NET.PDFPoint(100, 700)), b = v.ConvertPDFPointToScreenPoint(New O2S.Components.PDFView4NET.PDFPoint(200, 600))
+        For Each m In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+            Dim p = If(m = "OnMouseDown", a, b)
+            v.GetType().GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(v, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+        Next
+        Assert.Equal(1, doc.PdfDocument1.Pages(0).Annotations.Count)
+        Dim sent = Queue(f, "T001")
+        Assert.StartsWith("annotation-rectangle," & B64("Student Sato"), sent)
+        Assert.Contains("C001_whiteshare.pdf", sent)
+    End Sub
 #End Region
 
 #Region "J36 messages"
