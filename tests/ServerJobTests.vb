@@ -106,6 +106,7 @@ Public Class ServerJobTests
     End Sub
 
     Public Shared Sub ConnectLogsOutAndInBody(f As lorvaDex.Form1)
+        Assert.Equal(lorvaDex.My.Resources.Resources.TEXT_MEETING, f.RibbonTabItem_Admin.Text)
         Assert.Equal({"S002", "C002", "R2"}, {f.g_iesUserID, f.g_courseid, f.my_room})
         Assert.Equal("Agenda", f.MdiChildren.Single().Text)
         f.ButtonItem_Connect.RaiseClick()
@@ -141,7 +142,7 @@ Public Class ServerJobTests
         End Using
     End Sub
 
-    ' Jobs 8 and 9: Save stores the page note on the server and Share brings it back; on a plain server a student's List
+    ' Jobs 8 and 9: Save stores the page note on the server and Share brings it back (replacing the newer annotation, as DialogSync was told); on a plain server a student's List
     ' shows the course provider's public set and restores it into the same course document.
     <Fact>
     Public Sub SavedNoteComesBackFromServer()
@@ -181,8 +182,15 @@ Public Class ServerJobTests
         f.ButtonItem_Save.RaiseClick()
         doc.RichTextBox1.Text = ""
         doc.notes_text(0) = ""
+        doc.PdfDocument1.Pages(0).Annotations.Add(New O2S.Components.PDFView4NET.Annotations.PDFTextAnnotation With {.Author = "Teacher Tanaka"})
+        Host.OnDialog = Sub(d)
+                            Dim k = CType(d, lorvaDex.DialogSync)
+                            k.CheckBoxX1.Checked = False
+                            Press(d, k.ButtonX_OK)
+                        End Sub
         f.ButtonItem_Share.RaiseClick()
         Assert.Equal("Check the cable", doc.RichTextBox1.Text)
+        Assert.Empty(doc.PdfDocument1.Pages(0).Annotations)
     End Sub
 
     ' Job 10 on a plain server: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens another course's kit.
