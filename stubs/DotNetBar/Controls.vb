@@ -109,7 +109,7 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class TextBoxDropDown
         Inherits UserControl
         Private ReadOnly _box As New TextBox With {.Dock = DockStyle.Fill}
-        Private ReadOnly _btn As New Button With {.Dock = DockStyle.Right, .Width = 24, .Visible = False}
+        Private ReadOnly _btn As New Button With {.Dock = DockStyle.Right, .Width = 28, .Visible = False}
         Public ReadOnly Property BackgroundStyle As New ElementStyle
         Public ReadOnly Property ButtonClear As New InputButtonSettings
         Public ReadOnly Property ButtonCustom As New InputButtonSettings
