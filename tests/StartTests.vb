@@ -62,4 +62,19 @@ Public Class StartTests
         Assert.Empty(f.MdiChildren)
     End Sub
 
+    ' Auto-configuration with several servers: the one picked in DialogServer configures the viewer type and its ribbon.
+    <Fact>
+    Public Sub StartConfiguresFromPickedServer()
+        Host.Run(GetType(StartTests), NameOf(StartConfiguresFromPickedServerBody), New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "pick"}})
+    End Sub
+
+    Public Shared Sub StartConfiguresFromPickedServerBody_Prepare(key As RegistryKey)
+        StartConfiguresFromServerBody_Prepare(key)
+    End Sub
+
+    Public Shared Sub StartConfiguresFromPickedServerBody(f As lorvaDex.Form1)
+        Assert.Equal(lorvaDex.Form1.ViewerType.Meeting, f.g_viewertype)
+        Assert.Equal(lorvaDex.My.Resources.Resources.TEXT_MEETING, f.RibbonTabItem_Admin.Text)
+    End Sub
+
 End Class

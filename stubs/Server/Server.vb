@@ -565,14 +565,15 @@ Module Server
     End Sub
 #End Region
 
-    ' folder: the first folder of the path; settings.txt "autoconfig.<folder>" adds its keys to that folder's autoconfig.php.
+    ' folder: the first folder of the path; settings.txt "autoconfig.<folder>" adds its keys to that folder's autoconfig.php,
+    ' "autolist.<folder>,host/path,name" lists the servers of its autolist.php.
     Function PathReply(name As String, q As NameValueCollection, form As NameValueCollection, parts As List(Of Part), folder As String) As Object
         Select Case name
             Case "autoconfig.php"
                 Dim own = Setting("autoconfig." & folder)
                 Return String.Join("|", Rows("autoconfig.txt").Select(Function(r) String.Join(",", r).Replace("{base}", baseUrl))) & If(own = "", "", "|" & own)
             Case "autolist.php"
-                Return String.Join("|", {"version=" & Setting("serverversion")}.Concat(Rows("settings.txt").Where(Function(r) r(0) = "autolist").Select(Function(r) r(1) & ";" & r(2))))
+                Return String.Join("|", {"version=" & Setting("serverversion")}.Concat(Rows("settings.txt").Where(Function(r) r(0) = "autolist." & folder).Select(Function(r) r(1).Replace("{host}", baseUrl.Substring(7)) & ";" & r(2))))
             Case "clientconfig.php"
                 Dim x = Fields(form("xml"))
                 If UserRow(x("UserID") & "") Is Nothing Then Return ""
