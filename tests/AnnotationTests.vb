@@ -456,6 +456,10 @@ Public Class AnnotationTests
         Mouse(pb, "OnMouseDown", New Point(20, 20))
         Mouse(pb, "OnMouseMove", New Point(120, 80))
         Mouse(pb, "OnMouseUp", New Point(120, 80))
+        f.ButtonItem_Paint_Text.RaiseClick()
+        f.TextBoxItem_Text.Text = "HI"
+        f.ComboBoxItem_Paint_FontSize.SelectedIndex = 5
+        Mouse(pb, "OnMouseDown", New Point(200, 100))
         f.ButtonItem_Paint_Close.RaiseClick()
         Assert.Empty(Application.OpenForms.OfType(Of lorvaDex.FormTablet)())
         Dim st = Annots(d).OfType(Of PDFStampAnnotation).Single()
@@ -465,6 +469,7 @@ Public Class AnnotationTests
         Dim img = CType(st.Appearance, PDFImageAppearance).Image
         Assert.Equal(pb.Width, img.Width)
         Assert.Equal(Color.Black.ToArgb(), img.GetPixel(70, 50).ToArgb())
+        Assert.Contains(Enumerable.Range(200, 40).SelectMany(Function(x) Enumerable.Range(100, 30).Select(Function(y) img.GetPixel(x, y).A)), Function(a) a > 0)
     End Sub
 
     ' ---- FormDocument: the annotation's context menu and the Delete key ----
