@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "control-msg", "control-lockon"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "control-msg", "control-lockon"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -112,16 +112,30 @@ Public Class SyncTests
         f.ButtonItem_Pointer.RaiseClick()
         Drag(v, 300, 300, 300, 300)
         f.ButtonItem_EditHand.RaiseClick()
+        ' The other zoom, layout and view buttons; full screen (left with Escape); another tab.
+        f.ButtonItem_Pagelayout.RaiseClick()
+        f.ButtonItem_PageLayout_100.RaiseClick()
+        f.ButtonItem_Layout1.RaiseClick()
+        f.ButtonItem_ViewPdf.RaiseClick()
+        Dim escaped = False
+        Host.OnDialog = Sub(full)
+                            If escaped Or Not TypeOf full Is lorvaDex.FormFull Then Return
+                            escaped = True
+                            full.BeginInvoke(New Action(Sub() GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(full, {New KeyEventArgs(Keys.Escape)})))
+                        End Sub
+        f.ButtonItem_FullScreen.RaiseClick()
+        f.TabStrip1.SelectedTabIndex = 0
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TabStrip1, {EventArgs.Empty})
         f.TextBoxItem_Msg.Text = "hello"
         f.ButtonItem_SendMsg.RaiseClick()
         f.TextBoxItem_LockPass.Text = "pw"
         f.CheckBoxItem_Lock.Checked = True
         f.CheckBoxItem_Lock.RaiseClick()
         f.ButtonItem_recaction.RaiseClick()
-        ' The record holds each sent line (the lock without its password).
+        ' The record holds each sent line (the lock without its password; the full-screen window records nothing).
         Dim rec = File.ReadAllLines(Path.Combine(Host.Work, "rec.txt")).Select(Function(l) l.Split("|"c)).ToArray()
         Assert.All(rec, Sub(r) Assert.Equal("0", r(1)))
-        Assert.Equal(Kinds, rec.Select(Function(r) r(2).Split(","c)(0)).Distinct())
+        Assert.Equal(Kinds.Where(Function(k) k <> "control-normalscreen"), rec.Select(Function(r) r(2).Split(","c)(0)).Distinct())
     End Sub
 
     Private Shared Sub WaitFor(cond As Func(Of Boolean), what As String)
@@ -256,8 +270,13 @@ Public Class SyncTests
                        Dim q = ss(1).Split(ChrW(1))
                        Select Case ss(0)
                            Case "control-page" : Return v.PageNumber = CInt(ss(1))
-                           Case "control-zoommode" : Return v.ZoomMode = O2S.Components.PDFView4NET.PDFZoomMode.FitWidth
+                           Case "control-zoommode" : Return v.ZoomMode = {O2S.Components.PDFView4NET.PDFZoomMode.FitWidth, O2S.Components.PDFView4NET.PDFZoomMode.FitPage, O2S.Components.PDFView4NET.PDFZoomMode.ActualSize}(CInt(ss(1)) - 1)
                            Case "layout_twocolumnleft" : Return v.PageDisplayLayout = CType(3, O2S.Components.PDFView4NET.PDFPageDisplayLayout)
+                           Case "layout_singlepage" : Return v.PageDisplayLayout = CType(2, O2S.Components.PDFView4NET.PDFPageDisplayLayout)
+                           Case "view-pdf" : Return f.ButtonItem_ViewPdf.Checked
+                           Case "control-fullscreen" : Return Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any()
+                           Case "control-normalscreen" : Return Not Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any()
+                           Case "control-tab" : Return CType(f.ActiveMdiChild, lorvaDex.FormDocument).PdfFileName = ss(1)
                            Case "view-note" : Return f.ButtonItem_ViewNote.Checked And d.ViewMode = "viewnote"
                            Case "view-tab" : Return f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"
                            Case "control-scroll" : Return v.ScrollPosition.Y = CInt(ss(2))
