@@ -356,7 +356,9 @@ Public Class AnnotationTests
         ' and drag its corner out to 300, 550
         Drag(d, 249, 601, 300, 550)
         Near(300, r.PDFRectangle.URX)
-        ' properties
+        ' properties, recorded as the message that is sent
+        f.g_recfile = Path.Combine(Host.Work, "actions.rec")
+        f.ButtonItem_recaction.RaiseClick()
         Host.OnDialog = Sub(dlg)
                             Dim p = CType(dlg, lorvaDex.Form2)
                             p.TextBox_Contents.Text = "edited"
@@ -366,6 +368,8 @@ Public Class AnnotationTests
                         End Sub
         Click(d, 170, 650, 2)
         Assert.Equal("edited", r.Contents)
+        f.ButtonItem_recaction.RaiseClick()
+        Assert.Contains("|0|annotation-rectangle-modify,", File.ReadAllText(f.g_recfile))
         ' the fill colour from the ribbon goes to the selected annotation
         f.ColorPicker_BackColor.SelectedColor = Color.Lime
         f.ColorPicker_BackColor.RaiseClick()
