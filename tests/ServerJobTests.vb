@@ -421,4 +421,25 @@ Public Class ServerJobTests
         Assert.Empty(f.MdiChildren)
     End Sub
 
+    ' Job 2 with Windows authentication: the meeting viewer signs in as the Windows account, without a dialog.
+    <Fact>
+    Public Sub WindowsAccountSignsIn()
+        File.AppendAllText(Path.Combine(Host.ServerData(), "users.txt"), Environment.UserName & "@lab,*,W001,Windows Watanabe,C01,Alpha Corp,,0" & vbLf)
+        Host.Run(GetType(ServerJobTests), NameOf(WindowsAccountSignsInBody), Meeting)
+    End Sub
+
+    Public Shared Sub WindowsAccountSignsInBody_Prepare(key As RegistryKey)
+        key.SetValue("windows_auth", "True")
+        key.SetValue("windows_domain", "lab")
+        Host.OnDialog = Sub(d)
+                            seen.Add(d.GetType().Name)
+                            SignIn(d, "", "C003")
+                        End Sub
+    End Sub
+
+    Public Shared Sub WindowsAccountSignsInBody(f As lorvaDex.Form1)
+        Assert.Equal({"W001", "C003"}, {f.g_iesUserID, f.g_courseid})
+        Assert.Equal({"DialogCourse"}, seen.Distinct())
+    End Sub
+
 End Class
