@@ -342,6 +342,50 @@ Namespace DevComponents.Editors.DateTimeAdv
         Public ReadOnly Property MonthCalendar As New MonthCalendarItem
         Public Property IsPopupCalendarOpen As Boolean
         Public Property Style As DevComponents.DotNetBar.eDotNetBarStyle
+        Private _empty As Boolean
+
+        ' Starts empty (Text ""), as a date box with no date chosen.
+        Public Sub New()
+            Format = DateTimePickerFormat.Short
+            Clear()
+        End Sub
+
+        Private Sub Clear()
+            _empty = True
+            Format = DateTimePickerFormat.Custom
+            CustomFormat = " "
+        End Sub
+
+        Public Overrides Property Text As String
+            Get
+                Return If(_empty, "", MyBase.Text)
+            End Get
+            Set(value As String)
+                Dim d As Date
+                If Date.TryParse(value, d) Then
+                    Me.Value = d
+                ElseIf String.IsNullOrEmpty(value) AndAlso Not _empty Then
+                    Clear()
+                    OnTextChanged(EventArgs.Empty)
+                End If
+            End Set
+        End Property
+
+        Public Shadows Property Value As Date
+            Get
+                Return If(_empty, Date.MinValue, MyBase.Value)
+            End Get
+            Set(value As Date)
+                MyBase.Value = If(value < MinDate, MinDate, value)
+                If _empty Then OnValueChanged(EventArgs.Empty)
+            End Set
+        End Property
+
+        Protected Overrides Sub OnValueChanged(e As EventArgs)
+            If _empty Then _empty = False : Format = DateTimePickerFormat.Short
+            MyBase.OnValueChanged(e)
+            OnTextChanged(e)
+        End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
