@@ -67,8 +67,7 @@ Public Class DocumentTests
         Assert.Empty(f.MdiChildren)
         ' A file outside the temp folder goes into the recent list (tests/data, opened only).
         Dim book As String = Path.Combine(Host.Root, "tests", "data", "book.pdf")
-        Dim drop As New DragEventArgs(New DataObject(DataFormats.FileDrop, {book}), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
-        GetType(Form).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {drop})
+        Drop(f, book)
         Assert.Equal(book, f.GetFormDocument().FileName)
         Assert.Equal(3, f.GetFormDocument().PdfDocument1.PageCount)
         Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
@@ -81,7 +80,7 @@ Public Class DocumentTests
         Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
     End Sub
 
-    ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again.
+    ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.
     <Fact>
     Public Sub SavedNotesOpenAgain()
         Run(NameOf(SavedNotesOpenAgainBody))
@@ -106,6 +105,10 @@ Public Class DocumentTests
         Assert.Equal(3, doc.PdfDocument1.PageCount)
         Assert.Equal({"first note", "second note"}, {doc.notes_text(0), doc.notes_text(1)})
         Assert.Equal("first note", doc.RichTextBox1.Text)
+        ' Dropped on the window, the XML opens the same way.
+        f.ButtonItem_Close.RaiseClick()
+        Drop(f, xml)
+        Assert.Equal("second note", f.GetFormDocument().notes_text(1))
     End Sub
 
     ' Job 6's checks: a file that is not an annotation XML is refused; a PDF not in eKitPath is asked for.
@@ -590,6 +593,12 @@ Public Class DocumentTests
     ''' <summary>Sends a key as the control receives it.</summary>
     Private Shared Sub Key(c As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>Drops a file on the main window.</summary>
+    Private Shared Sub Drop(f As Form, file As String)
+        Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, {file}), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
+        GetType(Form).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {e})
     End Sub
 
     ''' <summary>Drags the mouse over a control from one point to another.</summary>
