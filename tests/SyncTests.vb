@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "control-msg", "control-lockon"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -126,16 +126,25 @@ Public Class SyncTests
         f.ButtonItem_FullScreen.RaiseClick()
         f.TabStrip1.SelectedTabIndex = 0
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TabStrip1, {EventArgs.Empty})
+        ' Page notes (a long one goes through the file relay), a message, "only sync", lock and unlock.
+        Dim intro = CType(f.ActiveMdiChild, lorvaDex.FormDocument)
+        For Each note In {"read page 1", New String("x"c, 3000)}
+            intro.RichTextBox1.Text = note
+            intro.ToolStripMenuItem_NoteSendTo.PerformClick()
+        Next
         f.TextBoxItem_Msg.Text = "hello"
         f.ButtonItem_SendMsg.RaiseClick()
+        f.ButtonItem_OnlySync.RaiseClick()
         f.TextBoxItem_LockPass.Text = "pw"
-        f.CheckBoxItem_Lock.Checked = True
-        f.CheckBoxItem_Lock.RaiseClick()
+        For Each locked In {True, False}
+            f.CheckBoxItem_Lock.Checked = locked
+            f.CheckBoxItem_Lock.RaiseClick()
+        Next
         f.ButtonItem_recaction.RaiseClick()
-        ' The record holds each sent line (the lock without its password; the full-screen window records nothing).
+        ' The record holds each sent line (the lock without its password, a long note as its text; the full-screen window records nothing).
         Dim rec = File.ReadAllLines(Path.Combine(Host.Work, "rec.txt")).Select(Function(l) l.Split("|"c)).ToArray()
         Assert.All(rec, Sub(r) Assert.Equal("0", r(1)))
-        Assert.Equal(Kinds.Where(Function(k) k <> "control-normalscreen"), rec.Select(Function(r) r(2).Split(","c)(0)).Distinct())
+        Assert.Equal(Kinds.Where(Function(k) k <> "control-normalscreen" And k <> "note_text_s"), rec.Select(Function(r) r(2).Split(","c)(0)).Distinct())
     End Sub
 
     Private Shared Sub WaitFor(cond As Func(Of Boolean), what As String)
@@ -239,8 +248,15 @@ Public Class SyncTests
         WaitFor(Function() other.RichTextBox1.Text.Contains("read page 1"), "note")
         Send(f, "control-lockon," & lorvaDex.Common.EncodeBase64("pw") & ",R1,")
         WaitFor(Function() Not f.Visible, "lock")
-        Send(f, "control-lockoff,R1,")
-        WaitFor(Function() f.Visible, "unlock")
+        ' The tray menu's unlock asks for the teacher's password; a wrong one leaves the window hidden.
+        For Each pw In {"x", "pw"}
+            f.ToolStripMenuItem_Unlock.PerformClick()
+            Dim dlg = Application.OpenForms.OfType(Of lorvaDex.DialogLockPass)().Single()
+            dlg.TextBoxX_Password.Text = pw
+            dlg.Button_Ok.PerformClick()
+            Host.Pump(200)
+            Assert.Equal(pw = "pw", f.Visible)
+        Next
         Dim shown As String = Nothing
         Host.OnDialog = Sub(d)
                             shown = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
@@ -288,6 +304,9 @@ Public Class SyncTests
                            Case "control-pointer-reset" : Return d.pointerimg Is Nothing
                            Case "control-msg" : Return Application.OpenForms.OfType(Of lorvaDex.FormMessage)().Any(Function(m) m.TextBox1.Text = "hello")
                            Case "control-lockon" : Return Not f.Visible
+                           Case "control-lockoff" : Return f.Visible
+                           Case "control-syncoff" : Return f.LabelItem_Status.Text.EndsWith("control-syncoff")
+                           Case "note_text", "note_text_s" : Return CType(f.ActiveMdiChild, lorvaDex.FormDocument).RichTextBox1.Text.Contains(If(ss(0) = "note_text", "read page 1", "xxxx"))
                        End Select
                        Return annots.Count = n + 1
                    End Function
@@ -304,15 +323,6 @@ Public Class SyncTests
                 Host.Pump(100)
             Loop
             Assert.True(done(ss), line)
-        Next
-        ' The tray menu's unlock asks for the teacher's password; a wrong one leaves the window hidden.
-        For Each pw In {"x", "pw"}
-            f.ToolStripMenuItem_Unlock.PerformClick()
-            Dim dlg = Application.OpenForms.OfType(Of lorvaDex.DialogLockPass)().Single()
-            dlg.TextBoxX_Password.Text = pw
-            dlg.Button_Ok.PerformClick()
-            Host.Pump(200)
-            Assert.Equal(pw = "pw", f.Visible)
         Next
     End Sub
 
