@@ -396,7 +396,7 @@ Public Class ServerJobTests
         Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
     End Sub
 
-    ' Sign-in errors: a meeting sign-in cancelled locks the document tools; a refused document server says why and opens nothing.
+    ' Sign-in errors: a meeting sign-in cancelled locks the document tools; a refused document server says why, opens nothing and closes its progress window.
     <Fact>
     Public Sub SignInErrors()
         Host.Run(GetType(ServerJobTests), NameOf(SignInCancelledBody), Meeting)
@@ -418,6 +418,7 @@ Public Class ServerJobTests
 
     Public Shared Sub DocumentServerRefusesBody(f As lorvaDex.Form1)
         Assert.StartsWith(lorvaDex.My.Resources.Resources.MSG_ERR_EKITSERVER1, said.Single())
+        Assert.Empty(Application.OpenForms.OfType(Of lorvaDex.DownloadScreen)())
         Assert.Empty(f.MdiChildren)
     End Sub
 

@@ -970,6 +970,7 @@ Partial Public Class Form1
             sw1.Close()
             ProgressBarItem1.Visible = False ' システムトレイにProgress非表示
         Catch ex As WebException
+            If DownloadScreen1 IsNot Nothing Then DownloadScreen1.Close()
             If ex.Status = WebExceptionStatus.ProtocolError Then
                 Dim res As HttpWebResponse
                 res = CType(ex.Response, HttpWebResponse)
