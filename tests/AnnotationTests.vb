@@ -126,7 +126,22 @@ Public Class AnnotationTests
         Dim d = Open(f)
         f.ButtonItem_Pen.RaiseClick()
         Drag(d, 100, 500, 200, 400)
-        Dim ink = Annots(SaveAndReopen(f)).OfType(Of PDFInkAnnotation).Single()
+        ' a long stroke goes to the relay server as a file, and its name is sent
+        f.g_recfile = Path.Combine(Host.Work, "actions.rec")
+        f.ButtonItem_recaction.RaiseClick()
+        f.ButtonItem_Pen.RaiseClick()
+        Dim a = At(d, 100, 300)
+        Mouse(d.PdfPageView1, "OnMouseDown", a)
+        For i As Integer = 1 To 200
+            Mouse(d.PdfPageView1, "OnMouseMove", New Point(a.X + i, a.Y + CInt(20 * Math.Sin(i / 10))))
+        Next
+        Mouse(d.PdfPageView1, "OnMouseUp", New Point(a.X + 200, a.Y))
+        f.ButtonItem_recaction.RaiseClick()
+        Assert.Contains("|0|annotation-ink-file,inkfile", File.ReadAllText(f.g_recfile))
+        Using c As New Net.WebClient()
+            Assert.StartsWith("annotation-ink,", c.DownloadString(f.serverRelayURL & "/getfile.php?room=" & f.my_room & "&file=inkfile"))
+        End Using
+        Dim ink = Annots(SaveAndReopen(f)).OfType(Of PDFInkAnnotation).First()
         Assert.Equal(5, ink.Points(0).Length \ 2)
         Near(100, ink.Points(0)(0))
         Near(400, ink.Points(0)(9))
