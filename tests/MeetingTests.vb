@@ -74,8 +74,14 @@ Public Class MeetingTests
     <Fact>
     Public Sub MinutesWrittenSavedReopened()
         Host.Run(GetType(MeetingTests), NameOf(MinutesBody), Teacher)
-        Assert.Contains("Ship it", File.ReadAllText(Directory.GetFiles(Path.Combine(Host.ServerData(), "store", "T001", "C001"), "C001_Minutes.xml*").Single()))
-        Host.Run(GetType(MeetingTests), NameOf(MinutesAtStartBody), Meeting)
+        Dim saved = Directory.GetFiles(Path.Combine(Host.ServerData(), "store", "T001", "C001"), "C001_Minutes.xml*").Single()
+        Try
+            Assert.Contains("Ship it", File.ReadAllText(saved))
+            Host.Run(GetType(MeetingTests), NameOf(MinutesAtStartBody), Meeting)
+        Finally
+            ' Other tests' meetings start without these minutes.
+            File.Delete(saved)
+        End Try
     End Sub
 
     Public Shared Sub MinutesAtStartBody_Prepare(key As RegistryKey)
@@ -105,6 +111,18 @@ Public Class MeetingTests
                               End Sub)
         m.Button_Add.PerformClick()
         Assert.Equal(1, m.AdvTree1.Nodes.Count)
+        ' An entry is edited in the same dialog, filled with it.
+        Dim before As String = Nothing
+        Answer(Of DialogNote)(Sub(d)
+                                  before = d.TextBoxX_Title.Text
+                                  d.TextBoxX_Title.Text = "Decided"
+                                  d.ButtonX_Title_add.PerformClick()
+                              End Sub)
+        m.AdvTree1.SelectedNode = m.AdvTree1.Nodes(0)
+        m.Button_Edit.PerformClick()
+        Assert.Equal("Decision", before)
+        Assert.Equal(1, m.AdvTree1.Nodes.Count)
+        Assert.Equal("Decided", m.mdata_title(1))
         Assert.True(f.ButtonItem_Save.Enabled)
         f.ButtonItem_Save.RaiseClick()
         Assert.False(m.DocumentChange)
@@ -116,6 +134,7 @@ Public Class MeetingTests
         Assert.Equal("Weekly", m.TextBoxX_Title.Text)
         Assert.Equal("Guest", m.TextBoxX_member.Text)
         Assert.Contains("Ship it", m.mdata_text(CInt(m.AdvTree1.Nodes(0).Tag)))
+        Assert.Equal("Decided", m.mdata_title(CInt(m.AdvTree1.Nodes(0).Tag)))
     End Sub
 
     ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
@@ -167,8 +186,13 @@ Public Class MeetingTests
     Public Sub StudentDrawsOnSharedPage()
         Dim store = Path.Combine(Host.ServerData(), "store", "T001", "C001")
         Directory.CreateDirectory(store)
-        File.WriteAllText(Path.Combine(store, "C001_whiteshare.xml"), "<telnoNorView_View FileName=""C001_whiteshare.pdf"" Title=""" & lorvaDex.My.Resources.Resources.TEXT_SHAREPAGE & """ PageCount=""1"" />")
-        Host.Run(GetType(MeetingTests), NameOf(SharedPageBody), Meeting)
+        Dim saved = Path.Combine(store, "C001_whiteshare.xml")
+        File.WriteAllText(saved, "<telnoNorView_View FileName=""C001_whiteshare.pdf"" CourseID=""C001"" CourseSchID=""101"" Title=""" & lorvaDex.My.Resources.Resources.TEXT_SHAREPAGE & """ PageCount=""1"" />")
+        Try
+            Host.Run(GetType(MeetingTests), NameOf(SharedPageBody), Meeting)
+        Finally
+            File.Delete(saved)
+        End Try
     End Sub
 
     Public Shared Sub SharedPageBody_Prepare(key As RegistryKey)
@@ -429,6 +453,11 @@ Public Class MeetingTests
     Public Shared Sub ParticipantsBody(f As Form1)
         Assert.StartsWith(lorvaDex.My.Resources.Resources.TEXT_HAED_ELAPSE, f.LabelItem_MeetingStatus.Text)
         Assert.True(f.Timer3.Enabled)
+        ' Timer3 asks the server again.
+        f.LabelItem_MeetingStatus.Text = ""
+        f.Timer3.Interval = 200
+        Wait(Function() f.LabelItem_MeetingStatus.Text <> "")
+        Assert.StartsWith(lorvaDex.My.Resources.Resources.TEXT_HAED_ELAPSE, f.LabelItem_MeetingStatus.Text)
         Join(f, "S001")
         f.ButtonItem_UserList.RaiseClick()
         Dim list = Open(Of FormList)()
