@@ -138,9 +138,7 @@ Public Class AnnotationTests
         Mouse(d.PdfPageView1, "OnMouseUp", New Point(a.X + 200, a.Y))
         f.ButtonItem_recaction.RaiseClick()
         Assert.Contains("|0|annotation-ink-file,inkfile", File.ReadAllText(f.g_recfile))
-        Using c As New Net.WebClient()
-            Assert.StartsWith("annotation-ink,", c.DownloadString(f.serverRelayURL & "/getfile.php?room=" & f.my_room & "&file=inkfile"))
-        End Using
+        Assert.StartsWith("annotation-ink,", Relayed(f, "inkfile"))
         Dim ink = Annots(SaveAndReopen(f)).OfType(Of PDFInkAnnotation).First()
         Assert.Equal(5, ink.Points(0).Length \ 2)
         Near(100, ink.Points(0)(0))
@@ -283,6 +281,12 @@ Public Class AnnotationTests
         Near(400, st(1).PDFRectangle.URY)
     End Sub
 
+    Private Shared Function Relayed(f As lorvaDex.Form1, name As String) As String
+        Using c As New Net.WebClient()
+            Return c.DownloadString(f.serverRelayURL & "/getfile.php?room=" & f.my_room & "&file=" & name)
+        End Using
+    End Function
+
     ' ---- J24 ----
     <Fact>
     Public Sub Attachment()
@@ -294,8 +298,14 @@ Public Class AnnotationTests
         Dim file As String = Path.Combine(Host.Work, "memo.txt")
         IO.File.WriteAllText(file, "attached memo")
         Host.OnDialog = Sub(dlg) Choose(dlg, file)
+        f.g_recfile = Path.Combine(Host.Work, "actions.rec")
+        f.ButtonItem_recaction.RaiseClick()
         f.ButtonItem_FileAtt.RaiseClick()
         Click(d, 300, 500)
+        f.ButtonItem_recaction.RaiseClick()
+        ' the file went to the relay server and its address is sent
+        Assert.Contains("|0|annotation-fileattachment-s,", IO.File.ReadAllText(f.g_recfile))
+        Assert.Equal("attached memo", Relayed(f, "memo.txt"))
         d = SaveAndReopen(f)
         Dim a = Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single()
         Assert.Equal("memo.txt", Path.GetFileName(a.FileName))
@@ -317,8 +327,13 @@ Public Class AnnotationTests
         End Using
         File.WriteAllBytes(avi, {1, 2, 3, 4})
         Host.OnDialog = Sub(dlg) Choose(dlg, png)
+        f.g_recfile = Path.Combine(Host.Work, "actions.rec")
+        f.ButtonItem_recaction.RaiseClick()
         f.ButtonItem_Picture.RaiseClick()
         Click(d, 300, 600)
+        f.ButtonItem_recaction.RaiseClick()
+        Assert.Contains("|0|annotation-picture,", File.ReadAllText(f.g_recfile))
+        Assert.Equal(File.ReadAllText(png), Relayed(f, "pic.png"))
         Host.OnDialog = Sub(dlg) Choose(dlg, avi)
         f.ButtonItem_Video.RaiseClick()
         Click(d, 100, 300)
