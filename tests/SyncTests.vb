@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -109,6 +109,16 @@ Public Class SyncTests
         Drag(v, box.Left + 5, box.Top + 5, box.Left + 5, box.Top + 5)
         f.ButtonItem_Delete.RaiseClick()
         f.ButtonItem_Clear.RaiseClick()
+        ' On the cleared page: a strikeout, a line, an ellipse, a highlight and a stroke, each selected and recoloured.
+        Dim pickers = {f.ColorPicker_Line, f.ColorPicker_Line, f.ColorPicker_BoxLine, f.ColorPicker_BackColor, f.ColorPicker_Line}
+        tools = {f.ButtonItem_Strike, f.ButtonItem_Line, f.ButtonItem_Ellipse, f.ButtonItem_HieghLight, f.ButtonItem_Pen}
+        For i = 0 To tools.Length - 1
+            tools(i).RaiseClick()
+            Drag(v, 30, 20 + i * 35, 130, 40 + i * 35)
+            f.ButtonItem_EditHand.RaiseClick()
+            Drag(v, 80, 30 + i * 35, 80, 30 + i * 35)
+            pickers(i).SelectedColor = If(i Mod 2 = 0, Color.Green, Color.Blue)
+        Next
         f.ButtonItem_Pointer.RaiseClick()
         Drag(v, 300, 300, 300, 300)
         f.ButtonItem_EditHand.RaiseClick()
@@ -297,7 +307,9 @@ Public Class SyncTests
                            Case "view-tab" : Return f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"
                            Case "control-scroll" : Return v.ScrollPosition.Y = CInt(ss(2))
                            Case "annotation-move", "annotation-resize" : Return Math.Abs(annots(0).PDFRectangle.URX - CDbl(q(8))) < 0.01
-                           Case "annotation-rectangle-modify" : Return CType(CType(annots(0), O2S.Components.PDFView4NET.Annotations.PDFMarkupAnnotation).Color, O2S.Components.PDFView4NET.Graphics.PDFRgbColor).B = 255
+                           Case "annotation-rectangle-modify", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify"
+                               Dim col = CType(CType(annots(n - 1), O2S.Components.PDFView4NET.Annotations.PDFMarkupAnnotation).Color, O2S.Components.PDFView4NET.Graphics.PDFRgbColor)
+                               Return q.Contains(String.Format("#{0:X2}{1:X2}{2:X2}", col.R, col.G, col.B))
                            Case "control-clear" : Return annots.Count = n - 1
                            Case "control-allclear" : Return annots.Count = 0
                            Case "control-pointer-set" : Return d.pointerimg IsNot Nothing
