@@ -230,9 +230,14 @@ Public Class AnnotationTests
                             dlg.DialogResult = DialogResult.OK
                         End Sub
         Click(d, 175, 475, 2)
+        Host.OnDialog = Sub(dlg)
+                            CType(dlg, lorvaDex.Form2).TextBox_Contents.Text = "note edited"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        Click(d, 175, 675, 2)
         d = SaveAndReopen(f)
         Dim texts = Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Contents).ToArray()
-        Assert.Equal({"note one", "free edited", "sticky three"}, texts)
+        Assert.Equal({"note edited", "free edited", "sticky three"}, texts)
         Near(250, Annots(d)(1).PDFRectangle.URX)
         Near(250, Annots(d)(2).PDFRectangle.LLY)
     End Sub
