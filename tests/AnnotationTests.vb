@@ -253,11 +253,23 @@ Public Class AnnotationTests
         f.ButtonItem_Link.RaiseClick()
         Drag(d, 100, 700, 200, 650)
         Assert.Equal(1, d.AdvTree2.Nodes.Count)
-        d = SaveAndReopen(f)
-        Dim l = Annots(d).OfType(Of PDFLinkAnnotation).Single()
+        Dim l = Annots(SaveAndReopen(f)).OfType(Of PDFLinkAnnotation).Single()
+        d = f.GetFormDocument()
         Near(200, l.PDFRectangle.URX)
         Assert.Same(d.PdfDocument1.Pages(0), CType(l.Action, Actions.PDFGoToAction).Destination.Page)
         Assert.Equal(1, d.AdvTree2.Nodes.Count)
+        ' its properties make it a web link
+        f.ButtonItem_EditHand.RaiseClick()
+        Host.OnDialog = Sub(dlg)
+                            Dim p = CType(dlg, lorvaDex.Form2)
+                            p.CheckBoxX_Page.Checked = False
+                            p.CheckBoxX_URI.Checked = True
+                            p.TextBox_URL.Text = "https://example.org/"
+                            dlg.DialogResult = DialogResult.OK
+                        End Sub
+        Click(d, 150, 675, 2)
+        l = Annots(SaveAndReopen(f)).OfType(Of PDFLinkAnnotation).Single()
+        Assert.Equal("https://example.org/", CType(l.Action, Actions.PDFUriAction).URI)
     End Sub
 
     ' ---- J23 ----
