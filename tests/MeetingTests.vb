@@ -470,14 +470,14 @@ Public Class MeetingTests
 #Region "J41, J42 screen share"
     <Fact>
     Public Sub TeacherSharesScreen()
-        Host.Run(GetType(MeetingTests), NameOf(TeacherSharesBody), New Dictionary(Of String, String)(Teacher) From {{"vnc_pass", "vncpw"}})
+        Host.Run(GetType(MeetingTests), NameOf(TeacherSharesBody), New Dictionary(Of String, String)(Teacher) From {{"vnc_pass", "vncpw"}, {"vnc_global", "203.0.113.7"}})
     End Sub
 
     Public Shared Sub TeacherSharesBody_Prepare(key As RegistryKey)
         SignInTeacher(key)
     End Sub
 
-    ' VNC goes out by UDP (over HTTP only with vnc_global), RDP's invitation through the relay too.
+    ' VNC goes out by UDP, and through the relay naming the address the students reach from outside (vnc_global); RDP's invitation through the relay.
     Public Shared Sub TeacherSharesBody(f As Form1)
         Join(f, "S001")
         Using udp As New Net.Sockets.UdpClient(f.vnc_port)
@@ -486,11 +486,12 @@ Public Class MeetingTests
             Dim server As FormVNCServer = GetType(Form1).GetField("formVNCServer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
             Assert.Equal("VNC server on", server.AxCSC_ServerXControl1.Text)
             Assert.Equal("vnc-on," & f.my_ipaddr & ",vncpw," & f.ComboBoxItem_Monitor.SelectedIndex & ",R1,", Text.Encoding.ASCII.GetString(udp.Receive(Nothing)))
+            Assert.Equal("vnc-on,203.0.113.7,vncpw," & f.ComboBoxItem_Monitor.SelectedIndex & ",R1,", Queue(f, "S001"))
             f.ButtonItem_VNC.RaiseClick()
             Assert.True(server.IsDisposed)
             Assert.Equal("vnc-off,,R1,", Text.Encoding.ASCII.GetString(udp.Receive(Nothing)))
         End Using
-        Assert.DoesNotContain("vnc-on", Queue(f, "S001"))
+        Assert.Equal("vnc-off,,R1,", Queue(f, "S001"))
         f.ButtonItem_RDP.RaiseClick()
         Assert.Matches("^rdo-on," & f.ComboBoxItem_Monitor.SelectedIndex & ",rdp://[^,]+,R1,$", Queue(f, "S001"))
         f.ButtonItem_RDP.RaiseClick()
@@ -518,6 +519,56 @@ Public Class MeetingTests
         Assert.Equal("RDP Viewer1: rdp://teacher/x", Wait(Function() Open(Of FormRDP)()).AxRDPViewer1.Text)
         Send(f, "T001", "rdp-off,,R1,")
         Wait(Function() Open(Of FormRDP)() Is Nothing)
+    End Sub
+    ' A meeting member outside the room's network reaches the shared screen through the tunnel client started with the program.
+    <Fact>
+    Public Sub StudentViewsScreenThroughTunnel()
+        Host.Run(GetType(MeetingTests), NameOf(VncTunnelBody), New Dictionary(Of String, String)(Meeting) From {{"vnc_global", "127.0.0.1"}, {"vnc_global_port", "18762"}, {"vnc_local_port", "18761"}})
+    End Sub
+
+    Public Shared Sub VncTunnelBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+        ' htc.exe lies beside the program, which starts it by name.
+        Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    Public Shared Sub VncTunnelBody(f As Form1)
+        Dim htc = Process.GetProcessesByName("htc").Single(Function(p) p.Id = CInt(GetType(Form1).GetField("pid_vnc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+        Try
+            Send(f, "T001", "vnc-on,127.0.0.1,vncpw,0,R1,")
+            Assert.Equal("VNC localhost:18761", Wait(Function() Open(Of FormVNC)()).AxCSC_ViewerXControl1.Text)
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 18762)
+            l.Start()
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", 18761), s = l.AcceptTcpClient()
+                    c.GetStream().Write({42}, 0, 1)
+                    Assert.Equal(42, s.GetStream().ReadByte())
+                End Using
+            Finally
+                l.Stop()
+            End Try
+        Finally
+            htc.Kill()
+        End Try
+    End Sub
+#End Region
+
+#Region "J43 virtual lab"
+    ' (The lab window's viewer exists only in a 32-bit process, FormVLAB.Designer.vb; under 64-bit Mono the lab opens no further than this.)
+    <Fact>
+    Public Sub LabTunnelNeedsLogin()
+        Host.Run(GetType(MeetingTests), NameOf(LabLoginBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
+    End Sub
+
+    Public Shared Sub LabLoginBody_Prepare(key As RegistryKey)
+        key.SetValue("HTTPTunnel", "True")
+    End Sub
+
+    Public Shared Sub LabLoginBody(f As Form1)
+        said.Clear()
+        Answer(Of Form)(Nothing)
+        f.ButtonItem_LabStart1.RaiseClick()
+        Assert.Equal(lorvaDex.My.Resources.Resources.MSG_LOGIN_REQUIRED, said.Single())
     End Sub
 #End Region
 
