@@ -144,8 +144,9 @@ Namespace DevComponents.DotNetBar
                 AddHandler f.FormClosed, Sub()
                                              Dim i = Tabs.IndexOf(tab)
                                              If i < 0 Then Return
-                                             If i < _sel OrElse (i = _sel AndAlso i = Tabs.Count - 1) Then _sel -= 1
+                                             If i < _sel Then _sel -= 1 Else If i = _sel Then _sel = -1
                                              Tabs.Remove(tab)
+                                             If _sel = -1 AndAlso Tabs.Count > 0 Then SelectedTabIndex = Math.Min(i, Tabs.Count - 1)
                                          End Sub
                 Tabs.Add(tab)
             Next
