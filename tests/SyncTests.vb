@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-ink-file", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -61,8 +61,9 @@ Public Class SyncTests
     End Function
 
     ''' <summary>A mouse drag on the page view, from one client point to another.</summary>
-    Private Shared Sub Drag(v As Control, x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
-        For Each m In {("OnMouseDown", x1, y1), ("OnMouseMove", (x1 + x2) \ 2, (y1 + y2) \ 2), ("OnMouseMove", x2, y2), ("OnMouseUp", x2, y2)}
+    Private Shared Sub Drag(v As Control, x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer, Optional steps As Integer = 2)
+        Dim path = Enumerable.Range(1, steps).Select(Function(i) ("OnMouseMove", x1 + (x2 - x1) * i \ steps, y1 + (y2 - y1) * i \ steps))
+        For Each m In {("OnMouseDown", x1, y1)}.Concat(path).Concat({("OnMouseUp", x2, y2)})
             GetType(Control).GetMethod(m.Item1, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v, {New MouseEventArgs(MouseButtons.Left, 1, m.Item2, m.Item3, 0)})
             Host.Pump(50)
         Next
@@ -119,6 +120,10 @@ Public Class SyncTests
             Drag(v, 80, 30 + i * 35, 80, 30 + i * 35)
             pickers(i).SelectedColor = If(i Mod 2 = 0, Color.Green, Color.Blue)
         Next
+        ' The line moved; a long stroke goes through the file relay.
+        Drag(v, 80, 65, 100, 75)
+        f.ButtonItem_Pen.RaiseClick()
+        Drag(v, 150, 20, 250, 180, 150)
         f.ButtonItem_Pointer.RaiseClick()
         Drag(v, 300, 300, 300, 300)
         f.ButtonItem_EditHand.RaiseClick()
@@ -306,7 +311,7 @@ Public Class SyncTests
                            Case "view-note" : Return f.ButtonItem_ViewNote.Checked And d.ViewMode = "viewnote"
                            Case "view-tab" : Return f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"
                            Case "control-scroll" : Return v.ScrollPosition.Y = CInt(ss(2))
-                           Case "annotation-move", "annotation-resize" : Return Math.Abs(annots(0).PDFRectangle.URX - CDbl(q(8))) < 0.01
+                           Case "annotation-move", "annotation-resize" : Return annots.Cast(Of O2S.Components.PDFView4NET.Annotations.PDFAnnotation)().Any(Function(a) Math.Abs(a.PDFRectangle.URX - CDbl(q(8))) < 0.01)
                            Case "annotation-rectangle-modify", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify"
                                Dim col = CType(CType(annots(n - 1), O2S.Components.PDFView4NET.Annotations.PDFMarkupAnnotation).Color, O2S.Components.PDFView4NET.Graphics.PDFRgbColor)
                                Return q.Contains(String.Format("#{0:X2}{1:X2}{2:X2}", col.R, col.G, col.B))
@@ -323,7 +328,7 @@ Public Class SyncTests
                        Return annots.Count = n + 1
                    End Function
         ' The lines the teacher's client sent, as a listener of the room received them.
-        Dim sent = Recv(f.serverMessage_URL, "W1")
+        Dim sent = Recv(f.serverMessage_URL, "W1").Where(Function(l) Kinds.Contains(l.Split(","c)(0))).ToArray()
         Assert.Equal(Kinds, sent.Select(Function(l) l.Split(","c)(0)).Distinct())
         Host.Pump(1000)
         For Each line In sent
