@@ -582,6 +582,8 @@ Public Class AnnotationTests
                         End Sub
         d.ToolStripMenuItem_EditFile.PerformClick()
         Assert.Equal("edited drawing", att.Description)
+        Dim png As String = Path.Combine(f.g_screencapturepath, "drawing.png")
+        Assert.Equal(File.ReadAllBytes(png), att.Data)
         ' preview of the placed picture on this screen
         Dim shown As Size
         Host.OnDialog = Sub(dlg)
@@ -592,6 +594,13 @@ Public Class AnnotationTests
         Click(d, 305, 495)
         d.ToolStripMenuItem_Preview.PerformClick()
         Assert.Equal(New Size(800, 600), shown)
+        ' the placed picture edited in the paint program, and the change recorded as sent
+        f.g_recfile = Path.Combine(Host.Work, "actions.rec")
+        f.ButtonItem_recaction.RaiseClick()
+        d.ToolStripMenuItem_Edit.PerformClick()
+        f.ButtonItem_recaction.RaiseClick()
+        Assert.Contains("|0|annotation-fileattachment-modify,", File.ReadAllText(f.g_recfile))
+        Assert.Equal(File.ReadAllBytes(png), CType(d.selected_annotation, PDFFileAttachmentAnnotation).Data)
         ' delete the document's attachment
         Host.OnDialog = Sub(dlg) dlg.DialogResult = DialogResult.OK
         d.ToolStripMenuItem_DeleteFile.PerformClick()

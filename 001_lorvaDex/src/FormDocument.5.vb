@@ -148,7 +148,7 @@ Partial Public Class FormDocument
             myBitmap.Dispose()
 
             Dim pictureFileStream As New FileStream(png_path, FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
-            Dim pictureByte(0 To CInt(pictureFileStream.Length)) As Byte
+            Dim pictureByte(0 To CInt(pictureFileStream.Length) - 1) As Byte
             pictureFileStream.Read(pictureByte, 0, CInt(pictureByte.Length))
             pictureFileStream.Close()
 
@@ -265,7 +265,7 @@ Partial Public Class FormDocument
 
             If IO.File.Exists(p_path) Then
                 Dim pictureFileStream As New FileStream(p_path, FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
-                Dim pictureByte(0 To CInt(pictureFileStream.Length)) As Byte
+                Dim pictureByte(0 To CInt(pictureFileStream.Length) - 1) As Byte
                 pictureFileStream.Read(pictureByte, 0, CInt(pictureByte.Length))
                 pictureFileStream.Close()
                 note.Data = pictureByte
