@@ -406,18 +406,31 @@ Public Class MeetingTests
         File.Copy(Path.Combine(Host.Root, "tests", "data", "quiz.pdf"), pdf)
         Dim rows As New List(Of String)
         Dim seen As New HashSet(Of Form)
+        ' The first time the right answer (b), on the retake the wrong one (a).
+        Dim choice = 2
         Host.OnDialog = Sub(d)
                             If Not seen.Add(d) Then Return
                             If TypeOf d Is FormExam Then
                                 Dim x = CType(d, FormExam)
                                 d.BeginInvoke(Sub()
-                                                  x.CheckBoxX2.Checked = True
+                                                  CType(If(choice = 2, x.CheckBoxX2, x.CheckBoxX1), CheckBox).Checked = True
                                                   x.ButtonX2.PerformClick()
                                               End Sub)
                             ElseIf TypeOf d Is FormExamResult Or TypeOf d Is FormExamReport Then
-                                Dim lv = d.Controls.OfType(Of ListView)().Single()
-                                rows.AddRange(lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))))
-                                d.Close()
+                                d.BeginInvoke(Sub()
+                                                  Dim lv = d.Controls.OfType(Of ListView)().Single()
+                                                  rows.AddRange(lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))))
+                                                  If rows.Count = 2 Then
+                                                      choice = 1
+                                                      CType(d, FormExamResult).ButtonX1.PerformClick()
+                                                      rows.AddRange(lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text))))
+                                                  ElseIf TypeOf d Is FormExamReport Then
+                                                      CType(d, FormExamReport).ButtonX_Clear.PerformClick()
+                                                  End If
+                                                  d.Close()
+                                              End Sub)
+                            ElseIf d.GetType().Name = "MessageBoxForm" Then
+                                d.DialogResult = DialogResult.Yes
                             Else
                                 Choose(d, pdf)
                             End If
@@ -425,15 +438,19 @@ Public Class MeetingTests
         f.ButtonItem_New.RaiseClick()
         Host.Pump(300)
         f.ButtonItem_Right.RaiseClick()
-        Assert.Contains("Q1,Which port does HTTPS use?,b,0,b," & lorvaDex.My.Resources.Resources.TEXT_MARK & ",", File.ReadAllText(Path.Combine(Host.Work, "eKitPath", "quiz.pdf.history.log")))
-        ' Taken once: the button shows the results again; then the history report.
-        f.ButtonItem_SelfTest.RaiseClick()
-        f.ButtonItem_ReportSelfTest.RaiseClick()
         Dim mark = lorvaDex.My.Resources.Resources.TEXT_MARK
-        Assert.Equal(3, rows.Count)
+        Dim log = Path.Combine(Host.Work, "eKitPath", "quiz.pdf.history.log")
+        Assert.Contains("Q1,Which port does HTTPS use?,b,0,b," & mark & ",", File.ReadAllText(log))
+        ' Taken once: the button shows the results again, and the test is retaken from there; then the history report, cleared.
+        f.ButtonItem_SelfTest.RaiseClick()
+        Assert.Contains(",0,a," & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & ",", File.ReadAllText(log))
+        f.ButtonItem_ReportSelfTest.RaiseClick()
+        Assert.Equal(4, rows.Count)
         Assert.Equal(rows(0), rows(1))
         Assert.StartsWith("1|Which port does HTTPS use?|b|b|" & mark & "|", rows(0))
-        Assert.StartsWith("Q1|Which port does HTTPS use?|b|" & mark & "|", rows(2))
+        Assert.StartsWith("1|Which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
+        Assert.StartsWith("Q1|Which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(3))
+        Assert.False(File.Exists(log))
         f.ButtonItem_CommentReport.RaiseClick()
         ' The comment report's page (Mono's browser control shows nothing).
         Assert.Equal(lorvaDex.My.Resources.Resources.TEXT_REPORT_TITLE & " - quiz.pdf", f.MdiChildren.OfType(Of FormWebBrowser)().Single().Text)
