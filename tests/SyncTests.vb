@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-ink-file", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-picture", "annotation-ink-file", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -120,6 +120,14 @@ Public Class SyncTests
             Drag(v, 80, 30 + i * 35, 80, 30 + i * 35)
             pickers(i).SelectedColor = If(i Mod 2 = 0, Color.Green, Color.Blue)
         Next
+        ' A picture as the picture button leaves it once a file is chosen; it goes through the file relay.
+        Dim pic = Path.Combine(Host.Work, "pic.png")
+        Using b As New Bitmap(16, 16)
+            b.Save(pic, Imaging.ImageFormat.Png)
+        End Using
+        f.pic_filename = pic
+        f.g_picturemode = True
+        Drag(v, 200, 30, 200, 30)
         ' The line moved; a long stroke goes through the file relay.
         Drag(v, 80, 65, 100, 75)
         f.ButtonItem_Pen.RaiseClick()
