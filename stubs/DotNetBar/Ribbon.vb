@@ -162,7 +162,7 @@ Namespace DevComponents.DotNetBar
                 _rows(i).Visible = True
                 y += High(lines(i))
             Next
-            Size = New Size(Math.Max(w + 10, TextRenderer.MeasureText(_caption.Text, _caption.Font).Width + 8), Math.Max(y, 22) + _caption.Height + 4)
+            Size = New Size(Math.Max(w + 10, TextRenderer.MeasureText(_caption.Text, _caption.Font).Width + 8), Math.Max(y, avail) + _caption.Height + 4)
             ResumeLayout()
         End Sub
 
