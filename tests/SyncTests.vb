@@ -255,6 +255,8 @@ Public Class SyncTests
 
     Public Shared Sub StudentPollsBody_Prepare(key As Microsoft.Win32.RegistryKey)
         SignIn("student2")
+        key.SetValue("rec", "True")
+        key.SetValue("recfile", Path.Combine(Host.Work, "rec.txt"))
     End Sub
 
     Public Shared Sub StudentPollsBody(f As lorvaDex.Form1)
@@ -295,6 +297,9 @@ Public Class SyncTests
         Assert.Same(other, f.ActiveMdiChild)
         f.ButtonItem_OABoard.RaiseClick()
         Assert.Same(first, f.ActiveMdiChild)
+        ' With "rec" set at the start, each polled line is recorded as received (1).
+        f.g_recwriter.Close()
+        Assert.Contains("|1|control-tab," & other.PdfFileName & ",R1,", File.ReadAllText(Path.Combine(Host.Work, "rec.txt")))
     End Sub
 
     Public Shared Sub StudentFollowsBody_Prepare(key As Microsoft.Win32.RegistryKey)
