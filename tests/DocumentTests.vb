@@ -142,7 +142,7 @@ Public Class DocumentTests
         Assert.Equal("kept", doc.notes_text(2))
     End Sub
 
-    ' Job 8: the protected PDF copy (NewPDFasSave) beside the XML; not over a PDF that is open.
+    ' Job 8: the protected PDF copy (NewPDFasSave) beside the XML; not over a PDF that is open, none of a PDF that forbids edits.
     <Fact>
     Public Sub SaveWritesProtectedCopy()
         Run(NameOf(SaveWritesProtectedCopyBody))
@@ -174,6 +174,14 @@ Public Class DocumentTests
         Assert.Single(shown)
         Assert.Contains("/Encrypt", File.ReadAllText(target))
         Assert.Contains(">note</telnoNorView_Notes>", File.ReadAllText(Path.ChangeExtension(doc.FileName, ".xml")))
+        ' The copy of a PDF without security allows printing only; saving it makes no further copy, the XML is still written.
+        f.ButtonItem_New.RaiseClick()
+        Dim copy = f.GetFormDocument()
+        Assert.Equal({True, False}, {copy.PdfDocument1.SecurityManager.AllowPrint, copy.PdfDocument1.SecurityManager.AllowInteractiveEdit})
+        copy.RichTextBox1.Text = "copy note"
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Equal(2, shown.Count)
+        Assert.Contains(">copy note<", File.ReadAllText(Path.ChangeExtension(target, ".xml")))
     End Sub
 
     ' Job 8: QuickSaveAll saves every changed document; autosave keeps a copy in the temp folder; closing asks to save.
