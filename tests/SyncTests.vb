@@ -354,6 +354,19 @@ Public Class SyncTests
             Loop
             Assert.True(done(ss), line)
         Next
+        ' Over the event stream a server message shows in a box; with "no receive" checked nothing is applied.
+        Dim shown As String = Nothing
+        Host.OnDialog = Sub(m)
+                            shown = CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m))
+                            m.DialogResult = DialogResult.OK
+                        End Sub
+        Send(f, "message,class ends")
+        WaitFor(Function() shown = "message,class ends", "server message")
+        f.CheckBoxItem_NoRecive.Checked = True
+        Send(f, "control-page," & (1 - v.PageNumber) & ",two.pdf,R1,")
+        Dim page = v.PageNumber
+        Host.Pump(2500)
+        Assert.Equal(page, v.PageNumber)
     End Sub
 
 End Class
