@@ -135,6 +135,11 @@ Public Class MeetingTests
         Assert.Equal("Guest", m.TextBoxX_member.Text)
         Assert.Contains("Ship it", m.mdata_text(CInt(m.AdvTree1.Nodes(0).Tag)))
         Assert.Equal("Decided", m.mdata_title(CInt(m.AdvTree1.Nodes(0).Tag)))
+        ' Save all saves the minutes too.
+        m.TextBoxX_Title.Text = "Weekly 2"
+        f.ButtonItem_QuickSaveAll.RaiseClick()
+        Assert.False(m.DocumentChange)
+        Assert.Contains("Title=""Weekly 2""", File.ReadAllText(saved))
     End Sub
 
     ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
@@ -232,6 +237,9 @@ Public Class MeetingTests
         Join(f, "T001")
         Send(f, "T001", "control-msg," & B64("hello all") & ",R1,")
         Assert.Equal("hello all", Wait(Function() Open(Of FormMessage)()).TextBox1.Text)
+        ' The teacher's answer on the board brings the board up.
+        Send(f, "T001", "control-to-msg,R1," & B64("the answer") & "," & B64("Teacher Tanaka") & ",2026/01/01 10:00:00,,R1,")
+        Wait(Function() Open(Of FormPostMsg)())
         Answer(Of DialogSendMsg)(Sub(d)
                                      d.TextBoxX_Msg.Text = "a question"
                                      d.Button_Ok.PerformClick()
