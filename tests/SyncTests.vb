@@ -199,6 +199,10 @@ Public Class SyncTests
             Assert.Equal(0, v.PageNumber)
             send(other, "control-page,1,two.pdf,R1,")
             WaitFor(Function() v.PageNumber = 1, "page over UDP")
+            send(other, "control-prev,R1,")
+            WaitFor(Function() v.PageNumber = 0, "previous page")
+            send(other, "control-next,R1,")
+            WaitFor(Function() v.PageNumber = 1, "next page")
         End Using
     End Sub
 
