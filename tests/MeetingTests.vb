@@ -167,9 +167,13 @@ Public Class MeetingTests
         Dim doc = f.GetFormDocument()
         Assert.EndsWith("C001_whiteshare.pdf", doc.FileName)
         Assert.Contains("control-shared-whitepage,R1,", Queue(f, "S001"))
-        ' Once open, the board is only brought to the front.
+        ' Once open, the board is only brought to the front; the private board is not sent.
         f.ButtonItem_NewSharePage.RaiseClick()
         Assert.Equal(before + 1, f.MdiChildren.Length)
+        f.ButtonItem_NewWhitePage.RaiseClick()
+        Assert.EndsWith("C001_whitepage.pdf", f.GetFormDocument().FileName)
+        Assert.Equal(1, f.GetFormDocument().PdfDocument1.PageCount)
+        Assert.Equal("", Queue(f, "S001"))
     End Sub
 
     <Fact>
