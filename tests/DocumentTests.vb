@@ -415,7 +415,7 @@ Public Class DocumentTests
 
 
 
-    ' Job 44: printing is refused while unsaved; then all pages, rendered by the PDFRender4NET stand-in with the notes beside them (PrintMode 1), go to a file.
+    ' Job 44: printing is refused while unsaved; then all pages, rendered by the PDFRender4NET stand-in with the notes beside them (PrintMode 1), or a range of them, go to a file.
     <Fact>
     Public Sub PrintRendersPagesWithNotes()
         Run(NameOf(PrintRendersPagesWithNotesBody))
@@ -438,7 +438,13 @@ Public Class DocumentTests
                             ElseIf d.Controls.OfType(Of ComboBox).Any(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown) Then
                                 Choose(d, ps)
                             Else
-                                d.Controls.OfType(Of GroupBox)().SelectMany(Function(g) g.Controls.OfType(Of CheckBox)()).First(Function(c) c.Text.StartsWith("Print to")).Checked = True
+                                Dim inside = d.Controls.OfType(Of GroupBox)().SelectMany(Function(g) g.Controls.Cast(Of Control)).ToArray()
+                                inside.OfType(Of CheckBox)().First(Function(c) c.Text.StartsWith("Print to")).Checked = True
+                                If ps.EndsWith("2.ps") Then
+                                    inside.OfType(Of RadioButton)().First(Function(c) c.Text = "Pa&ges").Checked = True
+                                    Dim range = inside.OfType(Of TextBox)().ToArray()
+                                    range(0).Text = "2" : range(1).Text = "3"
+                                End If
                                 d.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                             End If
                         End Sub
@@ -448,12 +454,23 @@ Public Class DocumentTests
         f.ButtonItem_Save.RaiseClick()
         f.ButtonItem_Print.RaiseClick()
         Assert.Equal(2, shown.Count)
-        Dim pages = File.ReadAllText(ps).Split({"%%Page:"}, StringSplitOptions.None).Skip(1).Select(Function(p) String.Concat(Text.RegularExpressions.Regex.Matches(p, "\((.*?)\)").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))).ToArray()
+        Dim pages = Printed(ps)
         Assert.Equal(3, pages.Length)
         Assert.Contains("Chapterone", pages(0))
         Assert.Contains("Remember", pages(0))
         Assert.Contains("mountain", pages(2))
+        ' Pages 2 to 3: two sheets, the first of them page 2.
+        ps = Path.Combine(Host.Work, "printed2.ps")
+        f.ButtonItem_Print.RaiseClick()
+        pages = Printed(ps)
+        Assert.Equal(2, pages.Length)
+        Assert.StartsWith("Chaptertwo", pages(0))
     End Sub
+
+    ''' <summary>The text shown on each page of a printed PostScript file.</summary>
+    Private Shared Function Printed(ps As String) As String()
+        Return File.ReadAllText(ps).Split({"%%Page:"}, StringSplitOptions.None).Skip(1).Select(Function(p) String.Concat(Text.RegularExpressions.Regex.Matches(p, "\((.*?)\)").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))).ToArray()
+    End Function
 
     ' FormFileShow: a picture the presenter shows (annotation-showfile) fills the student's screen; Escape or annotation-showend closes it.
     <Fact>

@@ -479,7 +479,7 @@ Partial Public Class Form1
 
 
     Private Sub PrintDocument1_BeginPrint(sender As Object, e As PrintEventArgs) Handles PrintDocument1.BeginPrint
-        currentPage = 0
+        currentPage = If(PrintDocument1.PrinterSettings.PrintRange = PrintRange.SomePages, PrintDocument1.PrinterSettings.FromPage - 1, 0)
         Application.DoEvents()
     End Sub
 
