@@ -65,19 +65,20 @@ Public Class DocumentTests
         f.ButtonItem_New.RaiseClick()
         Assert.NotNull(shown)
         Assert.Empty(f.MdiChildren)
-        ' A file outside the temp folder goes into the recent list (tests/data, opened only).
-        Dim book As String = Path.Combine(Host.Root, "tests", "data", "book.pdf")
+        ' A file outside the temp folder goes into the recent list (a copy beside the test program).
+        Dim book As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "recent.pdf")
+        File.Copy(Copy("book.pdf"), book, True)
         Drop(f, book)
         Assert.Equal(book, f.GetFormDocument().FileName)
         Assert.Equal(3, f.GetFormDocument().PdfDocument1.PageCount)
-        Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
+        Assert.Equal({"&1 recent.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
         f.ButtonItem_Close.RaiseClick()
         Assert.Empty(f.MdiChildren)
         f.ButtonItem_File1.RaiseClick()
         f.ButtonItem_File1.RaiseClick()
         Assert.Equal(1, f.MdiChildren.Length)
         Assert.Equal(book, f.GetFormDocument().FileName)
-        Assert.Equal({"&1 book.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
+        Assert.Equal({"&1 recent.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
     End Sub
 
     ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.
