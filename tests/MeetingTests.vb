@@ -626,6 +626,23 @@ Public Class MeetingTests
         ' Mono's browser control takes the address and shows nothing.
         Assert.True(Open(Of FormVoiceMeeting)().Visible)
     End Sub
+    ' The news opens by itself at the start (RSSShow); a feed that cannot be read is told.
+    <Fact>
+    Public Sub NewsAtStartUnreadable()
+        Host.Run(GetType(MeetingTests), NameOf(NewsMissingBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing},
+                 {"rss_url", New Uri(Path.Combine(Host.Root, "tests", "data", "missing.xml")).AbsoluteUri}})
+    End Sub
+
+    Public Shared Sub NewsMissingBody_Prepare(key As RegistryKey)
+        said.Clear()
+        Answer(Of Form)(Nothing)
+    End Sub
+
+    Public Shared Sub NewsMissingBody(f As Form1)
+        Host.Pump(500)
+        Assert.StartsWith(lorvaDex.My.Resources.Resources.MSG_NORSS, said.Single())
+        Assert.Empty(Open(Of FormRSS)().ListView1.Items)
+    End Sub
 #End Region
 
 #Region "J49 screen capture"
