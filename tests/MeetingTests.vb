@@ -318,6 +318,13 @@ Public Class MeetingTests
         Assert.Equal({1, 1}, {f.response_select(1), f.response_select(2)})
         Assert.Equal("2", graph.LabelX1.Text)
         Assert.Equal(2, graph.ListViewEx1.Items.Count)
+        ' Closed, the graph opens again from the ribbon with the answers kept.
+        graph.Close()
+        f.ButtonItem_QuizeGraph.RaiseClick()
+        Host.Pump(300)
+        graph = Open(Of FormQGraph)()
+        Assert.Equal({"Which port?", "2"}, {graph.LabelX_Question.Text, graph.LabelX1.Text})
+        Assert.Equal(2, graph.ListViewEx1.Items.Count)
         Dim report As FormHistory = Nothing
         Answer(Of FormHistory)(Sub(d)
                                    report = d
