@@ -223,6 +223,10 @@ Public Class AnnotationTests
         Drag(d, 100, 300, 250, 250)
         Type(d, "sticky three")
         Assert.Equal(3, Annots(d).Count)
+        ' another tool ends the sticky note mode: drawing opens no more edit boxes
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(d, 300, 200, 400, 100)
+        Assert.Empty(d.PdfPageView1.Controls.OfType(Of TextBox)())
         ' the free text's properties
         f.ButtonItem_Hand.RaiseClick()
         Host.OnDialog = Sub(dlg)
@@ -237,7 +241,7 @@ Public Class AnnotationTests
         Click(d, 175, 675, 2)
         d = SaveAndReopen(f)
         Dim texts = Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Contents).ToArray()
-        Assert.Equal({"note edited", "free edited", "sticky three"}, texts)
+        Assert.Equal({"note edited", "free edited", "sticky three", ""}, texts)
         Near(250, Annots(d)(1).PDFRectangle.URX)
         Near(250, Annots(d)(2).PDFRectangle.LLY)
     End Sub

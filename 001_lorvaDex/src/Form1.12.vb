@@ -376,6 +376,7 @@ Partial Public Class Form1
 
     Public Sub Reset_Button_Checked()
         g_freetextmode = False
+        g_fusenmode = False
 
         ButtonItem_EditHand.Checked = False
         ButtonItem_EditHand2.Checked = False
