@@ -114,6 +114,7 @@ Public Class AnnotationTests
         Assert.Equal({PDFAnnotationType.Highlight, PDFAnnotationType.StrikeOut, PDFAnnotationType.Underline}, Annots(d).Cast(Of PDFAnnotation).Select(Function(a) a.Type).ToArray())
         Assert.Equal(d.PdfPageView1.DefaultHighlightAnnotationColor.ToArgb(), Rgb(CType(Annots(d)(0), PDFHighlightAnnotation).Color).ToArgb())
         Assert.Equal(8, CType(Annots(d)(1), PDFTextMarkupAnnotation).QuadPoints.Length)
+        Assert.NotEqual(CType(Annots(d)(0), PDFTextMarkupAnnotation).QuadPoints(1), CType(Annots(d)(2), PDFTextMarkupAnnotation).QuadPoints(1))
     End Sub
 
     ' ---- J17 ----
