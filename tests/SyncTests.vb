@@ -35,9 +35,9 @@ Public Class SyncTests
     End Function
 
     ''' <summary>Posts a line to room R1 as the teacher's client does (mode=send).</summary>
-    Private Shared Sub Send(f As lorvaDex.Form1, line As String)
+    Private Shared Sub Send(f As lorvaDex.Form1, line As String, Optional from As String = "T001")
         Using c As New WebClient()
-            c.UploadValues(f.serverMessage_URL & "?mode=send&from=T001&to=R1", New Specialized.NameValueCollection From {{"xml", line}})
+            c.UploadValues(f.serverMessage_URL & "?mode=send&from=" & from & "&to=R1", New Specialized.NameValueCollection From {{"xml", line}})
         End Using
     End Sub
 
@@ -304,6 +304,28 @@ Public Class SyncTests
         ' With "rec" set at the start, each polled line is recorded as received (1).
         f.g_recwriter.Close()
         Assert.Contains("|1|control-tab," & other.PdfFileName & ",R1,", File.ReadAllText(Path.Combine(Host.Work, "rec.txt")))
+    End Sub
+
+    ''' <summary>A student's message reaches the teacher's message board (the server passes it to the room's teachers); the reply goes to the room.</summary>
+    <Fact>
+    Public Sub TeacherReceivesStudentMessage()
+        Host.Run(GetType(SyncTests), NameOf(TeacherBoardBody), Teacher)
+    End Sub
+
+    Public Shared Sub TeacherBoardBody_Prepare(key As Microsoft.Win32.RegistryKey)
+        SignIn("teacher")
+    End Sub
+
+    Public Shared Sub TeacherBoardBody(f As lorvaDex.Form1)
+        Recv(f.serverMessage_URL, "W2", True)
+        ' As a student's client sends it: text, name, user id, uid (empty in HTTP mode), room, group.
+        Send(f, "control-admin-msg," & lorvaDex.Common.EncodeBase64("a question") & "," & lorvaDex.Common.EncodeBase64("Student One") & ",S001,,R1,", "S001")
+        WaitFor(Function() Application.OpenForms.OfType(Of lorvaDex.FormPostMsg)().Any(Function(b) b.TextBox_Msg.Text = "a question"), "the message board")
+        Dim board = Application.OpenForms.OfType(Of lorvaDex.FormPostMsg)().Single()
+        Assert.Equal("Student One", board.ListView1.Items(0).SubItems(1).Text)
+        board.TextBox_Reply.Text = "an answer"
+        board.Button_Send.PerformClick()
+        Assert.StartsWith("control-to-msg,R1," & lorvaDex.Common.EncodeBase64("an answer") & ",", Recv(f.serverMessage_URL, "W2").Single())
     End Sub
 
     Public Shared Sub StudentFollowsBody_Prepare(key As Microsoft.Win32.RegistryKey)
