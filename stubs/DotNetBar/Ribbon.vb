@@ -82,13 +82,12 @@ Namespace DevComponents.DotNetBar
         Public Sub New()
             WrapContents = False
             AutoScroll = True
-            HorizontalScroll.SmallChange = 60
         End Sub
 
         Protected Overrides Sub OnSizeChanged(e As EventArgs)
             MyBase.OnSizeChanged(e)
-            If ClientSize.Height = _h Then Return
-            _h = ClientSize.Height
+            If Height = _h Then Return
+            _h = Height
             For Each b In Controls.OfType(Of RibbonBar)()
                 b.RecalcLayout()
             Next
@@ -141,7 +140,7 @@ Namespace DevComponents.DotNetBar
             BaseItem.Fill(made.Items, Items, False)
             _all = made.Items.Cast(Of ToolStripItem)().ToList()
             made.Items.Clear()
-            Dim avail = If(Parent Is Nothing, 100, Parent.ClientSize.Height - SystemInformation.HorizontalScrollBarHeight - Margin.Vertical) - _caption.Height - 4
+            Dim avail = If(Parent Is Nothing, 100, Parent.Height - SystemInformation.HorizontalScrollBarHeight - Margin.Vertical) - _caption.Height - 4
             Dim w = 0, total = 0
             For Each t In _all
                 If t.Available Then w = Math.Max(w, Wide(t)) : total += Wide(t)

@@ -262,7 +262,9 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
+        ' A hidden selected tab gives way to the first visible one.
         Private Sub ShowTabs()
+            If SelectedTab IsNot Nothing AndAlso Not SelectedTab.Visible Then SelectedTabIndex = Tabs.ToList().FindIndex(Function(t) t.Visible) : Return
             _buttons.Fill(Tabs, _sel)
             For i = 0 To Tabs.Count - 1
                 If Tabs(i).AttachedControl IsNot Nothing Then Tabs(i).AttachedControl.Visible = (i = _sel)
