@@ -388,6 +388,13 @@ Public Class SyncTests
                         End Sub
         Send(f, "message,class ends")
         WaitFor(Function() shown = "message,class ends", "server message")
+        ' The server ends the stream (mode=end); the client connects again and goes on receiving.
+        Using c As New WebClient()
+            c.UploadString(f.serverMessage_URL & "?mode=end&from=S001&group=R1", "")
+        End Using
+        Host.Pump(3000)
+        Send(f, "message,once more")
+        WaitFor(Function() shown = "message,once more", "after reconnecting")
         f.CheckBoxItem_NoRecive.Checked = True
         Send(f, "control-page," & (1 - v.PageNumber) & ",two.pdf,R1,")
         Dim page = v.PageNumber
