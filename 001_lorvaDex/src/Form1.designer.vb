@@ -616,6 +616,8 @@ Partial Class Form1
         'SliderItem_Zoom
         '
         Me.SliderItem_Zoom.Name = "SliderItem_Zoom"
+        Me.SliderItem_Zoom.Minimum = 10
+        Me.SliderItem_Zoom.Maximum = 400
         '
         'ButtonItem_Left
         '
@@ -1592,7 +1594,7 @@ Partial Class Form1
         'ButtonItem_Fusen
         '
         Me.ButtonItem_Fusen.Name = "ButtonItem_Fusen"
-        Me.ButtonItem_Fusen.Text = My.Resources.TEXT_STICKY
+        Me.ButtonItem_Fusen.Text = "Sticky note"
         '
         'ButtonItem_ConnectLine
         '
