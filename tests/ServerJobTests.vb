@@ -238,12 +238,14 @@ Public Class ServerJobTests
         Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
     End Sub
 
-    ' Job 45: the on-demand print order zips the open documents and uploads them with the address; the payment page follows.
+    ' Job 45: the on-demand print order, priced for colour two pages a sheet, needs a postcode; it zips the open documents and
+    ' uploads them with the address; the payment page follows.
     <Fact>
     Public Sub PrintOrderUploads()
         Host.Run(GetType(ServerJobTests), NameOf(PrintOrderUploadsBody))
         Dim order = Path.Combine(Host.ServerData(), "print", "000001")
         Assert.Contains("<Dist_Zip>100-0001</Dist_Zip>", File.ReadAllText(order & ".xml"))
+        Assert.Contains("<TotalAmount>530</TotalAmount>", File.ReadAllText(order & ".xml"))
         Assert.Contains("slides.pdf", File.ReadAllText(order & ".zip"))
     End Sub
 
@@ -256,7 +258,10 @@ Public Class ServerJobTests
         Host.OnDialog = Sub(d)
                             If TypeOf d Is lorvaDex.FormOnPrint Then
                                 Dim p = CType(d, lorvaDex.FormOnPrint)
-                                p.TextBoxX_Zip.Text = "100-0001"
+                                If busy.Contains(d) Then Return
+                                p.CheckBoxX_Color.Checked = True
+                                p.CheckBox_Page2.Checked = True
+                                p.TextBoxX_Zip.Text = If(said.Count = 0, "", "100-0001")
                                 p.TextBoxX_Addr1.Text = "1 Main St"
                                 p.TextBoxX_Tel.Text = "03-0000"
                                 p.DateTimeInput_Deliver.Value = Today.AddDays(3)
@@ -268,6 +273,7 @@ Public Class ServerJobTests
                         End Sub
         f.ButtonItem_OnDemandPrint.RaiseClick()
         Assert.True(paid)
+        Assert.StartsWith("郵便番号", said(0))
     End Sub
 
     ' Job 3, crash recovery: the .sav copy of an interrupted session and its page notes reopen after the login.
