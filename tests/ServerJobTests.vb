@@ -449,4 +449,33 @@ Public Class ServerJobTests
         Assert.Equal({"DialogCourse"}, seen.Distinct())
     End Sub
 
+    ' Job 3 on a plain server: the next start lists the user's saved sets and reopens the chosen course's document with its note.
+    <Fact>
+    Public Sub SavedSetReopensAtStart()
+        Host.Run(GetType(ServerJobTests), NameOf(KitNoteSavedBody), Plain)
+        Host.Run(GetType(ServerJobTests), NameOf(SavedSetReopensAtStartBody), Plain)
+    End Sub
+
+    Public Shared Sub KitNoteSavedBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student2")
+    End Sub
+
+    Public Shared Sub KitNoteSavedBody(f As lorvaDex.Form1)
+        f.ButtonItem_OpenSrv.RaiseClick()
+        Dim doc = CType(f.MdiChildren.First(Function(c) c.Text = "Introduction"), lorvaDex.FormDocument)
+        doc.Activate()
+        doc.RichTextBox1.Text = "Read chapter 2"
+        f.ButtonItem_Save.RaiseClick()
+    End Sub
+
+    Public Shared Sub SavedSetReopensAtStartBody_Prepare(key As RegistryKey)
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001"), Path.Combine(Host.Work, "eKitPath", "C001"))
+        KitNoteSavedBody_Prepare(key)
+    End Sub
+
+    Public Shared Sub SavedSetReopensAtStartBody(f As lorvaDex.Form1)
+        Dim doc = CType(f.MdiChildren.Single(), lorvaDex.FormDocument)
+        Assert.Equal("Read chapter 2", doc.notes_text(0))
+    End Sub
+
 End Class
