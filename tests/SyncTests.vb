@@ -132,6 +132,8 @@ Public Class SyncTests
         Drag(v, 80, 65, 100, 75)
         f.ButtonItem_Pen.RaiseClick()
         Drag(v, 150, 20, 250, 180, 150)
+        ' "Send page" sends every annotation of the page again (a student who came late gets them; one who has them keeps one copy).
+        f.ButtonItem_SendPage.RaiseClick()
         f.ButtonItem_Pointer.RaiseClick()
         Drag(v, 300, 300, 300, 300)
         f.ButtonItem_EditHand.RaiseClick()
@@ -335,7 +337,7 @@ Public Class SyncTests
     ''' <summary>Each line the teacher's client sent, posted in turn: the student's window follows over the event stream.</summary>
     Public Shared Sub StudentFollowsBody(f As lorvaDex.Form1)
         Dim d = OpenTwoPages(f), v = d.PdfPageView1, annots = d.PdfDocument1.Pages(0).Annotations
-        Dim n As Integer
+        Dim n As Integer, again As Boolean
         Dim done = Function(ss As String())
                        Dim q = ss(1).Split(ChrW(1))
                        Select Case ss(0)
@@ -364,7 +366,7 @@ Public Class SyncTests
                            Case "control-syncoff" : Return f.LabelItem_Status.Text.EndsWith("control-syncoff")
                            Case "note_text", "note_text_s" : Return CType(f.ActiveMdiChild, lorvaDex.FormDocument).RichTextBox1.Text.Contains(If(ss(0) = "note_text", "read page 1", "xxxx"))
                        End Select
-                       Return annots.Count = n + 1
+                       Return annots.Count = n + If(again, 0, 1)
                    End Function
         ' The lines the teacher's client sent, as a listener of the room received them.
         Dim sent = Recv(f.serverMessage_URL, "W1").Where(Function(l) Kinds.Contains(l.Split(","c)(0))).ToArray()
@@ -379,7 +381,10 @@ Public Class SyncTests
                 Host.Pump(100)
             Loop
             Assert.True(done(ss), line)
+            ' The long stroke is the last annotation drawn: what follows it is the page sent again.
+            again = again Or ss(0) = "annotation-ink-file"
         Next
+        Assert.Equal(7, annots.Count)
         ' Over the event stream a server message shows in a box; with "no receive" checked nothing is applied.
         Dim shown As String = Nothing
         Host.OnDialog = Sub(m)
