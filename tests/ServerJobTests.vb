@@ -300,7 +300,7 @@ Public Class ServerJobTests
     End Sub
 
     ' The login dialog's rules: a wrong password keeps it open with the server's message; several organisations ask for one;
-    ' the login ID is remembered for the next dialog; a required new password must be confirmed, then the server keeps it.
+    ' the login ID is remembered for the next dialog; a required new password must be confirmed, then the server keeps it; working offline turns the server sync off.
     <Fact>
     Public Sub LoginRules()
         Host.Run(GetType(ServerJobTests), NameOf(LoginRulesBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"loginid_remain", "1"}})
@@ -346,6 +346,14 @@ Public Class ServerJobTests
         Assert.Equal(New Object() {"multi", True, True}, seen.Skip(3))
         Assert.Equal("N001", f.g_iesUserID)
         Assert.True(f.g_iesSucess)
+        Assert.True(f.g_Open_ServerSync And f.g_Save_ServerSync)
+        f.g_iesSucess = False
+        script.Enqueue(Sub(d)
+                           d.CheckBoxX1.Checked = True
+                           Press(d, d.Button2)
+                       End Sub)
+        f.ButtonItem_OpenSrv.RaiseClick()
+        Assert.False(f.g_iesSucess Or f.g_Open_ServerSync Or f.g_Save_ServerSync)
     End Sub
 
     ' Job 8 without a course: saving a PDF from disk asks for the training company and the course, then stores the note under that course.
