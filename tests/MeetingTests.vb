@@ -66,6 +66,14 @@ Public Class MeetingTests
                         End Sub
     End Sub
 
+    ' The next VNC datagram (other clients on this machine may send theirs to the same port).
+    Shared Function Datagram(udp As Net.Sockets.UdpClient) As String
+        Do
+            Dim d = Text.Encoding.ASCII.GetString(udp.Receive(Nothing))
+            If d.StartsWith("vnc-") Then Return d
+        Loop
+    End Function
+
     Shared Function B64(s As String) As String
         Return Common.EncodeBase64(s)
     End Function
@@ -91,7 +99,7 @@ Public Class MeetingTests
     ' A member of the meeting gets the minutes from the server at the start.
     Public Shared Sub MinutesAtStartBody(f As Form1)
         Dim m = f.MdiChildren.OfType(Of FormMinutes)().Single()
-        Assert.Equal("Weekly", m.TextBoxX_Title.Text)
+        Assert.Equal("Weekly 2", m.TextBoxX_Title.Text)
         Assert.Equal(1, m.AdvTree1.Nodes.Count)
     End Sub
 
@@ -521,11 +529,11 @@ Public Class MeetingTests
             f.ButtonItem_VNC.RaiseClick()
             Dim server As FormVNCServer = GetType(Form1).GetField("formVNCServer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
             Assert.Equal("VNC server on", server.AxCSC_ServerXControl1.Text)
-            Assert.Equal("vnc-on," & f.my_ipaddr & ",vncpw," & f.ComboBoxItem_Monitor.SelectedIndex & ",R1,", Text.Encoding.ASCII.GetString(udp.Receive(Nothing)))
+            Assert.Equal("vnc-on," & f.my_ipaddr & ",vncpw," & f.ComboBoxItem_Monitor.SelectedIndex & ",R1,", Datagram(udp))
             Assert.Equal("vnc-on,203.0.113.7,vncpw," & f.ComboBoxItem_Monitor.SelectedIndex & ",R1,", Queue(f, "S001"))
             f.ButtonItem_VNC.RaiseClick()
             Assert.True(server.IsDisposed)
-            Assert.Equal("vnc-off,,R1,", Text.Encoding.ASCII.GetString(udp.Receive(Nothing)))
+            Assert.Equal("vnc-off,,R1,", Datagram(udp))
         End Using
         Assert.Equal("vnc-off,,R1,", Queue(f, "S001"))
         f.ButtonItem_RDP.RaiseClick()
