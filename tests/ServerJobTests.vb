@@ -40,7 +40,8 @@ Public Class ServerJobTests
         Press(d, CType(d.AcceptButton, Button))
     End Sub
 
-    ' Answers the course sign-in (Dialog1, then DialogLogin as who), the server choice, and message boxes (Yes or OK).
+    ' Answers the sign-in dialogs (Dialog1, then DialogLogin as who), the server choice, the lists (the row pick), the
+    ' enrolment (enter) and message boxes (Yes or OK, their text kept in said); cancels any other dialog.
     Shared Sub SignIn(d As Form, who As String, Optional pick As String = "C001")
         If TypeOf d Is lorvaDex.DialogServer Then
             CType(d, lorvaDex.DialogServer).ListBox1.SelectedIndex = 0
@@ -56,8 +57,12 @@ Public Class ServerJobTests
             Press(d, l.Button1)
         ElseIf TypeOf d Is lorvaDex.FormServerList Then
             Dim row = CType(d, lorvaDex.FormServerList).ListViewEx1.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = pick OrElse i.SubItems(1).Text = pick)
-            If row Is Nothing Then d.DialogResult = DialogResult.Cancel Else row.Selected = True
-            Press(d, CType(d, lorvaDex.FormServerList).ButtonX_OK)
+            If row Is Nothing Then
+                d.DialogResult = DialogResult.Cancel
+            Else
+                row.Selected = True
+                Press(d, CType(d, lorvaDex.FormServerList).ButtonX_OK)
+            End If
         ElseIf TypeOf d Is lorvaDex.DialogCourse Then
             Dim l = CType(d, lorvaDex.DialogCourse).ListViewEx1
             l.Items.Cast(Of ListViewItem).First(Function(i) i.Text = pick).Selected = True
