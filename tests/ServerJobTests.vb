@@ -122,7 +122,7 @@ Public Class ServerJobTests
         Assert.Equal("Agenda", f.MdiChildren.Single().Text)
     End Sub
 
-    ' Job 4 (after a meeting start with its start page): Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp.
+    ' Job 4 (after a meeting start with its start page): Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp and the autosaved copy.
     <Fact>
     Public Sub ExitLeavesAndKeepsState()
         Host.Run(GetType(ServerJobTests), NameOf(ExitLeavesAndKeepsStateBody), New Dictionary(Of String, String)(Meeting) From {{"startpage_url", Host.ServerUrl & "start.html"}})
@@ -138,10 +138,16 @@ Public Class ServerJobTests
         Assert.IsType(Of lorvaDex.FormWebBrowser)(f.MdiChildren(0))
         Assert.True(File.Exists(tmp))
         Assert.Equal("true", Rest("isjoin", "UserID", "S001", "CourseID", "C002", "RoomID", "R2"))
+        Dim doc = f.MdiChildren.OfType(Of lorvaDex.FormDocument).Single()
+        doc.RichTextBox1.Text = "autosaved"
+        doc.Timer1.Interval = 50
+        Host.Pump(300)
+        Assert.NotEmpty(Directory.GetFiles(Path.GetDirectoryName(tmp), "*.sav"))
         f.WindowState = FormWindowState.Normal
         f.Left = 37
         f.ButtonItem_Exit.RaiseClick()
         Assert.False(File.Exists(tmp))
+        Assert.Empty(Directory.GetFiles(Path.GetDirectoryName(tmp), "*.sav"))
         Using key = Registry.CurrentUser.OpenSubKey(Host.RegistryPath)
             Assert.Equal(37, key.GetValue("Left"))
         End Using

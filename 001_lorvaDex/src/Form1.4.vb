@@ -356,11 +356,11 @@ Partial Public Class Form1
             End If
 
             ' The .sav and .note companions are deleted for every temp file, course or not.
-            If File.Exists(tempfile & ".sav") Then
-                File.Delete(tempfile & ".sav")
+            If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".sav") Then
+                File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".sav")
             End If
-            If File.Exists(tempfile & ".note") Then
-                File.Delete(tempfile & ".note")
+            If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".note") Then
+                File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".note")
             End If
             fileIndex = fileIndex + 1
         Next
