@@ -294,13 +294,34 @@ Public Class ServerJobTests
     End Sub
 
     Public Shared Sub InterruptedSessionRecoversBody_Prepare(key As RegistryKey)
-        Dim d = Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Student Sato")))
-        Directory.CreateDirectory(d)
-        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "intro.pdf"), Path.Combine(d, "rec.sav"))
-        File.WriteAllText(Path.Combine(d, "rec.note"), "<telnoNorView_View><telnoNorView_Page page=""1""><telnoNorView_Notes>Half done</telnoNorView_Notes></telnoNorView_Page></telnoNorView_View>")
-        File.WriteAllText(Path.Combine(d, "course.tmp"), Path.Combine(d, "rec.tmp") & ",intro.pdf,Recovered")
-        File.WriteAllText(Path.Combine(d, "coursex.tmp"), "C001,101")
+        Interrupted("Student Sato", "C001", "intro.pdf")
+        File.WriteAllText(Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Student Sato")), "coursex.tmp"), "C001,101")
         Host.OnDialog = Sub(x) SignIn(x, "student1")
+    End Sub
+
+    ' Leaves what an interrupted session of user leaves in the temp folder: the autosaved copy, its notes and the recovery list.
+    Shared Sub Interrupted(user As String, course As String, pdf As String)
+        Dim d = Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(user)))
+        Directory.CreateDirectory(d)
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", course, pdf), Path.Combine(d, "rec.sav"))
+        File.WriteAllText(Path.Combine(d, "rec.note"), "<telnoNorView_View><telnoNorView_Page page=""1""><telnoNorView_Notes>Half done</telnoNorView_Notes></telnoNorView_Page></telnoNorView_View>")
+        File.WriteAllText(Path.Combine(d, "course.tmp"), Path.Combine(d, "rec.tmp") & "," & pdf & ",Recovered")
+    End Sub
+
+    ' The same for a meeting: the recovery comes after the meeting is chosen.
+    <Fact>
+    Public Sub InterruptedMeetingRecovers()
+        Host.Run(GetType(ServerJobTests), NameOf(InterruptedMeetingRecoversBody), Meeting)
+    End Sub
+
+    Public Shared Sub InterruptedMeetingRecoversBody_Prepare(key As RegistryKey)
+        Interrupted("Student Suzuki", "C002", "agenda.pdf")
+        Host.OnDialog = Sub(x) SignIn(x, "student2", "C002")
+    End Sub
+
+    Public Shared Sub InterruptedMeetingRecoversBody(f As lorvaDex.Form1)
+        Assert.Equal("Recovered", f.MdiChildren.Single().Text)
+        Assert.Equal("Half done", CType(f.MdiChildren(0), lorvaDex.FormDocument).RichTextBox1.Text)
     End Sub
 
     Public Shared Sub InterruptedSessionRecoversBody(f As lorvaDex.Form1)

@@ -151,7 +151,7 @@ Partial Public Class Form1
                 If MsgBox(My.Resources.MSG_CONF_RECOV, MsgBoxStyle.YesNo, oTitle) = MsgBoxResult.Yes Then
                     g_recovert_mode = True
                     For idx = 0 To savefile_list.Length - 1
-                        strDirPath = savefile_list(idx).Replace(".sav", "")
+                        strDirPath = savefile_list(idx).Replace(".sav", ".tmp")
                         IO.File.Delete(strDirPath)
                         IO.File.Copy(savefile_list(idx), strDirPath)
                         file_attr = IO.File.GetAttributes(strDirPath)
@@ -177,8 +177,8 @@ Partial Public Class Form1
                         targetFound = CType(Me.ActiveMdiChild, FormDocument)
                         targetFound.ha_origianl_id.Clear()
 
-                        If System.IO.File.Exists(aryLine(0) + ".note") Then
-                            Dim xmlFileReader As XmlTextReader = New XmlTextReader(aryLine(0) + ".note")
+                        If System.IO.File.Exists(System.IO.Path.ChangeExtension(aryLine(0), ".note")) Then
+                            Dim xmlFileReader As XmlTextReader = New XmlTextReader(System.IO.Path.ChangeExtension(aryLine(0), ".note"))
                             xmlFileReader.XmlResolver = Nothing
                             Dim page As Integer
                             Dim origianl_id As String
