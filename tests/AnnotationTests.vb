@@ -275,6 +275,20 @@ Public Class AnnotationTests
         Click(d, 150, 675, 2)
         l = Annots(SaveAndReopen(f)).OfType(Of PDFLinkAnnotation).Single()
         Assert.Equal("https://example.org/", CType(l.Action, Actions.PDFUriAction).URI)
+        ' a link to another open document switches to it
+        d = f.GetFormDocument()
+        l.Action = New Actions.PDFUriAction("slides.pdf")
+        Dim slides As String = Path.Combine(f.g_ekitpath, "slides.pdf")
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "slides.pdf"), slides, True)
+        f.ButtonItem_File3.Tag = slides
+        f.ButtonItem_File3.RaiseClick()
+        Host.Pump(300)
+        d.Activate()
+        Host.Pump(200)
+        f.ButtonItem_Hand.RaiseClick()
+        Assert.Same(d, f.GetFormDocument())
+        Click(d, 150, 675)
+        Assert.Equal("slides.pdf", f.GetFormDocument().PdfFileName)
     End Sub
 
     ' ---- J23 ----
