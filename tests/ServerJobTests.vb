@@ -204,10 +204,23 @@ Public Class ServerJobTests
         Assert.Empty(doc.PdfDocument1.Pages(0).Annotations)
     End Sub
 
-    ' Job 10 on a plain server: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens another course's kit.
+    ' Job 10 on a plain server: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens
+    ' another course's kit. In a meeting, RefDoc adds the picked document.
     <Fact>
     Public Sub ServerDocumentsDownload()
         Host.Run(GetType(ServerJobTests), NameOf(ServerDocumentsDownloadBody), Plain)
+        Host.Run(GetType(ServerJobTests), NameOf(MeetingReferenceOpensBody), Meeting)
+    End Sub
+
+    Public Shared Sub MeetingReferenceOpensBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student2", "C002")
+    End Sub
+
+    ' A meeting's RefDoc downloads the picked document of another course from the document server.
+    Public Shared Sub MeetingReferenceOpensBody(f As lorvaDex.Form1)
+        Host.OnDialog = Sub(d) SignIn(d, "student2", "Safety Rules")
+        f.ButtonItem_RefDoc.RaiseClick()
+        Assert.Equal({"Agenda", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
     End Sub
 
     Public Shared Sub ServerDocumentsDownloadBody_Prepare(key As RegistryKey)
