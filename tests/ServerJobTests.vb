@@ -531,4 +531,23 @@ Public Class ServerJobTests
         Assert.Equal("Read chapter 2", doc.notes_text(0))
     End Sub
 
+    ' Job 3 for a simple course viewer without an enrolment server: the kit opens with no enrolment asked.
+    <Fact>
+    Public Sub EasyCourseOpensWithoutEnrolment()
+        Host.Run(GetType(ServerJobTests), NameOf(EasyCourseOpensWithoutEnrolmentBody), New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "easy"}, {"enroll_server", Nothing}})
+    End Sub
+
+    Public Shared Sub EasyCourseOpensWithoutEnrolmentBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d)
+                            seen.Add(d.GetType().Name)
+                            SignIn(d, "student2")
+                        End Sub
+    End Sub
+
+    Public Shared Sub EasyCourseOpensWithoutEnrolmentBody(f As lorvaDex.Form1)
+        Assert.Equal(lorvaDex.Form1.ViewerType.Course_Easy, f.g_viewertype)
+        Assert.Equal(2, f.MdiChildren.Length)
+        Assert.DoesNotContain("DialogEnroll", seen)
+    End Sub
+
 End Class

@@ -468,10 +468,8 @@ Partial Public Class Form1
                                         g_courseschid = courseSchIDLists.Item(FormServerList.selected_index).InnerText
                                     End If
 
-                                    ' And binds tighter than Or, so this reads (enroll_server <>
-                                    ' "" And Course) Or Course_Easy: a Course_Easy viewer enters
-                                    ' this block even when enroll_server is empty.
-                                    If enroll_server <> "" And g_viewertype = ViewerType.Course Or g_viewertype = ViewerType.Course_Easy Then
+                                    ' Enrolment needs an enrolment server, for both course viewers.
+                                    If enroll_server <> "" And (g_viewertype = ViewerType.Course Or g_viewertype = ViewerType.Course_Easy) Then
 
                                         dlgEnroll.frmForm1 = Me
                                         dlgEnroll.g_courseid = g_courseid
