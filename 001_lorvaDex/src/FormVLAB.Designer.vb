@@ -24,17 +24,14 @@ Partial Class FormVLAB
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormVLAB))
 
-        If Not Environment.Is64BitProcess Then
             Me.AxCSC_ViewerXControl1 = New AxViewerX.AxCSC_ViewerXControl()
             CType(Me.AxCSC_ViewerXControl1, System.ComponentModel.ISupportInitialize).BeginInit()
-        End If
 
         Me.SuspendLayout()
 
         '
         'AxCSC_ViewerXControl1
         '
-        If Not Environment.Is64BitProcess Then
             Me.AxCSC_ViewerXControl1.Dock = System.Windows.Forms.DockStyle.Fill
             Me.AxCSC_ViewerXControl1.Enabled = True
             Me.AxCSC_ViewerXControl1.Location = New System.Drawing.Point(0, 0)
@@ -42,7 +39,6 @@ Partial Class FormVLAB
             Me.AxCSC_ViewerXControl1.OcxState = CType(resources.GetObject("AxCSC_ViewerXControl1.OcxState"), System.Windows.Forms.AxHost.State)
             Me.AxCSC_ViewerXControl1.Size = New System.Drawing.Size(537, 322)
             Me.AxCSC_ViewerXControl1.TabIndex = 0
-        End If
 
         '
         'FormVLAB
@@ -50,16 +46,12 @@ Partial Class FormVLAB
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(537, 322)
-        If Not Environment.Is64BitProcess Then
             Me.Controls.Add(Me.AxCSC_ViewerXControl1)
-        End If
         Me.Name = "FormVLAB"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.Text = "FormVLAB"
-        If Not Environment.Is64BitProcess Then
             CType(Me.AxCSC_ViewerXControl1, System.ComponentModel.ISupportInitialize).EndInit()
-        End If
         Me.ResumeLayout(False)
 
     End Sub
