@@ -577,7 +577,7 @@ Partial Public Class Form1
         ' Disabled after any stop, even while other lab slots are still connected.
         ButtonItem_LabCAD.Enabled = False
 
-        If Not ButtonItem_LabStart1.Enabled And Not ButtonItem_LabStart2.Enabled And Not ButtonItem_LabStart3.Enabled Then
+        If ButtonItem_LabStart1.Enabled And ButtonItem_LabStart2.Enabled And ButtonItem_LabStart3.Enabled Then
             If g_httptunnel Then
                 If pid = 0 Then
                     Return
