@@ -598,7 +598,68 @@ Public Class MeetingTests
 #End Region
 
 #Region "J43 virtual lab"
-    ' (The lab window's viewer exists only in a 32-bit process, FormVLAB.Designer.vb; under 64-bit Mono the lab opens no further than this.)
+    <Fact>
+    Public Sub LabStartsAndStops()
+        Host.Run(GetType(MeetingTests), NameOf(LabBody), Meeting)
+    End Sub
+
+    Public Shared Sub LabBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+    End Sub
+
+    ' The server names the lab host of seat "*"; Ctrl+Alt+Del and paste go to the active lab window.
+    Public Shared Sub LabBody(f As Form1)
+        f.ButtonItem_LabStart1.RaiseClick()
+        Dim lab = f.MdiChildren.OfType(Of FormVLAB)().Single()
+        Assert.Equal("Network Lab", lab.Text)
+        Assert.Equal("VNC 127.0.0.1:5902", lab.AxCSC_ViewerXControl1.Text)
+        Assert.Equal("labpass", lab.AxCSC_ViewerXControl1.Password)
+        Assert.True(f.ButtonItem_LabStop1.Enabled And f.ButtonItem_LabCAD.Enabled)
+        lab.Activate()
+        f.ButtonItem_LabCAD.RaiseClick()
+        Clipboard.SetText("ls -l")
+        f.ButtonItem_Lab_Past.RaiseClick()
+        Assert.Equal(lorvaDex.My.Resources.Resources.MSG_CLIPBOARD, f.LabelItem_Status.Text)
+        f.ButtonItem_LabStop1.RaiseClick()
+        Assert.Empty(f.MdiChildren.OfType(Of FormVLAB)())
+        Assert.True(f.ButtonItem_LabStart1.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub LabThroughTunnel()
+        Host.Run(GetType(MeetingTests), NameOf(TunnelBody), Meeting)
+    End Sub
+
+    Public Shared Sub TunnelBody_Prepare(key As RegistryKey)
+        SignInStudent(key)
+        key.SetValue("HTTPTunnel", "True")
+        key.SetValue("HTTPTunnelPort", "18763")
+        ' htc.exe lies beside the program, which starts it by name.
+        Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ' The tunnel client forwards the local port to the host the server names; Stop ends it.
+    Public Shared Sub TunnelBody(f As Form1)
+        Dim others = Process.GetProcessesByName("htc").Select(Function(p) p.Id).ToList()
+        f.ButtonItem_LabStart1.RaiseClick()
+        Dim lab = f.MdiChildren.OfType(Of FormVLAB)().Single()
+        Assert.Equal("VNC localhost:18763", lab.AxCSC_ViewerXControl1.Text)
+        Dim htc = Process.GetProcessesByName("htc").Single(Function(p) Not others.Contains(p.Id))
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 5902)
+        l.Start()
+        Try
+            Using c As New Net.Sockets.TcpClient("127.0.0.1", 18763), s = l.AcceptTcpClient()
+                c.GetStream().Write({42}, 0, 1)
+                Assert.Equal(42, s.GetStream().ReadByte())
+            End Using
+            f.ButtonItem_LabStop1.RaiseClick()
+            Assert.True(htc.WaitForExit(3000))
+        Finally
+            l.Stop()
+            If Not htc.HasExited Then htc.Kill()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LabTunnelNeedsLogin()
         Host.Run(GetType(MeetingTests), NameOf(LabLoginBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
