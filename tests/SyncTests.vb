@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-picture", "annotation-ink-file", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-picture", "annotation-ink-file", "annotation-paint", "annotation-video", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -132,6 +132,15 @@ Public Class SyncTests
         Drag(v, 80, 65, 100, 75)
         f.ButtonItem_Pen.RaiseClick()
         Drag(v, 150, 20, 250, 180, 150)
+        ' A painting on the in-line overlay; a video (its click sends nothing: it goes with the page below).
+        f.ButtonItem_PaintInLine.RaiseClick()
+        Drag(Application.OpenForms.OfType(Of lorvaDex.FormTablet)().Single().PictureBox1, 300, 300, 340, 330)
+        f.ButtonItem_Paint_Close.RaiseClick()
+        Dim vid = Path.Combine(Host.Work, "clip.mp4")
+        File.WriteAllText(vid, "clip")
+        f.video_filename = vid
+        f.g_videomode = True
+        Drag(v, 250, 30, 250, 30)
         ' "Send page" sends every annotation of the page again (a student who came late gets them; one who has them keeps one copy).
         f.ButtonItem_SendPage.RaiseClick()
         f.ButtonItem_Pointer.RaiseClick()
@@ -337,7 +346,7 @@ Public Class SyncTests
     ''' <summary>Each line the teacher's client sent, posted in turn: the student's window follows over the event stream.</summary>
     Public Shared Sub StudentFollowsBody(f As lorvaDex.Form1)
         Dim d = OpenTwoPages(f), v = d.PdfPageView1, annots = d.PdfDocument1.Pages(0).Annotations
-        Dim n As Integer, again As Boolean
+        Dim n As Integer, sent1 As Boolean, again As Boolean, firsts As New HashSet(Of String)
         Dim done = Function(ss As String())
                        Dim q = ss(1).Split(ChrW(1))
                        Select Case ss(0)
@@ -375,16 +384,17 @@ Public Class SyncTests
         For Each line In sent
             Dim ss = line.Split(","c)
             n = annots.Count
+            again = sent1 And Not firsts.Add(ss(0))
             Send(f, line)
             Dim till = Now.AddSeconds(5)
             Do Until done(ss) Or Now > till
                 Host.Pump(100)
             Loop
             Assert.True(done(ss), line)
-            ' The long stroke is the last annotation drawn: what follows it is the page sent again.
-            again = again Or ss(0) = "annotation-ink-file"
+            ' After the painting the page is sent again: a kind seen before is then a copy.
+            sent1 = sent1 Or ss(0) = "annotation-paint"
         Next
-        Assert.Equal(7, annots.Count)
+        Assert.Equal(9, annots.Count)
         ' Over the event stream a server message shows in a box; with "no receive" checked nothing is applied.
         Dim shown As String = Nothing
         Host.OnDialog = Sub(m)
