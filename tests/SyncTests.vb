@@ -286,6 +286,9 @@ Public Class SyncTests
         WaitFor(Function() Not Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any(), "normal screen")
         Send(f, "note_text," & lorvaDex.Common.EncodeBase64("<<teacher>>" & vbCrLf & "read page 1") & "," & other.PdfFileName & ",0,R1,")
         WaitFor(Function() other.RichTextBox1.Text.Contains("read page 1"), "note")
+        ' A document attachment (no sender in the program: the layout its receiver reads).
+        Send(f, "annotation-file," & String.Join(ChrW(1), lorvaDex.Common.EncodeBase64("notes.txt"), lorvaDex.Common.EncodeBase64("class notes"), lorvaDex.Common.compressData(Text.Encoding.ASCII.GetBytes("see page 2")), other.PdfFileName) & ",R1,")
+        WaitFor(Function() other.PdfDocument1.FileAttachments.Cast(Of O2S.Components.PDFView4NET.PDFFileAttachment)().Any(Function(a) a.FileName = "notes.txt" AndAlso Text.Encoding.ASCII.GetString(a.Data) = "see page 2"), "attachment")
         Send(f, "control-lockon," & lorvaDex.Common.EncodeBase64("pw") & ",R1,")
         WaitFor(Function() Not f.Visible, "lock")
         ' The tray menu's unlock asks for the teacher's password; a wrong one leaves the window hidden.
