@@ -1790,6 +1790,8 @@ Partial Class Form1
         Me.ToolStripMenuItem_Unlock.Visible = False
         Me.NotifyIcon1.ContextMenuStrip = Me.ContextMenuStrip1
         Me.NotifyIcon1.Text = My.Resources.TITLE
+        Me.NotifyIcon1.Icon = Me.Icon
+        Me.NotifyIcon1.Visible = True
         Me.ImageList_Type.Images.AddRange(New System.Drawing.Image() {My.Resources.icon_rectangle, My.Resources.icon_line, My.Resources.custom_stamp1, My.Resources.icon_pen, My.Resources.icon_heilight, My.Resources.Icon1.ToBitmap(), My.Resources.icon_freetext, My.Resources.Icon2.ToBitmap(), My.Resources.Icon3.ToBitmap(), My.Resources.Icon4.ToBitmap(), My.Resources.Icon5.ToBitmap()})
         Me.PrintPreviewDialog1.Document = Me.PrintDocument1
         Me.PrintDialog1.Document = Me.PrintDocument1
