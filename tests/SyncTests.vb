@@ -291,7 +291,8 @@ Public Class SyncTests
         WaitFor(Function() other.PdfDocument1.FileAttachments.Cast(Of O2S.Components.PDFView4NET.PDFFileAttachment)().Any(Function(a) a.FileName = "notes.txt" AndAlso Text.Encoding.ASCII.GetString(a.Data) = "see page 2"), "attachment")
         Send(f, "control-lockon," & lorvaDex.Common.EncodeBase64("pw") & ",R1,")
         WaitFor(Function() Not f.Visible, "lock")
-        ' The tray menu's unlock asks for the teacher's password; a wrong one leaves the window hidden.
+        ' The tray icon's menu offers unlock: it asks for the teacher's password; a wrong one leaves the window hidden.
+        Assert.True(f.NotifyIcon1.Visible And f.NotifyIcon1.ContextMenuStrip.Items.Contains(f.ToolStripMenuItem_Unlock) And f.ToolStripMenuItem_Unlock.Available)
         For Each pw In {"x", "pw"}
             f.ToolStripMenuItem_Unlock.PerformClick()
             Dim dlg = Application.OpenForms.OfType(Of lorvaDex.DialogLockPass)().Single()
@@ -357,7 +358,7 @@ Public Class SyncTests
                            Case "control-zoommode" : Return v.ZoomMode = {O2S.Components.PDFView4NET.PDFZoomMode.FitWidth, O2S.Components.PDFView4NET.PDFZoomMode.FitPage, O2S.Components.PDFView4NET.PDFZoomMode.ActualSize}(CInt(ss(1)) - 1)
                            Case "layout_twocolumnleft" : Return v.PageDisplayLayout = CType(3, O2S.Components.PDFView4NET.PDFPageDisplayLayout)
                            Case "layout_singlepage" : Return v.PageDisplayLayout = CType(2, O2S.Components.PDFView4NET.PDFPageDisplayLayout)
-                           Case "view-pdf" : Return f.ButtonItem_ViewPdf.Checked
+                           Case "view-pdf" : Return f.ButtonItem_ViewPdf.Checked And d.ViewMode = "viewpdf"
                            Case "control-fullscreen" : Return Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any()
                            Case "control-normalscreen" : Return Not Application.OpenForms.OfType(Of lorvaDex.FormFull)().Any()
                            Case "control-tab" : Return CType(f.ActiveMdiChild, lorvaDex.FormDocument).PdfFileName = ss(1)
