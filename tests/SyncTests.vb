@@ -69,6 +69,7 @@ Public Class SyncTests
         Next
     End Sub
 
+    ''' <summary>The teacher's client acts in sync mode (a listener of the room gets what it sends; its record lists it); then a student's client, given those lines over the event stream, follows each.</summary>
     <Fact>
     Public Sub TeacherActionsMirrorToStudent()
         Recv(Host.ServerUrl & "ivserver/restmessage.php", "W1", True)
