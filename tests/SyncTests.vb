@@ -190,7 +190,7 @@ Public Class SyncTests
         Assert.True(cond(), what)
     End Sub
 
-    ''' <summary>A student's client with vnc_connect receives over UDP on vnc_port: not its own datagrams, not another room's, none while "no receive" is checked.</summary>
+    ''' <summary>A student's client with vnc_connect receives over UDP on vnc_port (zoom, page, next, previous, window placement): not its own datagrams, not another room's, none while "no receive" is checked.</summary>
     <Fact>
     Public Sub StudentReceivesOverUdp()
         Host.Run(GetType(SyncTests), NameOf(StudentUdpBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}, {"vnc_connect", "127.0.0.2"}})
@@ -215,6 +215,8 @@ Public Class SyncTests
             WaitFor(Function() v.PageNumber = 0, "previous page")
             send(other, "control-next,R1,")
             WaitFor(Function() v.PageNumber = 1, "next page")
+            send(other, "start,10,20,640,480,R1")
+            WaitFor(Function() f.Bounds = New Rectangle(10, 20, 640, 480), "window placed")
         End Using
     End Sub
 
