@@ -402,6 +402,12 @@ Public Class SyncTests
             sent1 = sent1 Or ss(0) = "annotation-paint"
         Next
         Assert.Equal(10, annots.Count)
+        ' An image shown full screen (no sender in the program: the layout its receiver reads), here the teacher's picture.
+        Dim picUrl = sent.First(Function(l) l.StartsWith("annotation-picture,")).Split(","c)(1).Split(ChrW(1))(19)
+        Send(f, "annotation-showfile," & picUrl & ",R1,")
+        WaitFor(Function() Application.OpenForms.OfType(Of lorvaDex.FormFileShow)().Any(Function(s) s.PictureBox1.Image IsNot Nothing), "image shown")
+        Send(f, "annotation-showend,,R1,")
+        WaitFor(Function() Not Application.OpenForms.OfType(Of lorvaDex.FormFileShow)().Any(), "image closed")
         ' Over the event stream a server message shows in a box; with "no receive" checked nothing is applied.
         Dim shown As String = Nothing
         Host.OnDialog = Sub(m)
