@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-text-modify", "annotation-picture", "annotation-ink-file", "annotation-paint", "annotation-video", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-text-modify", "annotation-underline-modify", "annotation-picture", "annotation-ink-file", "annotation-paint", "annotation-video", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -111,14 +111,14 @@ Public Class SyncTests
         Drag(v, box.Left + 5, box.Top + 5, box.Left + 5, box.Top + 5)
         f.ButtonItem_Delete.RaiseClick()
         f.ButtonItem_Clear.RaiseClick()
-        ' On the cleared page: a strikeout, a line, an ellipse, a highlight, a stroke and a note, each selected and recoloured.
-        Dim pickers = {f.ColorPicker_Line, f.ColorPicker_Line, f.ColorPicker_BoxLine, f.ColorPicker_BackColor, f.ColorPicker_Line, f.ColorPicker_BackColor}
-        tools = {f.ButtonItem_Strike, f.ButtonItem_Line, f.ButtonItem_Ellipse, f.ButtonItem_HieghLight, f.ButtonItem_Pen, f.ButtonItem_Text}
+        ' On the cleared page: a strikeout, a line, an ellipse, a highlight, a stroke, a note and an underline, each selected and recoloured.
+        Dim pickers = {f.ColorPicker_Line, f.ColorPicker_Line, f.ColorPicker_BoxLine, f.ColorPicker_BackColor, f.ColorPicker_Line, f.ColorPicker_BackColor, f.ColorPicker_Line}
+        tools = {f.ButtonItem_Strike, f.ButtonItem_Line, f.ButtonItem_Ellipse, f.ButtonItem_HieghLight, f.ButtonItem_Pen, f.ButtonItem_Text, f.ButtonItem_Underline}
         For i = 0 To tools.Length - 1
             tools(i).RaiseClick()
-            Drag(v, 30, 20 + i * 28, 130, 40 + i * 28)
+            Drag(v, 30, 20 + i * 24, 130, 40 + i * 24)
             f.ButtonItem_EditHand.RaiseClick()
-            Drag(v, 80, 30 + i * 28, 80, 30 + i * 28)
+            Drag(v, 80, 30 + i * 24, 80, 30 + i * 24)
             pickers(i).SelectedColor = If(i Mod 2 = 0, Color.Green, Color.Blue)
         Next
         ' A picture as the picture button leaves it once a file is chosen; it goes through the file relay.
@@ -130,7 +130,7 @@ Public Class SyncTests
         f.g_picturemode = True
         Drag(v, 200, 30, 200, 30)
         ' The line moved; a long stroke goes through the file relay.
-        Drag(v, 80, 58, 100, 68)
+        Drag(v, 80, 54, 100, 64)
         f.ButtonItem_Pen.RaiseClick()
         Drag(v, 150, 20, 250, 180, 150)
         ' A painting on the in-line overlay; a video (its click sends nothing: it goes with the page below).
@@ -369,7 +369,7 @@ Public Class SyncTests
                            Case "view-tab" : Return f.ButtonItem_ViewTab.Checked And d.ViewMode = "viewtab"
                            Case "control-scroll" : Return v.ScrollPosition.Y = CInt(ss(2))
                            Case "annotation-move", "annotation-resize" : Return annots.Cast(Of O2S.Components.PDFView4NET.Annotations.PDFAnnotation)().Any(Function(a) Math.Abs(a.PDFRectangle.URX - CDbl(q(8))) < 0.01)
-                           Case "annotation-rectangle-modify", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-text-modify"
+                           Case "annotation-rectangle-modify", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-text-modify", "annotation-underline-modify"
                                Dim col = CType(CType(annots(n - 1), O2S.Components.PDFView4NET.Annotations.PDFMarkupAnnotation).Color, O2S.Components.PDFView4NET.Graphics.PDFRgbColor)
                                Return q.Contains(String.Format("#{0:X2}{1:X2}{2:X2}", col.R, col.G, col.B))
                            Case "control-clear" : Return annots.Count = n - 1
@@ -401,7 +401,7 @@ Public Class SyncTests
             ' After the painting the page is sent again: a kind seen before is then a copy.
             sent1 = sent1 Or ss(0) = "annotation-paint"
         Next
-        Assert.Equal(10, annots.Count)
+        Assert.Equal(11, annots.Count)
         ' An image shown full screen (no sender in the program: the layout its receiver reads), here the teacher's picture.
         Dim picUrl = sent.First(Function(l) l.StartsWith("annotation-picture,")).Split(","c)(1).Split(ChrW(1))(19)
         Send(f, "annotation-showfile," & picUrl & ",R1,")
