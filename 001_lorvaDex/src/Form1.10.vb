@@ -117,7 +117,7 @@ Partial Public Class Form1
         annomatch = False
         For i = 0 To newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.Count - 1
             myobj = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations(i)
-            If (myobj.Type = PDFAnnotationType.FreeText Or myobj.Type = PDFAnnotationType.Square) And myobj.PDFRectangle.LLX = myfreetext_annotation.PDFRectangle.LLX And myobj.PDFRectangle.LLY = myfreetext_annotation.PDFRectangle.LLY And myobj.PDFRectangle.URX = myfreetext_annotation.PDFRectangle.URX And myobj.PDFRectangle.URY = myfreetext_annotation.PDFRectangle.URY Then
+            If (myobj.Type = PDFAnnotationType.FreeText Or myobj.Type = PDFAnnotationType.Square Or myobj.Type = PDFAnnotationType.Stamp) And myobj.PDFRectangle.LLX = myfreetext_annotation.PDFRectangle.LLX And myobj.PDFRectangle.LLY = myfreetext_annotation.PDFRectangle.LLY And myobj.PDFRectangle.URX = myfreetext_annotation.PDFRectangle.URX And myobj.PDFRectangle.URY = myfreetext_annotation.PDFRectangle.URY Then
                 annomatch = True
                 Exit For
             End If
