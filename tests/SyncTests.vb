@@ -6,7 +6,7 @@ Imports System.Reflection
 <Collection("program")>
 Public Class SyncTests
 
-    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-text-modify", "annotation-underline-modify", "annotation-picture", "annotation-ink-file", "annotation-paint", "annotation-video", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
+    Private Shared ReadOnly Kinds As String() = {"control-page", "control-zoommode", "layout_twocolumnleft", "view-note", "view-tab", "control-scroll", "annotation-rectangle", "annotation-move", "annotation-rectangle-modify", "annotation-resize", "annotation-ellipse", "annotation-line", "annotation-ink", "annotation-stamp", "annotation-highlight", "annotation-strikeout", "annotation-underline", "annotation-text", "control-clear", "control-allclear", "annotation-strikeout-modify", "annotation-line-modify", "annotation-ellipse-modify", "annotation-highlight-modify", "annotation-ink-modify", "annotation-text-modify", "annotation-underline-modify", "annotation-picture", "annotation-freetext", "annotation-ink-file", "annotation-paint", "annotation-video", "control-pointer-set", "control-pointer-reset", "layout_singlepage", "view-pdf", "control-fullscreen", "control-normalscreen", "control-tab", "note_text", "note_text_s", "control-msg", "control-syncoff", "control-lockon", "control-lockoff"}
     Private Shared ReadOnly Teacher As New Dictionary(Of String, String) From {{"viewer_admin", "1"}}
 
     ''' <summary>Answers the start's sign-in dialogs as user/password and takes the first course document.</summary>
@@ -129,6 +129,12 @@ Public Class SyncTests
         f.pic_filename = pic
         f.g_picturemode = True
         Drag(v, 200, 30, 200, 30)
+        ' A free text: drawn as a box, typed, ended with Escape.
+        f.ButtonItem_Freetext.RaiseClick()
+        Drag(v, 260, 100, 330, 140)
+        Dim typing As TextBox = v.Controls.OfType(Of TextBox)().Last()
+        typing.Text = "free text"
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(typing, {New KeyEventArgs(Keys.Escape)})
         ' The line moved; a long stroke goes through the file relay.
         Drag(v, 80, 54, 100, 64)
         f.ButtonItem_Pen.RaiseClick()
@@ -401,7 +407,7 @@ Public Class SyncTests
             ' After the painting the page is sent again: a kind seen before is then a copy.
             sent1 = sent1 Or ss(0) = "annotation-paint"
         Next
-        Assert.Equal(11, annots.Count)
+        Assert.Equal(12, annots.Count)
         ' An image shown full screen (no sender in the program: the layout its receiver reads), here the teacher's picture.
         Dim picUrl = sent.First(Function(l) l.StartsWith("annotation-picture,")).Split(","c)(1).Split(ChrW(1))(19)
         Send(f, "annotation-showfile," & picUrl & ",R1,")
