@@ -268,13 +268,24 @@ Public Class SyncTests
     ''' <summary>A server before version 3: the student polls (Timer2); tab, full screen, note, lock and unlock, server message.</summary>
     <Fact>
     Public Sub StudentPollsOlderServer()
-        Dim conf = Path.Combine(Host.ServerData(), "autoconfig.txt"), text = File.ReadAllText(conf)
-        File.WriteAllText(conf, text.Replace("version=3", "version=2"))
-        Try
-            Host.Run(GetType(SyncTests), NameOf(StudentPollsBody))
-        Finally
-            File.WriteAllText(conf, text)
-        End Try
+        ' The auto-configuration comes from a stand-in here that answers as the server does, but version 2.
+        Dim reply As String
+        Using c As New WebClient()
+            reply = c.UploadString(Host.ServerUrl & "ivserver3/autoconfig.php", "").Replace("version=3", "version=2")
+        End Using
+        Using l As New HttpListener()
+            l.Prefixes.Add("http://127.0.0.1:18649/")
+            l.Start()
+            Task.Run(Sub()
+                         Do
+                             Dim c = l.GetContext()
+                             Dim b = Text.Encoding.UTF8.GetBytes(If(c.Request.Url.AbsolutePath.EndsWith("autoconfig.php"), reply, ""))
+                             c.Response.OutputStream.Write(b, 0, b.Length)
+                             c.Response.Close()
+                         Loop
+                     End Sub)
+            Host.Run(GetType(SyncTests), NameOf(StudentPollsBody), New Dictionary(Of String, String) From {{"configserver_url", "http://127.0.0.1:18649/old"}})
+        End Using
     End Sub
 
     Public Shared Sub StudentPollsBody_Prepare(key As Microsoft.Win32.RegistryKey)
