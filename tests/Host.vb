@@ -97,17 +97,28 @@ Public Module Host
         start.EnvironmentVariables("HOME") = dir
         start.EnvironmentVariables("TMPDIR") = dir
         start.EnvironmentVariables("MONO_IOMAP") = "all"
-        Using child As Process = Process.Start(start)
-            Dim errors = child.StandardError.ReadToEndAsync()
-            Dim output = child.StandardOutput.ReadToEndAsync()
-            If Not child.WaitForExit(seconds * 1000) Then
-                child.Kill()
-                child.WaitForExit()
-                Assert.True(False, body & " did not finish in " & seconds & " s" & vbLf & output.Result & errors.Result)
-            End If
-            child.WaitForExit()
-            Assert.True(output.Result.Contains(Passed), body & " failed" & vbLf & output.Result & errors.Result)
-            Return output.Result
+        ' The output is collected line by line: a program the child started (a player, a tunnel)
+        ' may keep the pipes open after the child has ended.
+        Dim output As New System.Text.StringBuilder()
+        Using child As New Process With {.StartInfo = start}
+            Dim collect As DataReceivedEventHandler = Sub(o, e)
+                                                          SyncLock output
+                                                              output.AppendLine(e.Data)
+                                                          End SyncLock
+                                                      End Sub
+            AddHandler child.OutputDataReceived, collect
+            AddHandler child.ErrorDataReceived, collect
+            child.Start()
+            child.BeginOutputReadLine()
+            child.BeginErrorReadLine()
+            Dim finished As Boolean = child.WaitForExit(seconds * 1000)
+            If Not finished Then child.Kill()
+            Threading.Thread.Sleep(200)
+            SyncLock output
+                Assert.True(finished, body & " did not finish in " & seconds & " s" & vbLf & output.ToString())
+                Assert.True(output.ToString().Contains(Passed), body & " failed" & vbLf & output.ToString())
+                Return output.ToString()
+            End SyncLock
         End Using
     End Function
 

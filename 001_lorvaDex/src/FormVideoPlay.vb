@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Window of a video annotation. There is no player inside: it names the file and hands it to the
-''' program the system opens it with, if any.
+''' program the system opens it with, or else to the stand-in player beside the program.
 ''' </summary>
 Public Class FormVideoPlay
 
@@ -9,7 +9,7 @@ Public Class FormVideoPlay
         Try
             Process.Start(video_file)
         Catch ex As Exception
-            ' No program plays this file here; the window keeps showing its name.
+            Process.Start(IO.Path.Combine(Application.StartupPath, "VideoPlayer.exe"), Chr(34) & video_file & Chr(34))
         End Try
     End Sub
 End Class
