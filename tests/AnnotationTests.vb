@@ -526,6 +526,12 @@ Public Class AnnotationTests
         Mouse(pb, "OnMouseDown", New Point(20, 20))
         Mouse(pb, "OnMouseMove", New Point(120, 80))
         Mouse(pb, "OnMouseUp", New Point(120, 80))
+        ' The overlay follows the main window when it moves or changes size; its picture keeps its size.
+        Dim width As Integer = pb.Width
+        f.WindowState = FormWindowState.Normal
+        f.SetBounds(60, 50, 950, 700)
+        Host.Pump(300)
+        Assert.Equal(CType(f.ActiveMdiChild, lorvaDex.FormDocument).SplitContainer2.Panel2.Left + f.Left, pb.FindForm().Left)
         f.ButtonItem_Paint_Text.RaiseClick()
         f.TextBoxItem_Text.Text = "HI"
         f.ComboBoxItem_Paint_FontSize.SelectedIndex = 5
@@ -537,7 +543,7 @@ Public Class AnnotationTests
         st = Annots(SaveAndReopen(f)).OfType(Of PDFStampAnnotation).Single()
         Assert.Equal(name, st.IconName)
         Dim img = CType(st.Appearance, PDFImageAppearance).Image
-        Assert.Equal(pb.Width, img.Width)
+        Assert.Equal(width, img.Width)
         Assert.Equal(Color.Black.ToArgb(), img.GetPixel(70, 50).ToArgb())
         Assert.Contains(Enumerable.Range(200, 40).SelectMany(Function(x) Enumerable.Range(100, 30).Select(Function(y) img.GetPixel(x, y).A)), Function(a) a > 0)
     End Sub

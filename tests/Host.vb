@@ -113,7 +113,12 @@ Public Module Host
             child.BeginErrorReadLine()
             Dim finished As Boolean = child.WaitForExit(seconds * 1000)
             If Not finished Then child.Kill()
-            Threading.Thread.Sleep(200)
+            For i As Integer = 1 To 50
+                SyncLock output
+                    If output.ToString().Contains(Passed) Then Exit For
+                End SyncLock
+                Threading.Thread.Sleep(100)
+            Next
             SyncLock output
                 Assert.True(finished, body & " did not finish in " & seconds & " s" & vbLf & output.ToString())
                 Assert.True(output.ToString().Contains(Passed), body & " failed" & vbLf & output.ToString())
