@@ -97,39 +97,25 @@ Public Module Host
         start.EnvironmentVariables("HOME") = dir
         start.EnvironmentVariables("TMPDIR") = dir
         start.EnvironmentVariables("MONO_IOMAP") = "all"
-        ' The output is collected line by line: a program the child started (a player, a tunnel)
-        ' may keep the pipes open after the child has ended.
-        Dim output As New System.Text.StringBuilder()
-        Using child As New Process With {.StartInfo = start}
-            Dim collect As DataReceivedEventHandler = Sub(o, e)
-                                                          SyncLock output
-                                                              output.AppendLine(e.Data)
-                                                          End SyncLock
-                                                      End Sub
-            AddHandler child.OutputDataReceived, collect
-            AddHandler child.ErrorDataReceived, collect
-            child.Start()
-            child.BeginOutputReadLine()
-            child.BeginErrorReadLine()
+        ' The child writes what it prints to a file: a program it starts (a player, a tunnel) may keep
+        ' its pipes open after it has ended.
+        Using child As Process = Process.Start(start)
             Dim finished As Boolean = child.WaitForExit(seconds * 1000)
             If Not finished Then child.Kill()
-            For i As Integer = 1 To 50
-                SyncLock output
-                    If output.ToString().Contains(Passed) Then Exit For
-                End SyncLock
-                Threading.Thread.Sleep(100)
-            Next
-            SyncLock output
-                Assert.True(finished, body & " did not finish in " & seconds & " s" & vbLf & output.ToString())
-                Assert.True(output.ToString().Contains(Passed), body & " failed" & vbLf & output.ToString())
-                Return output.ToString()
-            End SyncLock
+            Dim log As String = Path.Combine(dir, "output.txt")
+            Dim output As String = If(File.Exists(log), File.ReadAllText(log), "")
+            Assert.True(finished, body & " did not finish in " & seconds & " s" & vbLf & output)
+            Assert.True(output.Contains(Passed), body & " failed" & vbLf & output)
+            Return output
         End Using
     End Function
 
     ''' <summary>The child: settings first, then the program's own start, then the body.</summary>
     Public Function Main(ByVal args As String()) As Integer
         Work = Path.GetDirectoryName(args(0))
+        Dim log As New StreamWriter(Path.Combine(Work, "output.txt")) With {.AutoFlush = True}
+        Console.SetOut(log)
+        Console.SetError(log)
         Dim body As MethodInfo = GetType(Host).Assembly.GetType(args(1)).GetMethod(args(2))
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(RegistryPath)
             For Each name As String In {"eKitPath", "savePath", "ScreenCapturePath", "CDPath"}
@@ -168,7 +154,9 @@ Public Module Host
                                    End Sub)
             End Sub
         poll.Start()
+        AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine(e.Exception.ToString())
         lorvaDex.My.MyApplication.Main(New String() {args(0)})
+        Console.WriteLine("the program ended before the test's body finished")
         Return 1
     End Function
 
