@@ -468,6 +468,34 @@ Public Class DocumentTests
         Assert.StartsWith("Chaptertwo", pages(0))
     End Sub
 
+    ' Job 44: the print preview draws every page through the program's own PrintPage.
+    <Fact>
+    Public Sub PreviewShowsPages()
+        Run(NameOf(PreviewShowsPagesBody))
+    End Sub
+
+    Public Shared Sub PreviewShowsPagesBody(f As lorvaDex.Form1)
+        Open(f, "book.pdf")
+        Dim pages As Integer = 0
+        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
+        Dim shown As Boolean = False
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.DialogLogin Then
+                                d.DialogResult = DialogResult.Cancel
+                            ElseIf d.GetType().Name = "MessageBoxForm" Then
+                                d.DialogResult = DialogResult.OK
+                            ElseIf TypeOf d Is PrintPreviewDialog AndAlso Not shown Then
+                                shown = True
+                                Host.Pump(1000)
+                                d.Close()
+                            End If
+                        End Sub
+        f.ButtonItem_Save.RaiseClick()
+        f.ButtonItem_Preview.RaiseClick()
+        Assert.True(shown)
+        Assert.Equal(3, pages)
+    End Sub
+
     ''' <summary>The text shown on each page of a printed PostScript file.</summary>
     Private Shared Function Printed(ps As String) As String()
         Return File.ReadAllText(ps).Split({"%%Page:"}, StringSplitOptions.None).Skip(1).Select(Function(p) String.Concat(Text.RegularExpressions.Regex.Matches(p, "\((.*?)\)").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))).ToArray()

@@ -219,7 +219,9 @@ Partial Public Class Form1
         print_toolbar_flg = True
 
         Dim ts As ToolStrip
-        ts = CType(PrintPreviewDialog1.Controls(1), ToolStrip)
+        ' Mono's preview dialog has a ToolBar and no ToolStrip: its own print button stays.
+        ts = TryCast(PrintPreviewDialog1.Controls(1), ToolStrip)
+        If ts Is Nothing Then Exit Sub
         Dim imagePrint As Image = ts.Items(0).Image
 
         ts.Items.RemoveAt(0)
