@@ -91,6 +91,77 @@ Public Class OptionTests
         Assert.Equal(New Uri("http://127.0.0.1:3128"), f.g_Proxy.Address)
     End Sub
 
+    ''' <summary>
+    ''' The buttons beside the boxes: a folder for the kit path, a file for the paint tool (one that
+    ''' exists) and for the record file (a new one), a font for printing; OK stores what they chose.
+    ''' </summary>
+    <Fact>
+    Public Sub BrowseButtonsFillBoxes()
+        Host.Run(GetType(OptionTests), NameOf(BrowseButtonsFillBoxesBody), Local)
+    End Sub
+
+    Public Shared Sub BrowseButtonsFillBoxesBody(f As lorvaDex.Form1)
+        Dim kit As String = Path.Combine(Host.Work, "kit"), paint As String = Path.Combine(Host.Work, "paint.exe"), rec As String = Path.Combine(Host.Work, "actions.rec")
+        Directory.CreateDirectory(kit)
+        File.WriteAllText(paint, "")
+        Dim files As New Queue(Of String)({paint, rec})
+        Dim seen As New HashSet(Of Form), given As String = Nothing
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.FormOption Then
+                                If seen.Add(d) Then d.BeginInvoke(New Action(Sub() ClickButtons(d)))
+                                Return
+                            End If
+                            Dim tree = d.Controls.OfType(Of TreeView)().FirstOrDefault()
+                            Dim lists = d.Controls.OfType(Of ListBox)().ToArray()
+                            Dim fileName = d.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                            If Not d.Visible Then
+                                Return
+                            ElseIf fileName IsNot Nothing Then
+                                ' Mono shows a file dialog's form again for its next use, with the result of the last.
+                                If fileName.Text = given Then Return
+                                given = files.Dequeue()
+                                fileName.Text = given
+                                CType(d.AcceptButton, Button).PerformClick()
+                            ElseIf d.DialogResult <> DialogResult.None Then
+                                ' Answered already.
+                            ElseIf tree IsNot Nothing Then
+                                tree.SelectedNode = FolderNode(tree, kit)
+                                d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                            ElseIf lists.Length = 3 Then
+                                lists(2).SelectedIndex = lists(2).FindStringExact("DejaVu Serif")
+                                lists(0).SelectedIndex = lists(0).FindStringExact("14")
+                                d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                            End If
+                        End Sub
+        f.ButtonItem_Option.RaiseClick()
+        Assert.Equal({kit & "\", paint, rec, "DejaVu Serif", "14"}, {Reg("eKitPath"), Reg("PaintPath"), Reg("recfile"), Reg("PrintFontName"), Reg("PrintFontSize")})
+        Assert.Equal(kit & "\", f.g_ekitpath)
+    End Sub
+
+    ' Each button raises its event as a click would, also where its tab is not shown; the print font's is the second.
+    Private Shared Sub ClickButtons(d As Form)
+        Dim onClick = GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each name In {"TextBoxDropDown_WorkPath", "TextBoxDropDown_ImgToolPath", "TextBoxX_Recfile", "TextBoxX1"}
+            Dim buttons = CType(Ctl(d, name), Control).Controls.OfType(Of Button)()
+            onClick.Invoke(If(name = "TextBoxX1", buttons.Last(), buttons.First()), {EventArgs.Empty})
+        Next
+        Ctl(d, "Button1").PerformClick()
+    End Sub
+
+    ' Mono's folder tree: the drive that holds /tmp, then the path's parts.
+    Private Shared Function FolderNode(tree As TreeView, folder As String) As TreeNode
+        Dim node As TreeNode = Nothing
+        For Each drive As TreeNode In tree.Nodes(0).Nodes
+            drive.Expand()
+            If drive.Nodes.Cast(Of TreeNode)().Any(Function(n) n.Text = "tmp") Then node = drive : Exit For
+        Next
+        For Each part In folder.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
+            node.Expand()
+            node = node.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = part)
+        Next
+        Return node
+    End Function
+
     ' Runs in the dialog's own loop (not in Host's timer), so the messages it raises are answered too.
     Private Shared Sub Answer(d As Form, log As List(Of String))
         Dim addr = Ctl(d, "TextBox_Proxy_Addr")

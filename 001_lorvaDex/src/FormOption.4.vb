@@ -92,6 +92,23 @@ Partial Public Class FormOption
         Process.Start("inetcpl.cpl")
     End Sub
 
+    ' The buttons beside the boxes: a folder for the three paths, a file for the paint tool and the
+    ' record file (created when recording starts), a font for printing as "name,size".
+    Private Sub FolderBox_ButtonCustomClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxDropDown_WorkPath.ButtonCustomClick, TextBoxDropDown_SavePath.ButtonCustomClick, TextBoxDropDown_ImgPath.ButtonCustomClick
+        FolderBrowserDialog1.SelectedPath = CType(sender, Control).Text
+        If FolderBrowserDialog1.ShowDialog(Me) = DialogResult.OK Then CType(sender, Control).Text = FolderBrowserDialog1.SelectedPath
+    End Sub
+
+    Private Sub FileBox_ButtonCustomClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxDropDown_ImgToolPath.ButtonCustomClick, TextBoxX_Recfile.ButtonCustomClick
+        OpenFileDialog1.CheckFileExists = sender Is TextBoxDropDown_ImgToolPath
+        OpenFileDialog1.FileName = CType(sender, Control).Text
+        If OpenFileDialog1.ShowDialog(Me) = DialogResult.OK Then CType(sender, Control).Text = OpenFileDialog1.FileName
+    End Sub
+
+    Private Sub TextBoxX1_ButtonCustom2Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxX1.ButtonCustom2Click
+        If FontDialog1.ShowDialog(Me) = DialogResult.OK Then TextBoxX1.Text = FontDialog1.Font.Name & "," & FontDialog1.Font.Size
+    End Sub
+
     ''' <summary>
     ''' As Form1's colour pickers: relabels the menu and, while the sub-item count is still
     ''' WAC_BUTTON5_UP, adds the "no line" (or "no fill") item that clears the colour.

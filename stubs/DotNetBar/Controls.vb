@@ -95,6 +95,7 @@ End Namespace
 
 Namespace DevComponents.DotNetBar.Controls
 
+    ' A text box; ButtonCustom and ButtonCustom2 show as small buttons at its right.
     Public Class TextBoxX
         Inherits TextBox
         Public ReadOnly Property Border As New ElementStyle
@@ -103,6 +104,24 @@ Namespace DevComponents.DotNetBar.Controls
         Public Property DisabledBackColor As Color
         Public Property WatermarkColor As Color
         Public Property WatermarkText As String
+        Public Event ButtonCustomClick As EventHandler
+        Public Event ButtonCustom2Click As EventHandler
+
+        Public Sub New()
+            AddButton(ButtonCustom, Sub(e) RaiseEvent ButtonCustomClick(Me, e))
+            AddButton(ButtonCustom2, Sub(e) RaiseEvent ButtonCustom2Click(Me, e))
+        End Sub
+
+        Private Sub AddButton(settings As InputButtonSettings, click As Action(Of EventArgs))
+            Dim btn As New Button With {.Dock = DockStyle.Right, .Width = 22, .Visible = False, .Cursor = Cursors.Default}
+            Controls.Add(btn)
+            settings.Changed = Sub()
+                                   btn.Visible = settings.Visible
+                                   btn.Text = If(String.IsNullOrEmpty(settings.Text), "...", settings.Text)
+                                   btn.Image = settings.Image
+                               End Sub
+            AddHandler btn.Click, Sub(s, e) click(e)
+        End Sub
     End Class
 
     ' A text box with an optional button (ButtonCustom) at its right.
