@@ -300,6 +300,38 @@ Public Class ServerJobTests
         Assert.StartsWith("郵便番号", said(0))
     End Sub
 
+    ' Job 3 from a kit folder (doc_url "cddrive"): the encrypted .iekit in CDPath is unpacked, its course file read, the
+    ' user's name asked (Dialog1) and each eKit opened in its tab.
+    <Fact>
+    Public Sub KitFolderLoadsCourse()
+        Host.Run(GetType(ServerJobTests), NameOf(KitFolderLoadsCourseBody), New Dictionary(Of String, String) From {{"doc_url", "cddrive"}, {"autoconfig", "0"}})
+    End Sub
+
+    Public Shared Sub KitFolderLoadsCourseBody_Prepare(key As RegistryKey)
+        Dim content = Path.Combine(Host.Work, "kit"), zip = Path.Combine(Host.Work, "kit.zip")
+        Directory.CreateDirectory(content)
+        File.Copy(Path.Combine(Host.Root, "tests", "data", "book.pdf"), Path.Combine(content, "book.pdf"))
+        File.WriteAllText(Path.Combine(content, "C900.xml"), "<telnoNor_Course name=""Kit course""><telnoNor_eKit file=""book.pdf"" name=""Book"" default=""true""/></telnoNor_Course>")
+        IO.Compression.ZipFile.CreateFromDirectory(content, zip)
+        ' Encrypted as DecryptFile reads it: DES, with key and IV both made from the course file key.
+        Dim keyBytes = CType(GetType(lorvaDex.Form1).GetMethod("ResizeBytesArray", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Text.Encoding.UTF8.GetBytes("YOUR_COURSE_FILE_KEY"), 8}), Byte())
+        Using des As New Security.Cryptography.DESCryptoServiceProvider With {.Key = keyBytes, .IV = keyBytes},
+              kit As New Security.Cryptography.CryptoStream(File.Create(Path.Combine(Host.Work, "CDPath", "C900.iekit")), des.CreateEncryptor(), Security.Cryptography.CryptoStreamMode.Write)
+            Dim data = File.ReadAllBytes(zip)
+            kit.Write(data, 0, data.Length)
+        End Using
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.Dialog1 Then CType(d, lorvaDex.Dialog1).TextBox_Name.Text = "Reader Kato"
+                            SignIn(d, "student1")
+                        End Sub
+    End Sub
+
+    Public Shared Sub KitFolderLoadsCourseBody(f As lorvaDex.Form1)
+        Assert.Equal("Book", f.MdiChildren.Single().Text)
+        Assert.Equal(3, CType(f.MdiChildren(0), lorvaDex.FormDocument).PdfDocument1.PageCount)
+        Assert.Equal({"C900", "Kit course"}, {f.g_courseid, f.g_coursename})
+    End Sub
+
     ' Job 3, crash recovery: the .sav copy of an interrupted session and its page notes reopen after the login.
     <Fact>
     Public Sub InterruptedSessionRecovers()
