@@ -638,12 +638,6 @@ Public Class DocumentTests
         Return target
     End Function
 
-    ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
-    Private Shared Sub Choose(d As Form, file As String)
-        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-        CType(d.AcceptButton, Button).PerformClick()
-    End Sub
-
     ''' <summary>Sends a key as the control receives it.</summary>
     Private Shared Sub Key(c As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})

@@ -161,6 +161,12 @@ Public Module Host
     End Function
 
     ''' <summary>Lets the window's queued work (timers, posted calls, downloads) run for a while.</summary>
+    ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
+    Public Sub Choose(d As Form, file As String)
+        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        CType(d.AcceptButton, Button).PerformClick()
+    End Sub
+
     Public Sub Pump(Optional ByVal milliseconds As Integer = 500)
         Dim till As Date = Now.AddMilliseconds(milliseconds)
         Do While Now < till

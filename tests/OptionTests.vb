@@ -120,8 +120,7 @@ Public Class OptionTests
                                 ' Mono shows a file dialog's form again for its next use, with the result of the last.
                                 If fileName.Text = given Then Return
                                 given = files.Dequeue()
-                                fileName.Text = given
-                                CType(d.AcceptButton, Button).PerformClick()
+                                Host.Choose(d, given)
                             ElseIf d.DialogResult <> DialogResult.None Then
                                 ' Answered already.
                             ElseIf tree IsNot Nothing Then

@@ -108,19 +108,8 @@ Namespace DevComponents.DotNetBar.Controls
         Public Event ButtonCustom2Click As EventHandler
 
         Public Sub New()
-            AddButton(ButtonCustom, Sub(e) RaiseEvent ButtonCustomClick(Me, e))
-            AddButton(ButtonCustom2, Sub(e) RaiseEvent ButtonCustom2Click(Me, e))
-        End Sub
-
-        Private Sub AddButton(settings As InputButtonSettings, click As Action(Of EventArgs))
-            Dim btn As New Button With {.Dock = DockStyle.Right, .Width = 22, .Visible = False, .Cursor = Cursors.Default}
-            Controls.Add(btn)
-            settings.Changed = Sub()
-                                   btn.Visible = settings.Visible
-                                   btn.Text = If(String.IsNullOrEmpty(settings.Text), "...", settings.Text)
-                                   btn.Image = settings.Image
-                               End Sub
-            AddHandler btn.Click, Sub(s, e) click(e)
+            Controls.Add(ButtonCustom.MakeButton(Sub(e) RaiseEvent ButtonCustomClick(Me, e)))
+            Controls.Add(ButtonCustom2.MakeButton(Sub(e) RaiseEvent ButtonCustom2Click(Me, e)))
         End Sub
     End Class
 
@@ -128,7 +117,6 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class TextBoxDropDown
         Inherits UserControl
         Private ReadOnly _box As New TextBox With {.Dock = DockStyle.Fill}
-        Private ReadOnly _btn As New Button With {.Dock = DockStyle.Right, .Width = 28, .Visible = False}
         Public ReadOnly Property BackgroundStyle As New ElementStyle
         Public ReadOnly Property ButtonClear As New InputButtonSettings
         Public ReadOnly Property ButtonCustom As New InputButtonSettings
@@ -139,14 +127,8 @@ Namespace DevComponents.DotNetBar.Controls
 
         Public Sub New()
             Controls.Add(_box)
-            Controls.Add(_btn)
+            Controls.Add(ButtonCustom.MakeButton(Sub(e) RaiseEvent ButtonCustomClick(Me, e)))
             Height = _box.PreferredHeight
-            ButtonCustom.Changed = Sub()
-                                       _btn.Visible = ButtonCustom.Visible
-                                       _btn.Text = If(String.IsNullOrEmpty(ButtonCustom.Text), "...", ButtonCustom.Text)
-                                       _btn.Image = ButtonCustom.Image
-                                   End Sub
-            AddHandler _btn.Click, Sub(s, e) RaiseEvent ButtonCustomClick(Me, e)
             AddHandler _box.TextChanged, Sub(s, e) OnTextChanged(e)
         End Sub
 
@@ -264,7 +246,7 @@ Namespace DevComponents.Editors
 
     Public Class InputButtonSettings
         Private _vis As Boolean
-        Friend Changed As Action
+        Private Changed As Action
         Public Property DisplayPosition As Integer
         Public Property Image As Image
         Public Property Shortcut As DevComponents.DotNetBar.eShortcut
@@ -280,6 +262,18 @@ Namespace DevComponents.Editors
                 If Changed IsNot Nothing Then Changed()
             End Set
         End Property
+
+        ' The small button at the right of a text box, shown while Visible; a click calls click.
+        Friend Function MakeButton(click As Action(Of EventArgs)) As Button
+            Dim btn As New Button With {.Dock = DockStyle.Right, .Width = 28, .Visible = False, .Cursor = Cursors.Default}
+            Changed = Sub()
+                          btn.Visible = Visible
+                          btn.Text = If(String.IsNullOrEmpty(Text), "...", Text)
+                          btn.Image = Image
+                      End Sub
+            AddHandler btn.Click, Sub(s, e) click(e)
+            Return btn
+        End Function
     End Class
 
     ' A number box; Value is read as a Single.
