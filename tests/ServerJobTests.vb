@@ -95,7 +95,7 @@ Public Class ServerJobTests
         Assert.Equal("C001", f.g_courseid)
         Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
         Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C001", "intro.pdf")))
-        Assert.Contains("slides.pdf", File.ReadAllText(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")))
+        Assert.Equal({"intro.pdf,Introduction", "slides.pdf,Slides"}, File.ReadAllLines(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")).Select(Function(l) l.Substring(l.IndexOf(","c) + 1)))
         Host.OnDialog = Sub(d) Press(d, CType(d, lorvaDex.DialogEnroll).Button_Exit)
         f.ButtonItem_Exit.RaiseClick()
     End Sub
@@ -332,7 +332,8 @@ Public Class ServerJobTests
         Assert.Equal({"C900", "Kit course"}, {f.g_courseid, f.g_coursename})
     End Sub
 
-    ' Job 3, crash recovery: the .sav copy of an interrupted session and its page notes reopen after the login.
+    ' Job 3, crash recovery: the .sav copies of an interrupted session (a temp copy, and a kit file opened in place, which stays clean)
+    ' reopen after the login with their annotations, page notes and titles.
     <Fact>
     Public Sub InterruptedSessionRecovers()
         Host.Run(GetType(ServerJobTests), NameOf(InterruptedSessionRecoversBody))
@@ -340,7 +341,15 @@ Public Class ServerJobTests
 
     Public Shared Sub InterruptedSessionRecoversBody_Prepare(key As RegistryKey)
         Interrupted("Student Sato", "C001", "intro.pdf")
-        File.WriteAllText(Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Student Sato")), "coursex.tmp"), "C001,101")
+        Dim d = Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Student Sato"))), kit = Path.Combine(Host.Work, "eKitPath", "C001", "slides.pdf")
+        File.WriteAllText(Path.Combine(d, "coursex.tmp"), "C001,101")
+        Directory.CreateDirectory(Path.GetDirectoryName(kit))
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "slides.pdf"), kit)
+        Dim sav As New O2S.Components.PDFView4NET.PDFDocument With {.FilePath = kit}
+        sav.Pages(0).Annotations.Add(New O2S.Components.PDFView4NET.Annotations.PDFTextAnnotation With {.Author = "Student Sato"})
+        sav.Save(Path.Combine(d, "slides.sav"))
+        File.WriteAllText(Path.Combine(d, "slides.note"), "<telnoNorView_View><telnoNorView_Page page=""1""><telnoNorView_Notes>Kit note</telnoNorView_Notes></telnoNorView_Page></telnoNorView_View>")
+        File.AppendAllText(Path.Combine(d, "course.tmp"), vbLf & kit & ",slides.pdf,Slides")
         Host.OnDialog = Sub(x) SignIn(x, "student1")
     End Sub
 
@@ -370,8 +379,11 @@ Public Class ServerJobTests
     End Sub
 
     Public Shared Sub InterruptedSessionRecoversBody(f As lorvaDex.Form1)
-        Assert.Equal("Recovered", f.MdiChildren.Single().Text)
-        Assert.Equal("Half done", CType(f.MdiChildren(0), lorvaDex.FormDocument).RichTextBox1.Text)
+        Dim docs = f.MdiChildren.Cast(Of lorvaDex.FormDocument).OrderBy(Function(c) c.Text).ToArray()
+        Assert.Equal({"Recovered", "Slides"}, docs.Select(Function(c) c.Text))
+        Assert.Equal({"Half done", "Kit note"}, docs.Select(Function(c) c.notes_text(0)))
+        Assert.Equal(1, docs(1).PdfDocument1.Pages(0).Annotations.Count)
+        Assert.Equal(0, New O2S.Components.PDFView4NET.PDFDocument With {.FilePath = Path.Combine(Host.Work, "eKitPath", "C001", "slides.pdf")}.Pages(0).Annotations.Count)
         Assert.Equal({"C001", "101"}, {f.g_courseid, f.g_courseschid})
         Assert.Empty(Directory.GetFiles(Path.Combine(Path.GetTempPath(), f.username_64), "*.sav"))
     End Sub

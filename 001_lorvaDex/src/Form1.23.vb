@@ -157,11 +157,13 @@ Partial Public Class Form1
 
                                 Dim sav_filename As String = ""
                                 For i As Integer = 1 To sav_file.Length
-                                    ' A .sav file belongs to a recovery line when its name with
-                                    ' ".sav" changed to ".tmp" equals the temp file's name. For
-                                    ' example, "x1.sav" matches a temp file named "x1.tmp".
-                                    If System.IO.Path.GetFileName(sav_file(i - 1).Replace(".sav", ".tmp")) = System.IO.Path.GetFileName(tokens(0)) Then
+                                    ' A .sav file belongs to a recovery line when its name without
+                                    ' extension equals the opened file's. For example, "x1.sav"
+                                    ' matches a temp file "x1.tmp" or a kit file "x1.pdf".
+                                    If System.IO.Path.GetFileNameWithoutExtension(sav_file(i - 1)) = System.IO.Path.GetFileNameWithoutExtension(tokens(0)) Then
                                         Dim tmp_filename As String = tokens(0)
+                                        ' A kit file opened in place stays clean; its saved copy opens from a temp file.
+                                        If System.IO.Path.GetFileName(tmp_filename) = tokens(1) Then tmp_filename = System.IO.Path.ChangeExtension(sav_file(i - 1), ".tmp") : g_filename = tmp_filename : g_tempfiles(g_tempfiles.Count - 1) = tmp_filename
                                         ' The saved copy replaces the temp file before the
                                         ' document is opened, so the window shows the interrupted
                                         ' session's state rather than the clean kit file.
@@ -634,6 +636,7 @@ Partial Public Class Form1
                                     Dim selectnumber As Integer = 0
                                     g_pdffiles.Clear()
                                     g_tempfiles.Clear()
+                                    g_titles.Clear()
                                     Do While (ir.Read())
                                         If ir.NodeType = XmlNodeType.Element Then
                                             ' An entry whose file resolves outside the kit folder
@@ -659,9 +662,8 @@ Partial Public Class Form1
                                                     g_pdffiles.Add(ir.GetAttribute("file"))
                                                     g_tempfiles.Add(g_filename)
                                                 End If
-                                                ' g_title keeps the last entry's name, and the
-                                                ' recovery file writes that one title on every line.
                                                 g_title = ir.GetAttribute("name")
+                                                g_titles.Add(g_title)
                                                 If Not ir.GetAttribute("default") Is Nothing Then
                                                     If ir.GetAttribute("default") = "true" Then
                                                         ' If several entries are marked default, the last
@@ -712,7 +714,7 @@ Partial Public Class Form1
                                     ' here.
                                     Dim tmp_recover As StreamWriter = New StreamWriter(temp_path + username_64 + "\course.tmp", append:=False, encoding:=System.Text.Encoding.UTF8)
                                     For i = 0 To g_pdffiles.Count - 1
-                                        tmp_recover.WriteLine(g_tempfiles(i) & "," & g_pdffiles(i) & "," & g_title)
+                                        tmp_recover.WriteLine(g_tempfiles(i) & "," & g_pdffiles(i) & "," & g_titles(i))
                                     Next
                                     tmp_recover.Close()
                                     Dim tmp_recover2 As StreamWriter = New StreamWriter(temp_path + username_64 + "\coursex.tmp", append:=False, encoding:=System.Text.Encoding.UTF8)
