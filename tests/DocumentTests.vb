@@ -70,6 +70,7 @@ Public Class DocumentTests
         File.Copy(Copy("book.pdf"), book, True)
         Drop(f, book)
         Assert.Equal(book, f.GetFormDocument().FileName)
+        Assert.Equal({"recent.pdf", "recent.pdf"}, {f.GetFormDocument().Text, f.GetFormDocument().PdfFileName})
         Assert.Equal(3, f.GetFormDocument().PdfDocument1.PageCount)
         Assert.Equal({"&1 recent.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
         f.ButtonItem_Close.RaiseClick()

@@ -181,10 +181,11 @@ Partial Public Class Form1
             For Each filename As String In e.Data.GetData(DataFormats.FileDrop)
                 ' The extension check is case-sensitive, so ".PDF" files are not opened.
                 If Path.GetExtension(filename) = ".pdf" Then
-                    ' ButtonItem_New_Click reads g_filename and g_title. Each dropped PDF
-                    ' overwrites them and is opened in turn.
+                    ' ButtonItem_New_Click reads g_filename, g_pdf_filename and g_title. Each
+                    ' dropped PDF overwrites them and is opened in turn.
                     g_filename = filename
-                    g_title = filename
+                    g_pdf_filename = Path.GetFileName(filename)
+                    g_title = g_pdf_filename
                     preview_click = False           'プレビュー設定を戻す
                     ButtonItem_New_Click(Nothing, Nothing)
                 End If
