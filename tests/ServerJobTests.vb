@@ -210,6 +210,7 @@ Public Class ServerJobTests
     Public Sub ServerDocumentsDownload()
         Host.Run(GetType(ServerJobTests), NameOf(ServerDocumentsDownloadBody), Plain)
         Host.Run(GetType(ServerJobTests), NameOf(MeetingReferenceOpensBody), Meeting)
+        Assert.Contains(Directory.GetFiles(Path.Combine(Host.ServerData(), "store", "S002", "C002")), Function(p) File.ReadAllText(p).Contains("Meeting note"))
     End Sub
 
     Public Shared Sub MeetingReferenceOpensBody_Prepare(key As RegistryKey)
@@ -221,6 +222,14 @@ Public Class ServerJobTests
         Host.OnDialog = Sub(d) SignIn(d, "student2", "Safety Rules")
         f.ButtonItem_RefDoc.RaiseClick()
         Assert.Equal({"Agenda", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+        ' A whole course with a zipped document (C001's Slides); the meeting's next save stays with its course.
+        Host.OnDialog = Sub(d) SignIn(d, "student2", "C001")
+        f.ButtonItem_RefDoc.RaiseClick()
+        Assert.Equal({"Agenda", "Introduction", "Safety Rules", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+        Dim agenda = CType(f.MdiChildren.First(Function(c) c.Text = "Agenda"), lorvaDex.FormDocument)
+        agenda.Activate()
+        agenda.RichTextBox1.Text = "Meeting note"
+        f.ButtonItem_Save.RaiseClick()
     End Sub
 
     Public Shared Sub ServerDocumentsDownloadBody_Prepare(key As RegistryKey)

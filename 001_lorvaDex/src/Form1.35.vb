@@ -214,6 +214,8 @@ Partial Public Class Form1
                 If clist.ListViewEx1.SelectedItems.Count = 1 Then
                     Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
                     Dim index As Integer = CInt(clist.ListViewEx1.SelectedItems(0).Tag)
+                    Dim meeting_courseid As String = g_courseid
+                    Dim meeting_courseschid As String = g_courseschid
                     g_courseid = CStr(array_CourseID(index))    'ここがコーsスID
                     g_coursename = CStr(array_CourseName(index))
                     g_courseschid = CStr(array_CourseSchID(index))
@@ -430,10 +432,10 @@ Partial Public Class Form1
 
                             If zips(k) IsNot Nothing And zips(k) = "true" Then
                                 pdf_url = doc_url & g_pdffiles(k)
-                                pdf_url = pdf_url.Replace(".pdf", ".zip")
                                 If g_servertype = 2 Then
                                     pdf_url = doc_url + g_courseid + "/" & g_pdffiles(k)
                                 End If
+                                pdf_url = pdf_url.Replace(".pdf", ".zip")
 
                                 filename_ = TempPath + digestData + "\" + System.IO.Path.GetRandomFileName() & ".zip"
                             Else
@@ -520,6 +522,9 @@ Partial Public Class Form1
                             ButtonItem_New_Click(Nothing, Nothing)
 
                         Next
+                        ' The meeting's own saves stay with the meeting's course.
+                        g_courseid = meeting_courseid
+                        g_courseschid = meeting_courseschid
 
                     End If
 
