@@ -85,7 +85,7 @@ Partial Class FormQuize
         'FormQuize
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.Button_Cancel
         Me.ClientSize = New System.Drawing.Size(380, 332)
         Me.Controls.Add(Me.Label_Question)
