@@ -874,17 +874,17 @@ Partial Class Form1
         '
         Me.RibbonBar_Comment2.Name = "RibbonBar_Comment2"
         Me.RibbonBar_Comment2.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_EditHand2, Me.ButtonItem_Hand2, Me.ButtonItem_HieghLight2, Me.ButtonItem_Pen2, Me.ButtonItem_ArrowLine2, Me.ButtonItem_Rectangle2, Me.ButtonItem_Ellipse2, Me.ButtonItem_Text2, Me.ButtonItem_Stamp1, Me.ButtonItem_Stamp2, Me.ButtonItem_Stamp3, Me.ButtonItem_Delete2, Me.ButtonItem_Clear2})
-        Me.RibbonBar_Comment2.Text = "Comment 2"
+        Me.RibbonBar_Comment2.Text = "Comment"
         '
         'ButtonItem_EditHand2
         '
         Me.ButtonItem_EditHand2.Name = "ButtonItem_EditHand2"
-        Me.ButtonItem_EditHand2.Text = "Edit Hand 2"
+        Me.ButtonItem_EditHand2.Text = "Edit"
         '
         'ButtonItem_Hand2
         '
         Me.ButtonItem_Hand2.Name = "ButtonItem_Hand2"
-        Me.ButtonItem_Hand2.Text = "Hand 2"
+        Me.ButtonItem_Hand2.Text = "Move page"
         '
         'RibbonTabItem_Entry
         '
@@ -920,17 +920,17 @@ Partial Class Form1
         '
         Me.RibbonBar_Show2.Name = "RibbonBar_Show2"
         Me.RibbonBar_Show2.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_ViewTab2, Me.ButtonItem_ViewNote2, Me.ButtonItem_ViewPdf2, Me.ButtonItem_Window2})
-        Me.RibbonBar_Show2.Text = "Show 2"
+        Me.RibbonBar_Show2.Text = "Show"
         '
         'ButtonItem_ViewNote2
         '
         Me.ButtonItem_ViewNote2.Name = "ButtonItem_ViewNote2"
-        Me.ButtonItem_ViewNote2.Text = "View Note 2"
+        Me.ButtonItem_ViewNote2.Text = "Page and note"
         '
         'ButtonItem_ViewPdf2
         '
         Me.ButtonItem_ViewPdf2.Name = "ButtonItem_ViewPdf2"
-        Me.ButtonItem_ViewPdf2.Text = "View Pdf 2"
+        Me.ButtonItem_ViewPdf2.Text = "Page only"
         '
         'RibbonBar_Page2
         '
@@ -941,28 +941,28 @@ Partial Class Form1
         'ButtonItem_PageLayout_100_2
         '
         Me.ButtonItem_PageLayout_100_2.Name = "ButtonItem_PageLayout_100_2"
-        Me.ButtonItem_PageLayout_100_2.Text = "Page Layout 100 2"
+        Me.ButtonItem_PageLayout_100_2.Text = "Actual size"
         '
         'ButtonItem_Pagelayout_2
         '
         Me.ButtonItem_Pagelayout_2.Name = "ButtonItem_Pagelayout_2"
-        Me.ButtonItem_Pagelayout_2.Text = "Pagelayout 2"
+        Me.ButtonItem_Pagelayout_2.Text = "Fit page"
         '
         'ButtonItem_Pagelayout_Width_2
         '
         Me.ButtonItem_Pagelayout_Width_2.Name = "ButtonItem_Pagelayout_Width_2"
-        Me.ButtonItem_Pagelayout_Width_2.Text = "Pagelayout Width 2"
+        Me.ButtonItem_Pagelayout_Width_2.Text = "Fit width"
         '
         'ButtonItem_FullScreen_2
         '
         Me.ButtonItem_FullScreen_2.Name = "ButtonItem_FullScreen_2"
-        Me.ButtonItem_FullScreen_2.Text = "Full Screen 2"
+        Me.ButtonItem_FullScreen_2.Text = "Full screen"
         '
         'RibbonBar_Search2
         '
         Me.RibbonBar_Search2.Name = "RibbonBar_Search2"
         Me.RibbonBar_Search2.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.TextBoxItem_FindString2, Me.ButtonItem_Find2, Me.ButtonItem_NextFind2, Me.ButtonItem_ClsFind2})
-        Me.RibbonBar_Search2.Text = "Search 2"
+        Me.RibbonBar_Search2.Text = "Search"
         '
         'ButtonItem_Find2
         '
@@ -976,12 +976,12 @@ Partial Class Form1
         'ButtonItem_NextFind2
         '
         Me.ButtonItem_NextFind2.Name = "ButtonItem_NextFind2"
-        Me.ButtonItem_NextFind2.Text = "Next Find 2"
+        Me.ButtonItem_NextFind2.Text = "Find results"
         '
         'ButtonItem_ClsFind2
         '
         Me.ButtonItem_ClsFind2.Name = "ButtonItem_ClsFind2"
-        Me.ButtonItem_ClsFind2.Text = "Cls Find 2"
+        Me.ButtonItem_ClsFind2.Text = "Clear search"
         '
         'ButtonItem_NextFind
         '
@@ -1011,7 +1011,7 @@ Partial Class Form1
         'ButtonItem_ViewTab2
         '
         Me.ButtonItem_ViewTab2.Name = "ButtonItem_ViewTab2"
-        Me.ButtonItem_ViewTab2.Text = "View Tab 2"
+        Me.ButtonItem_ViewTab2.Text = "Tabs and note"
         '
         'ButtonItem_List
         '
@@ -1061,7 +1061,7 @@ Partial Class Form1
         'ButtonItem_PostMsg
         '
         Me.ButtonItem_PostMsg.Name = "ButtonItem_PostMsg"
-        Me.ButtonItem_PostMsg.Text = "Post Msg"
+        Me.ButtonItem_PostMsg.Text = "Message board"
         '
         'RibbonBar_VLabDisplay
         '
@@ -1095,7 +1095,7 @@ Partial Class Form1
         '
         Me.RibbonBar_PaintOP.Name = "RibbonBar_PaintOP"
         Me.RibbonBar_PaintOP.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_Paint_Pen, Me.ButtonItem_Paint_TabPen, Me.ButtonItem_Paint_Text, Me.ButtonItem_Paint_Close})
-        Me.RibbonBar_PaintOP.Text = "Paint OP"
+        Me.RibbonBar_PaintOP.Text = "Paint tools"
         '
         'ButtonItem_Paint_Close
         '
@@ -1175,12 +1175,12 @@ Partial Class Form1
         'ButtonItem_Paint_TabPen
         '
         Me.ButtonItem_Paint_TabPen.Name = "ButtonItem_Paint_TabPen"
-        Me.ButtonItem_Paint_TabPen.Text = "Paint Tab Pen"
+        Me.ButtonItem_Paint_TabPen.Text = "Tablet pen"
         '
         'CheckBoxItem_LabSDI
         '
         Me.CheckBoxItem_LabSDI.Name = "CheckBoxItem_LabSDI"
-        Me.CheckBoxItem_LabSDI.Text = "Lab SDI"
+        Me.CheckBoxItem_LabSDI.Text = "Lab in own window"
         '
         'RibbonBar_Interactive
         '
@@ -1275,7 +1275,7 @@ Partial Class Form1
         'ButtonItem_RefDoc
         '
         Me.ButtonItem_RefDoc.Name = "ButtonItem_RefDoc"
-        Me.ButtonItem_RefDoc.Text = "Ref Doc"
+        Me.ButtonItem_RefDoc.Text = "References"
         '
         'ButtonItem_ShowSlide
         '
@@ -1351,12 +1351,12 @@ Partial Class Form1
         'ButtonItem_Clear2
         '
         Me.ButtonItem_Clear2.Name = "ButtonItem_Clear2"
-        Me.ButtonItem_Clear2.Text = "Clear 2"
+        Me.ButtonItem_Clear2.Text = "Clear page"
         '
         'ButtonItem_Delete2
         '
         Me.ButtonItem_Delete2.Name = "ButtonItem_Delete2"
-        Me.ButtonItem_Delete2.Text = "Delete 2"
+        Me.ButtonItem_Delete2.Text = "Delete"
         '
         'LabelItem_UserName
         '
@@ -1408,17 +1408,17 @@ Partial Class Form1
         'ButtonItem_OpenSrv
         '
         Me.ButtonItem_OpenSrv.Name = "ButtonItem_OpenSrv"
-        Me.ButtonItem_OpenSrv.Text = "Open Srv"
+        Me.ButtonItem_OpenSrv.Text = "Open from server"
         '
         'ButtonItem_Window2
         '
         Me.ButtonItem_Window2.Name = "ButtonItem_Window2"
-        Me.ButtonItem_Window2.Text = "Window 2"
+        Me.ButtonItem_Window2.Text = "Tile windows"
         '
         'CheckBoxItem_ToolTips
         '
         Me.CheckBoxItem_ToolTips.Name = "CheckBoxItem_ToolTips"
-        Me.CheckBoxItem_ToolTips.Text = "Tool Tips"
+        Me.CheckBoxItem_ToolTips.Text = "Annotation tips"
         '
         'ProgressBarItem1
         '
@@ -1427,7 +1427,7 @@ Partial Class Form1
         'CheckBoxItem_Repeate
         '
         Me.CheckBoxItem_Repeate.Name = "CheckBoxItem_Repeate"
-        Me.CheckBoxItem_Repeate.Text = "Repeate"
+        Me.CheckBoxItem_Repeate.Text = "Keep tool"
         '
         'ComboBoxItem_Monitor
         '
@@ -1502,7 +1502,7 @@ Partial Class Form1
         '
         Me.RibbonBar_ValbControl.Name = "RibbonBar_ValbControl"
         Me.RibbonBar_ValbControl.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_LabCAD, Me.ButtonItem_Lab_Past})
-        Me.RibbonBar_ValbControl.Text = "Valb Control"
+        Me.RibbonBar_ValbControl.Text = "Lab control"
         '
         'RibbonBar_VLab3
         '
@@ -1519,7 +1519,7 @@ Partial Class Form1
         'ButtonItem_LabCAD
         '
         Me.ButtonItem_LabCAD.Name = "ButtonItem_LabCAD"
-        Me.ButtonItem_LabCAD.Text = "Lab CAD"
+        Me.ButtonItem_LabCAD.Text = "Ctrl+Alt+Del"
         '
         'ButtonItem_LabStart3
         '
@@ -1544,7 +1544,7 @@ Partial Class Form1
         'ButtonItem_Lab_Past
         '
         Me.ButtonItem_Lab_Past.Name = "ButtonItem_Lab_Past"
-        Me.ButtonItem_Lab_Past.Text = "Lab Past"
+        Me.ButtonItem_Lab_Past.Text = "Paste to lab"
         '
         'LabelItem5
         '
@@ -1619,7 +1619,7 @@ Partial Class Form1
         'CheckBoxItem_NoRecive
         '
         Me.CheckBoxItem_NoRecive.Name = "CheckBoxItem_NoRecive"
-        Me.CheckBoxItem_NoRecive.Text = "No Recive"
+        Me.CheckBoxItem_NoRecive.Text = "Do not receive"
         '
         'ButtonItem_OABoard
         '
@@ -1635,7 +1635,7 @@ Partial Class Form1
         'ButtonItem_httpstatus
         '
         Me.ButtonItem_httpstatus.Name = "ButtonItem_httpstatus"
-        Me.ButtonItem_httpstatus.Text = "httpstatus"
+        Me.ButtonItem_httpstatus.Text = "Receive messages"
         '
         'LabelItem6
         '
@@ -1737,7 +1737,7 @@ Partial Class Form1
         'ButtonItem_RStatus
         '
         Me.ButtonItem_RStatus.Name = "ButtonItem_RStatus"
-        Me.ButtonItem_RStatus.Text = "RStatus"
+        Me.ButtonItem_RStatus.Text = "Free view"
         '
         'CheckBoxItem_LockItem
         '
@@ -1762,17 +1762,17 @@ Partial Class Form1
         'ColorPicker_BoxLine_ButtonItem
         '
         Me.ColorPicker_BoxLine_ButtonItem.Name = "ColorPicker_BoxLine_ButtonItem"
-        Me.ColorPicker_BoxLine_ButtonItem.Text = "Box Line Button Item"
+        Me.ColorPicker_BoxLine_ButtonItem.Text = "No line"
         '
         'ColorPicker_Line_ButtonItem
         '
         Me.ColorPicker_Line_ButtonItem.Name = "ColorPicker_Line_ButtonItem"
-        Me.ColorPicker_Line_ButtonItem.Text = "Line Button Item"
+        Me.ColorPicker_Line_ButtonItem.Text = "No line"
         '
         'ColorPicker_BackColor_ButtonItem
         '
         Me.ColorPicker_BackColor_ButtonItem.Name = "ColorPicker_BackColor_ButtonItem"
-        Me.ColorPicker_BackColor_ButtonItem.Text = "Back Color Button Item"
+        Me.ColorPicker_BackColor_ButtonItem.Text = "No fill"
         Me.RibbonTabItem_Entry.Panel = Me.RibbonPanel2
         Me.RibbonTabItem_Expert.Panel = Me.RibbonPanel1
         Me.RibbonTabItem_Admin.Panel = Me.RibbonPanel3
