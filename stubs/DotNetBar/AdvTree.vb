@@ -75,8 +75,9 @@ Namespace DevComponents.AdvTree
             End Set
         End Property
 
+        ' One line: a tree row draws no line breaks.
         Friend Sub ShowText()
-            MyBase.Text = String.Join("  ", Cells.Select(Function(c) c.Plain()).Where(Function(s) s <> ""))
+            MyBase.Text = Regex.Replace(String.Join("  ", Cells.Select(Function(c) c.Plain()).Where(Function(s) s <> "")), "\s*[\r\n]+\s*", "  ")
         End Sub
 
         Public Shadows ReadOnly Property Nodes As NodeCollection
