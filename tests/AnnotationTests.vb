@@ -224,6 +224,8 @@ Public Class AnnotationTests
         Drag(d, 100, 300, 250, 250)
         Type(d, "sticky three")
         Assert.Equal(3, Annots(d).Count)
+        ' the sticky note's drag frame is gone once its box is drawn
+        Assert.Empty(d.PdfPageView1.Controls.OfType(Of Label)())
         ' another tool ends the sticky note mode: drawing opens no more edit boxes
         f.ButtonItem_Rectangle.RaiseClick()
         Drag(d, 300, 200, 400, 100)
@@ -245,6 +247,8 @@ Public Class AnnotationTests
         Assert.Equal({"note edited", "free edited", "sticky three", ""}, texts)
         Near(250, Annots(d)(1).PDFRectangle.URX)
         Near(250, Annots(d)(2).PDFRectangle.LLY)
+        ' each box kept its kind after the tool fell back to the hand
+        Assert.Equal({lorvaDex.My.Resources.TEXT_FREETEXT & "2", lorvaDex.My.Resources.TEXT_STICKY_SUBJECT & "3"}, {Annots(d)(1).Subject, Annots(d)(2).Subject})
     End Sub
 
     ' ---- J22 ----

@@ -536,6 +536,8 @@ Partial Public Class FormDocument
             txtlbl.BorderStyle = BorderStyle.FixedSingle
             txtlbl.Font = New Font(My.Resources.PRINT_FONT, 10.0F, FontStyle.Regular)
             txtlbl.Multiline = True
+            ' The box keeps its kind (1 free text, 2 sticky note): the tool may be reset before it is committed.
+            txtlbl.Tag = If(frmForm1.g_fusenmode, 2, 1)
             PdfPageView1.Controls.Add(txtlbl)
             lbl_flag = True
         End If

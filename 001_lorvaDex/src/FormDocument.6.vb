@@ -15,17 +15,7 @@ Partial Public Class FormDocument
     ''' </summary>
     Private Sub TextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If (e.KeyCode = Keys.Escape) Then
-            Dim pagenm As Integer = 0
-
-            ' pagenm is 0 when neither mode is on. Sticky-note mode is tested last, so it wins
-            ' when both flags are set.
-            If frmForm1.g_freetextmode = True Then
-                pagenm = 1
-            End If
-
-            If frmForm1.g_fusenmode = True Then
-                pagenm = 2
-            End If
+            Dim pagenm As Integer = CInt(txtlbl.Tag)
             ' Read every property of the edit box before it is disposed, because txtlbl is set to
             ' Nothing just below.
             Dim reftextstr As String = txtlbl.Text
@@ -62,15 +52,7 @@ Partial Public Class FormDocument
     ''' removed first, so removing and disposing the box does not raise this event a second time.
     ''' </summary>
     Private Sub TextBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim pagenm As Integer = 0
-
-        If frmForm1.g_freetextmode = True Then
-            pagenm = 1
-        End If
-
-        If frmForm1.g_fusenmode = True Then
-            pagenm = 2
-        End If
+        Dim pagenm As Integer = CInt(txtlbl.Tag)
         Dim reftextstr As String = txtlbl.Text
         Dim reflnbl As Integer = txtlbl.Left
         Dim refltbl As Integer = txtlbl.Top
@@ -445,6 +427,8 @@ Partial Public Class FormDocument
                 If lbl_flag = True Then
                     txtlbl.Width = e.X - txtlbl.Left
                     txtlbl.Height = e.Y - txtlbl.Top
+                    ' The box now shows the frame that the label drew while dragging.
+                    lbl.Dispose()
 
                     lbl_flag = False
 
