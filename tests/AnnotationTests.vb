@@ -530,12 +530,14 @@ Public Class AnnotationTests
         Mouse(pb, "OnMouseDown", New Point(20, 20))
         Mouse(pb, "OnMouseMove", New Point(120, 80))
         Mouse(pb, "OnMouseUp", New Point(120, 80))
-        ' The overlay follows the main window when it moves or changes size; its picture keeps its size.
+        ' The overlay lies on the page view, where its picture goes, and follows the main window when it
+        ' moves or changes size; its picture keeps its size.
+        Assert.Equal(d.PdfPageView1.PointToScreen(Point.Empty), pb.FindForm().Location)
         Dim width As Integer = pb.Width
         f.WindowState = FormWindowState.Normal
         f.SetBounds(60, 50, 950, 700)
         Host.Pump(300)
-        Assert.Equal(CType(f.ActiveMdiChild, lorvaDex.FormDocument).SplitContainer2.Panel2.Left + f.Left, pb.FindForm().Left)
+        Assert.Equal(d.PdfPageView1.PointToScreen(Point.Empty), pb.FindForm().Location)
         f.ButtonItem_Paint_Text.RaiseClick()
         f.TextBoxItem_Text.Text = "HI"
         f.ComboBoxItem_Paint_FontSize.SelectedIndex = 5

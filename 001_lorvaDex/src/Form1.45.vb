@@ -200,10 +200,10 @@ Partial Public Class Form1
         End If
     End Sub
 
-    ' The in-line paint overlay follows the window.
+    ' The in-line paint overlay follows the window, once it has moved (Mono raises Move before).
     Private Sub Form1_MoveResize(sender As Object, e As EventArgs) Handles Me.Move, Me.Resize
         If Tablet IsNot Nothing AndAlso Not Tablet.IsDisposed Then
-            Tablet.setFormInit()
+            BeginInvoke(New MethodInvoker(AddressOf Tablet.setFormInit))
         End If
     End Sub
 

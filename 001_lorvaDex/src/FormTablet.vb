@@ -135,8 +135,8 @@ Public Class FormTablet
     Public Sub setFormInit()
         Dim f As FormDocument = frmForm1.ActiveMdiChild
 
-        Me.Left = f.SplitContainer2.Panel2.Left + CInt(frmForm1.Left)
-        Me.Top = frmForm1.RibbonControl1.Height + frmForm1.Top + 22
+        ' The picture is mapped back from the page view's top-left, so the overlay lies there.
+        Me.Location = f.PdfPageView1.PointToScreen(Point.Empty)
         Me.Width = f.SplitContainer2.Panel2.Width - 14
         Me.Height = f.SplitContainer2.Panel2.Height
 
