@@ -447,6 +447,14 @@ Public Class AnnotationTests
         f.CheckBoxItem_LockItem.Checked = True
         Click(d, 170, 650)
         Assert.Null(d.selected_annotation)
+        ' nor moves under a real drag (xdotool): the click that it sends through the X server drops the view's selection
+        d.PdfPageView1.ScrollPosition = New Point(0, 200)
+        Host.Pump(300)
+        Dim a = d.PdfPageView1.PointToScreen(At(d, 170, 650)), b = d.PdfPageView1.PointToScreen(At(d, 250, 650))
+        Dim xdo = Process.Start("xdotool", $"mousemove {a.X} {a.Y} mousedown 1 sleep 0.5 mousemove {b.X} {b.Y} sleep 0.3 mouseup 1 sleep 0.3")
+        Do Until xdo.HasExited
+            Host.Pump(100)
+        Loop
         r = Annots(SaveAndReopen(f)).OfType(Of PDFRectangleAnnotation).Single()
         Near(150, r.PDFRectangle.LLX)
         Near(550, r.PDFRectangle.LLY)

@@ -1,8 +1,9 @@
 /* Stands in for the Windows API entry points (user32, gdi32, kernel32, shell32) that the
  * program declares, for Mono on Linux: the program's .exe.config maps those DLL names here.
  * Plain behaviour: hot keys and window messages are registered, scroll positions are kept per
- * window and bar, CopyFileA copies, screen capture leaves the picture blank, and calls that
- * would drive other windows report success without effect. */
+ * window and bar, CopyFileA copies, screen capture leaves the picture blank, SendInput's mouse
+ * input goes to the X server, and calls that would drive other windows report success without
+ * effect. */
 #include <stdint.h>
 #include <stdio.h>
 #include <string.h>
@@ -10,6 +11,7 @@
 #include <stdlib.h>
 #include <fcntl.h>
 #include <unistd.h>
+#include <dlfcn.h>
 
 #define MAX 256
 typedef struct { int32_t left, top, right, bottom; } RECT;
@@ -84,8 +86,43 @@ int GetWindowRect(void *hwnd, RECT *rect)
     return 0;
 }
 
-/* user32: input and messages are accepted; there is no other window to receive them. */
-int SendInput(int n, void *inputs, int size) { return n; }
+/* user32: mouse input (absolute moves, left button) goes to the X server through its XTEST
+ * extension, as the pointer's own input; without libXtst or a display it is dropped. X drops a
+ * press of a button already down, so a held left button is let go first: the window then sees the
+ * press. */
+typedef struct { int32_t type; struct { int32_t dx, dy, data, flags, time; void *extra; } mi; } INPUT;
+
+int SendInput(int n, INPUT *in, int size)
+{
+    static void *dpy;
+    static int (*width)(void *, int), (*height)(void *, int), (*flush)(void *);
+    static int (*motion)(void *, int, int, int, unsigned long), (*button)(void *, unsigned, int, unsigned long);
+    int i;
+    if (dpy == NULL) {
+        void *x11 = dlopen("libX11.so.6", RTLD_LAZY), *xtst = dlopen("libXtst.so.6", RTLD_LAZY);
+        void *(*open_display)(const char *) = x11 ? dlsym(x11, "XOpenDisplay") : NULL;
+        if (xtst == NULL || open_display == NULL || (dpy = open_display(NULL)) == NULL)
+            return 0;
+        width = dlsym(x11, "XDisplayWidth"); height = dlsym(x11, "XDisplayHeight"); flush = dlsym(x11, "XFlush");
+        motion = dlsym(xtst, "XTestFakeMotionEvent"); button = dlsym(xtst, "XTestFakeButtonEvent");
+    }
+    for (i = 0; i < n && !(in[i].mi.flags & 2); i++)
+        ;
+    if (i < n)
+        button(dpy, 1, 0, 0);
+    for (i = 0; i < n; i++) {
+        if ((in[i].mi.flags & 0x8001) == 0x8001)
+            motion(dpy, -1, (in[i].mi.dx * (width(dpy, 0) - 1) + 32767) / 65535, (in[i].mi.dy * (height(dpy, 0) - 1) + 32767) / 65535, 0);
+        if (in[i].mi.flags & 2)
+            button(dpy, 1, 1, 0);
+        if (in[i].mi.flags & 4)
+            button(dpy, 1, 0, 0);
+    }
+    flush(dpy);
+    return n;
+}
+
+/* user32: messages are accepted; there is no other window to receive them. */
 int PostMessageA(void *hwnd, int msg, int wparam, int lparam) { return 1; }
 int SendMessage(void *hwnd, int msg, int wparam, int lparam) { return 0; }
 
