@@ -224,6 +224,8 @@ Public Class AnnotationTests
         Drag(d, 100, 300, 250, 250)
         Type(d, "sticky three")
         Assert.Equal(3, Annots(d).Count)
+        ' the sticky note's drag frame is gone once its box is drawn
+        Assert.Empty(d.PdfPageView1.Controls.OfType(Of Label)())
         ' another tool ends the sticky note mode: drawing opens no more edit boxes
         f.ButtonItem_Rectangle.RaiseClick()
         Drag(d, 300, 200, 400, 100)
@@ -245,6 +247,8 @@ Public Class AnnotationTests
         Assert.Equal({"note edited", "free edited", "sticky three", ""}, texts)
         Near(250, Annots(d)(1).PDFRectangle.URX)
         Near(250, Annots(d)(2).PDFRectangle.LLY)
+        ' each box kept its kind after the tool fell back to the hand
+        Assert.Equal({lorvaDex.My.Resources.TEXT_FREETEXT & "2", lorvaDex.My.Resources.TEXT_STICKY_SUBJECT & "3"}, {Annots(d)(1).Subject, Annots(d)(2).Subject})
     End Sub
 
     ' ---- J22 ----
@@ -443,6 +447,14 @@ Public Class AnnotationTests
         f.CheckBoxItem_LockItem.Checked = True
         Click(d, 170, 650)
         Assert.Null(d.selected_annotation)
+        ' nor moves under a real drag (xdotool): the click that it sends through the X server drops the view's selection
+        d.PdfPageView1.ScrollPosition = New Point(0, 200)
+        Host.Pump(300)
+        Dim a = d.PdfPageView1.PointToScreen(At(d, 170, 650)), b = d.PdfPageView1.PointToScreen(At(d, 250, 650))
+        Dim xdo = Process.Start("xdotool", $"mousemove {a.X} {a.Y} mousedown 1 sleep 0.5 mousemove {b.X} {b.Y} sleep 0.3 mouseup 1 sleep 0.3")
+        Do Until xdo.HasExited
+            Host.Pump(100)
+        Loop
         r = Annots(SaveAndReopen(f)).OfType(Of PDFRectangleAnnotation).Single()
         Near(150, r.PDFRectangle.LLX)
         Near(550, r.PDFRectangle.LLY)
@@ -526,12 +538,14 @@ Public Class AnnotationTests
         Mouse(pb, "OnMouseDown", New Point(20, 20))
         Mouse(pb, "OnMouseMove", New Point(120, 80))
         Mouse(pb, "OnMouseUp", New Point(120, 80))
-        ' The overlay follows the main window when it moves or changes size; its picture keeps its size.
+        ' The overlay lies on the page view, where its picture goes, and follows the main window when it
+        ' moves or changes size; its picture keeps its size.
+        Assert.Equal(d.PdfPageView1.PointToScreen(Point.Empty), pb.FindForm().Location)
         Dim width As Integer = pb.Width
         f.WindowState = FormWindowState.Normal
         f.SetBounds(60, 50, 950, 700)
         Host.Pump(300)
-        Assert.Equal(CType(f.ActiveMdiChild, lorvaDex.FormDocument).SplitContainer2.Panel2.Left + f.Left, pb.FindForm().Left)
+        Assert.Equal(d.PdfPageView1.PointToScreen(Point.Empty), pb.FindForm().Location)
         f.ButtonItem_Paint_Text.RaiseClick()
         f.TextBoxItem_Text.Text = "HI"
         f.ComboBoxItem_Paint_FontSize.SelectedIndex = 5
