@@ -468,7 +468,8 @@ Public Class DocumentTests
         Assert.StartsWith("Chaptertwo", pages(0))
     End Sub
 
-    ' Job 44: the print preview draws every page through the program's own PrintPage.
+    ' Job 44: the print preview draws every page through the program's own PrintPage; print and preview, taking turns in
+    ' one session, each do their own: Print sends one job to the printer (the queue PDF), the preview none.
     <Fact>
     Public Sub PreviewShowsPages()
         Run(NameOf(PreviewShowsPagesBody))
@@ -483,18 +484,35 @@ Public Class DocumentTests
                             If TypeOf d Is lorvaDex.DialogLogin Then
                                 d.DialogResult = DialogResult.Cancel
                             ElseIf d.GetType().Name = "MessageBoxForm" Then
-                                d.DialogResult = DialogResult.OK
+                                d.DialogResult = DialogResult.Yes
                             ElseIf TypeOf d Is PrintPreviewDialog AndAlso Not shown Then
                                 shown = True
                                 Host.Pump(1000)
                                 d.Close()
+                            ElseIf Not TypeOf d Is PrintPreviewDialog Then
+                                d.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                             End If
                         End Sub
         f.ButtonItem_Save.RaiseClick()
-        f.ButtonItem_Preview.RaiseClick()
-        Assert.True(shown)
-        Assert.Equal(3, pages)
+        For turn As Integer = 1 To 2
+            Dim jobs As Integer = PrintJobs()
+            f.ButtonItem_Print.RaiseClick()
+            Assert.Equal(jobs + 1, PrintJobs())
+            shown = False : pages = 0
+            f.ButtonItem_Preview.RaiseClick()
+            Assert.True(shown)
+            Assert.Equal(3, pages)
+            Assert.Equal(jobs + 1, PrintJobs())
+        Next
     End Sub
+
+    ''' <summary>How many jobs the print queue PDF has had.</summary>
+    Private Shared Function PrintJobs() As Integer
+        Dim p = Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim lines = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+        p.WaitForExit()
+        Return lines
+    End Function
 
     ''' <summary>The text shown on each page of a printed PostScript file.</summary>
     Private Shared Function Printed(ps As String) As String()

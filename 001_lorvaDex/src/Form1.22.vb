@@ -330,6 +330,8 @@ Partial Public Class Form1
             ' Print runs synchronously, so the wait cursor stays on until the whole job has been
             ' sent.
             doc.Cursor = Cursors.WaitCursor
+            ' Mono's print dialog and preview leave their controllers on the document: print with the standard one.
+            PrintDocument1.PrintController = New StandardPrintController
             PrintDocument1.Print()
             doc.Cursor = Cursors.Default
             LabelItem_Status.Text = My.Resources.STATUS_PRINT

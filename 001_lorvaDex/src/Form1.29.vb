@@ -469,6 +469,8 @@ Partial Public Class Form1
         PrintPreviewDialog1.Document.PrinterSettings.PrintRange = PrintRange.AllPages
         printDocuemnt_PrintPostion = 0
         printDocument_preview = True
+        ' Not the controller a print left: Mono's preview puts its own in place of a plain one only.
+        PrintPreviewDialog1.Document.PrintController = New System.Drawing.Printing.StandardPrintController
         PrintPreviewDialog1.ShowDialog(Me)
         printDocument_preview = False
         pdfFile.Dispose()
