@@ -313,6 +313,7 @@ Public Class FormOnPrint
         browser.Text = "オンデマンドプリント決済"
         Dim target_url As String = frmForm1.server_URL
         target_url = target_url.Replace("RestViewer", "")
+        If Not target_url.EndsWith("/") Then target_url &= "/"
         Dim loginid As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(frmForm1.g_iesLoginID))
         Dim password As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(frmForm1.g_iesPassword))
         Dim course_id As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(print_course_id.Item(0).InnerText))

@@ -1,6 +1,6 @@
 ' Stands in for the course and meeting server the program talks to over HTTP: login, course and room
 ' lists, course documents and kits, saved annotations and minutes, the meeting session, the message
-' relay and its event stream, the file relay, print orders and the auto-configuration replies.
+' relay and its event stream, the file relay, print orders and their payment page, and the auto-configuration replies.
 ' Run: mono Server.exe [port] [datadir]  (port 8642 and the data folder beside the exe by default).
 Imports System.Text.RegularExpressions
 Imports Ionic.Zip
@@ -598,6 +598,9 @@ Module Server
             Case "getfile.php"
                 Dim f = Path.Combine(dataDir, "relay", Safe(q("room")), Safe(q("file")))
                 Return If(File.Exists(f), File.ReadAllBytes(f), Nothing)
+            Case "printservice.do"
+                ' The payment page of an order (its fields in base64): nothing is paid here.
+                Return "Order " & utf8.GetString(Convert.FromBase64String(q("PRINT_ORDER") & "")) & ": not paid."
             Case "version.xml"
                 Return New XElement("modules", New XElement("module", New XAttribute("name", "lorvaDex.exe"), New XAttribute("version", Setting("version"))))
             Case "control.xml"
