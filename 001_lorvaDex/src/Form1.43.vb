@@ -253,7 +253,12 @@ Partial Public Class Form1
     End Function
 
     Private Sub ButtonItem_Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem_Help.Click
-        System.Diagnostics.Process.Start(HelpProvider1.HelpNamespace)
+        ' Mono opens no document this way ("Access denied"): it says where the help file is.
+        Try
+            System.Diagnostics.Process.Start(HelpProvider1.HelpNamespace)
+        Catch ex As System.ComponentModel.Win32Exception
+            MsgBox(ex.Message & vbCrLf & HelpProvider1.HelpNamespace, MsgBoxStyle.OkOnly, oTitle)
+        End Try
     End Sub
 
     ''' <summary>

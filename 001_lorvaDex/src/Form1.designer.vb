@@ -1796,6 +1796,7 @@ Partial Class Form1
         Me.PrintPreviewDialog1.Document = Me.PrintDocument1
         Me.PrintDialog1.Document = Me.PrintDocument1
         Me.PrintDialog1.AllowSomePages = True
+        Me.HelpProvider1.HelpNamespace = System.AppDomain.CurrentDomain.BaseDirectory & "lorvaDex.htm"
         '
         'Form1
         '
