@@ -734,6 +734,12 @@ Public Class MeetingTests
 
     Public Shared Sub CaptureBody(f As Form1)
         Dim folder = Path.Combine(Host.Work, "ScreenCapturePath")
+        ' The capture folder as the options take it, without a separator at its end.
+        Answer(Of FormOption)(Sub(d)
+                                  d.Controls.Find("TextBoxDropDown_ImgPath", True)(0).Text = folder
+                                  CType(d.Controls.Find("Button1", True)(0), Button).PerformClick()
+                              End Sub)
+        f.ButtonItem_Option.RaiseClick()
         f.ButtonItem_ScreenShot.RaiseClick()
         Dim shot = Directory.GetFiles(folder, "capture*.png").Single()
         Using b As New Bitmap(shot)

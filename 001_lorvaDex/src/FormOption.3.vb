@@ -162,8 +162,8 @@ Partial Public Class FormOption
         'eKit Path
         If TextBoxDropDown_WorkPath.Text <> "" Then
             ' Keeps a trailing backslash so that file names can be appended directly, e.g.
-            ' "C:\ekit" becomes "C:\ekit\". The same rule applies to the save and capture paths
-            ' below.
+            ' "C:\ekit" becomes "C:\ekit\". The same rule applies to the save path below; the capture
+            ' path ends with this system's separator, as images are saved there.
             If Not TextBoxDropDown_WorkPath.Text.EndsWith("\") Then
                 frmForm1.g_ekitpath = TextBoxDropDown_WorkPath.Text & "\"
             Else
@@ -199,8 +199,8 @@ Partial Public Class FormOption
 
         'ScreenCapture Path
         If TextBoxDropDown_ImgPath.Text <> "" Then
-            If Not TextBoxDropDown_ImgPath.Text.EndsWith("\") Then
-                frmForm1.g_screencapturepath = TextBoxDropDown_ImgPath.Text & "\"
+            If Not TextBoxDropDown_ImgPath.Text.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                frmForm1.g_screencapturepath = TextBoxDropDown_ImgPath.Text & IO.Path.DirectorySeparatorChar
             Else
                 frmForm1.g_screencapturepath = TextBoxDropDown_ImgPath.Text
             End If
