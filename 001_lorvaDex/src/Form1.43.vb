@@ -253,12 +253,7 @@ Partial Public Class Form1
     End Function
 
     Private Sub ButtonItem_Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem_Help.Click
-        ' Mono opens no document this way ("Access denied"): it says where the help file is.
-        Try
-            System.Diagnostics.Process.Start(HelpProvider1.HelpNamespace)
-        Catch ex As System.ComponentModel.Win32Exception
-            MsgBox(ex.Message & vbCrLf & HelpProvider1.HelpNamespace, MsgBoxStyle.OkOnly, oTitle)
-        End Try
+        System.Diagnostics.Process.Start(HelpProvider1.HelpNamespace)
     End Sub
 
     ''' <summary>
