@@ -175,9 +175,10 @@ Public Class MeetingTests
         Dim doc = f.GetFormDocument()
         Assert.EndsWith("C001_whiteshare.pdf", doc.FileName)
         Assert.Contains("control-shared-whitepage,R1,", Queue(f, "S001"))
-        ' Once open, the board is only brought to the front; the private board is not sent.
+        ' Once open, the board gets one more page; the private board is not sent.
         f.ButtonItem_NewSharePage.RaiseClick()
         Assert.Equal(before + 1, f.MdiChildren.Length)
+        Assert.Equal(2, doc.PdfDocument1.PageCount)
         f.ButtonItem_NewWhitePage.RaiseClick()
         Assert.EndsWith("C001_whitepage.pdf", f.GetFormDocument().FileName)
         Assert.Equal(1, f.GetFormDocument().PdfDocument1.PageCount)
@@ -196,7 +197,11 @@ Public Class MeetingTests
     Public Shared Sub StudentWhitePageBody(f As Form1)
         Host.Pump(1500)
         Send(f, "T001", "control-shared-whitepage,R1,")
-        Wait(Function() f.MdiChildren.OfType(Of FormDocument)().FirstOrDefault(Function(d) d.FileName.EndsWith("_whiteshare.pdf")))
+        Dim board = Wait(Function() f.MdiChildren.OfType(Of FormDocument)().FirstOrDefault(Function(d) d.FileName.EndsWith("_whiteshare.pdf")))
+        ' The teacher's rectangle on page 2 (index 1) gives the board that page.
+        Dim rect = {B64("Teacher Tanaka"), "1", "#FF0000", "2026/01/01 10:00:00", "4", "", "2026/01/01 10:00:00", "1", "0", "", "100", "600", "200", "700", "", "", "", "C001_whiteshare.pdf", "1", "t1"}
+        Send(f, "T001", "annotation-rectangle," & String.Join(ChrW(1), rect) & ",R1,")
+        Wait(Function() board.PdfDocument1.PageCount = 2 AndAlso board.PdfDocument1.Pages(1).Annotations.Count = 1)
     End Sub
     ' The meeting's shared page (kept on the server) opens at the start; what a student draws on it goes to everyone.
     <Fact>

@@ -38,7 +38,9 @@ Partial Public Class Form1
                 ' second board for the same course is created.
                 If ChildDoc.PdfFileName = (g_courseid + default_postfix) Then
                     TabStrip1.SelectedTabIndex = i
-                    Exit Sub
+                    ' The loop below appends the page to this board, whatever its title.
+                    default_title = ChildDoc.Text
+                    Exit For
                 End If
             End If
             i = i + 1
