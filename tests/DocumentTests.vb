@@ -329,6 +329,9 @@ Public Class DocumentTests
                             Dim full = CType(d, lorvaDex.FormFull)
                             Assert.Equal(Screen.PrimaryScreen.Bounds, full.Bounds)
                             Key(full, Keys.Right)
+                            ' PageUp and PageDown on the page view each move one page, in both windows.
+                            Key(full.PdfPageView1, Keys.Prior)
+                            Key(full.PdfPageView1, Keys.Next)
                             Dim up = GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance)
                             up.Invoke(full.PdfPageView1, {New MouseEventArgs(MouseButtons.Left, 1, 100, 200, 0)})
                             seen.Add(full.PdfPageView1.PageNumber & "," & doc.PdfPageView1.PageNumber & "," & full.pointerimg.Left & "," & full.pointerimg.Top)

@@ -361,6 +361,7 @@ Namespace O2S.Components.PDFView4NET
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ' PageUp and PageDown are left to the program's KeyDown handlers, which turn the page.
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Handled Then Return
@@ -368,8 +369,6 @@ Namespace O2S.Components.PDFView4NET
             Select Case e.KeyCode
                 Case Keys.Down : AutoScrollPosition = New Point(-p.X, -p.Y + 40)
                 Case Keys.Up : AutoScrollPosition = New Point(-p.X, -p.Y - 40)
-                Case Keys.PageDown : GoToNextPage()
-                Case Keys.PageUp : GoToPrevPage()
                 Case Keys.Home : PageNumber = 0
                 Case Keys.End : PageNumber = Count - 1
                 Case Else : Return
