@@ -439,7 +439,7 @@ Public Class MeetingTests
         Dim rows As New List(Of String)
         Dim seen As New HashSet(Of Form)
         ' The first time the right answer (b), on the retake the wrong one (a).
-        Dim choice = 2
+        Dim choice = 2, save = DialogResult.Yes
         Host.OnDialog = Sub(d)
                             If Not seen.Add(d) Then Return
                             If TypeOf d Is FormExam Then
@@ -462,7 +462,7 @@ Public Class MeetingTests
                                                   d.Close()
                                               End Sub)
                             ElseIf d.GetType().Name = "MessageBoxForm" Then
-                                d.DialogResult = DialogResult.Yes
+                                d.DialogResult = save
                             Else
                                 Choose(d, pdf)
                             End If
@@ -472,16 +472,27 @@ Public Class MeetingTests
         f.ButtonItem_Right.RaiseClick()
         Dim mark = lorvaDex.My.Resources.Resources.TEXT_MARK
         Dim log = Path.Combine(Host.Work, "eKitPath", "quiz.pdf.history.log")
-        Assert.Contains("Q1,Which port does HTTPS use?,b,0,b," & mark & ",", File.ReadAllText(log))
+        Assert.Contains("Q1,In short; which port does HTTPS use?,b,0,b," & mark & ",", File.ReadAllText(log))
         ' Taken once: the button shows the results again, and the test is retaken from there; then the history report, cleared.
         f.ButtonItem_SelfTest.RaiseClick()
         Assert.Contains(",0,a," & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & ",", File.ReadAllText(log))
+        ' Closed without saving and opened again, the page's results are read back from the history.
+        save = DialogResult.No
+        f.GetFormDocument().Close()
+        save = DialogResult.Yes
+        ' Mono shows the same file dialog form again.
+        seen.Clear()
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_SelfTest.RaiseClick()
         f.ButtonItem_ReportSelfTest.RaiseClick()
-        Assert.Equal(4, rows.Count)
+        Assert.Equal(5, rows.Count)
         Assert.Equal(rows(0), rows(1))
-        Assert.StartsWith("1|Which port does HTTPS use?|b|b|" & mark & "|", rows(0))
-        Assert.StartsWith("1|Which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
-        Assert.StartsWith("Q1|Which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(3))
+        Assert.Equal(rows(2), rows(3))
+        Assert.StartsWith("1|In short, which port does HTTPS use?|b|b|" & mark & "|", rows(0))
+        Assert.StartsWith("1|In short, which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
+        Assert.StartsWith("Q1|In short, which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(4))
         Assert.False(File.Exists(log))
         f.ButtonItem_CommentReport.RaiseClick()
         ' The comment report's page (Mono's browser control shows nothing).

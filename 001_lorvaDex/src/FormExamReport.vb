@@ -69,7 +69,7 @@ Public Class FormExamReport
 
             Dim subitem1 As New ListViewItem.ListViewSubItem
 
-            subitem1.Text = parts(4)
+            subitem1.Text = parts(4).Replace(";", ",") ';-->,
             item.SubItems.Add(subitem1)
 
             Dim subitem2 As New ListViewItem.ListViewSubItem

@@ -39,7 +39,7 @@ Public Class FormExamResult
             line = line & frmDocumane.exam_header_start(pageno) & ","
             line = line & frmDocumane.exam_header_end(pageno) & ","
             line = line & frmDocumane.exam_id(pageno, i) & ","
-            line = line & frmDocumane.exam_question(pageno, i) & ","
+            line = line & frmDocumane.exam_question(pageno, i).Replace(",", ";") & "," ',-->;
             line = line & frmDocumane.exam_ans(pageno, i).Replace(",", ";") & "," ',-->;
             line = line & frmDocumane.exam_type(pageno, i) & ","
             line = line & frmDocumane.exam_response_ans(pageno, i).Replace(",", ";") & "," ',-->;
