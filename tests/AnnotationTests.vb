@@ -347,6 +347,27 @@ Public Class AnnotationTests
         Assert.Equal("memo.txt", Path.GetFileName(a.FileName))
         Assert.Equal("attached memo", System.Text.Encoding.ASCII.GetString(a.Data))
         Near(300, a.PDFRectangle.LLX)
+        ' J28: its new description in Form2; closing asks to save it (Yes), and it is saved
+        f.ButtonItem_EditHand.RaiseClick()
+        Dim xml = d.xmlFileName, asked = False
+        Host.OnDialog = Sub(dlg)
+                            If TypeOf dlg Is lorvaDex.Form2 Then
+                                CType(dlg, lorvaDex.Form2).TextBox_Description.Text = "the memo"
+                                dlg.DialogResult = DialogResult.OK
+                            Else
+                                asked = True
+                                dlg.DialogResult = DialogResult.Yes
+                            End If
+                        End Sub
+        Click(d, (a.PDFRectangle.LLX + a.PDFRectangle.URX) / 2, (a.PDFRectangle.LLY + a.PDFRectangle.URY) / 2, 2)
+        Assert.Equal("the memo", a.Description)
+        d.Close()
+        Host.Pump(300)
+        Assert.True(asked)
+        f.ButtonItem_File2.Tag = xml
+        f.ButtonItem_File2.RaiseClick()
+        Host.Pump(300)
+        Assert.Equal("the memo", Annots(f.GetFormDocument()).OfType(Of PDFFileAttachmentAnnotation).Single().Description)
     End Sub
 
     ' ---- J25 ----

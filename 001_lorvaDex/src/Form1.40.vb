@@ -1520,6 +1520,7 @@ Partial Public Class Form1
                 TheAnnotation.FileName = Path.GetFileName(fname)
                 newForm.PdfPageView1.EndContentUpdate()
 
+                Document_Change(True, newForm)
                 For k = 0 To newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
                     If newForm.all_annotation(newForm.PdfPageView1.PageNumber, k).ID = TheAnnotation.ID Then
                         newForm.all_annotation(newForm.PdfPageView1.PageNumber, k).Subject = TheAnnotation.Subject
