@@ -175,9 +175,10 @@ Public Class MeetingTests
         Dim doc = f.GetFormDocument()
         Assert.EndsWith("C001_whiteshare.pdf", doc.FileName)
         Assert.Contains("control-shared-whitepage,R1,", Queue(f, "S001"))
-        ' Once open, the board is only brought to the front; the private board is not sent.
+        ' Once open, the board gets one more page; the private board is not sent.
         f.ButtonItem_NewSharePage.RaiseClick()
         Assert.Equal(before + 1, f.MdiChildren.Length)
+        Assert.Equal(2, doc.PdfDocument1.PageCount)
         f.ButtonItem_NewWhitePage.RaiseClick()
         Assert.EndsWith("C001_whitepage.pdf", f.GetFormDocument().FileName)
         Assert.Equal(1, f.GetFormDocument().PdfDocument1.PageCount)
@@ -196,7 +197,11 @@ Public Class MeetingTests
     Public Shared Sub StudentWhitePageBody(f As Form1)
         Host.Pump(1500)
         Send(f, "T001", "control-shared-whitepage,R1,")
-        Wait(Function() f.MdiChildren.OfType(Of FormDocument)().FirstOrDefault(Function(d) d.FileName.EndsWith("_whiteshare.pdf")))
+        Dim board = Wait(Function() f.MdiChildren.OfType(Of FormDocument)().FirstOrDefault(Function(d) d.FileName.EndsWith("_whiteshare.pdf")))
+        ' The teacher's rectangle on page 2 (index 1) gives the board that page.
+        Dim rect = {B64("Teacher Tanaka"), "1", "#FF0000", "2026/01/01 10:00:00", "4", "", "2026/01/01 10:00:00", "1", "0", "", "100", "600", "200", "700", "", "", "", "C001_whiteshare.pdf", "1", "t1"}
+        Send(f, "T001", "annotation-rectangle," & String.Join(ChrW(1), rect) & ",R1,")
+        Wait(Function() board.PdfDocument1.PageCount = 2 AndAlso board.PdfDocument1.Pages(1).Annotations.Count = 1)
     End Sub
     ' The meeting's shared page (kept on the server) opens at the start; what a student draws on it goes to everyone.
     <Fact>
@@ -434,7 +439,7 @@ Public Class MeetingTests
         Dim rows As New List(Of String)
         Dim seen As New HashSet(Of Form)
         ' The first time the right answer (b), on the retake the wrong one (a).
-        Dim choice = 2
+        Dim choice = 2, save = DialogResult.Yes
         Host.OnDialog = Sub(d)
                             If Not seen.Add(d) Then Return
                             If TypeOf d Is FormExam Then
@@ -457,7 +462,7 @@ Public Class MeetingTests
                                                   d.Close()
                                               End Sub)
                             ElseIf d.GetType().Name = "MessageBoxForm" Then
-                                d.DialogResult = DialogResult.Yes
+                                d.DialogResult = save
                             Else
                                 Choose(d, pdf)
                             End If
@@ -467,16 +472,27 @@ Public Class MeetingTests
         f.ButtonItem_Right.RaiseClick()
         Dim mark = lorvaDex.My.Resources.Resources.TEXT_MARK
         Dim log = Path.Combine(Host.Work, "eKitPath", "quiz.pdf.history.log")
-        Assert.Contains("Q1,Which port does HTTPS use?,b,0,b," & mark & ",", File.ReadAllText(log))
+        Assert.Contains("Q1,In short; which port does HTTPS use?,b,0,b," & mark & ",", File.ReadAllText(log))
         ' Taken once: the button shows the results again, and the test is retaken from there; then the history report, cleared.
         f.ButtonItem_SelfTest.RaiseClick()
         Assert.Contains(",0,a," & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & ",", File.ReadAllText(log))
+        ' Closed without saving and opened again, the page's results are read back from the history.
+        save = DialogResult.No
+        f.GetFormDocument().Close()
+        save = DialogResult.Yes
+        ' Mono shows the same file dialog form again.
+        seen.Clear()
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_SelfTest.RaiseClick()
         f.ButtonItem_ReportSelfTest.RaiseClick()
-        Assert.Equal(4, rows.Count)
+        Assert.Equal(5, rows.Count)
         Assert.Equal(rows(0), rows(1))
-        Assert.StartsWith("1|Which port does HTTPS use?|b|b|" & mark & "|", rows(0))
-        Assert.StartsWith("1|Which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
-        Assert.StartsWith("Q1|Which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(3))
+        Assert.Equal(rows(2), rows(3))
+        Assert.StartsWith("1|In short, which port does HTTPS use?|b|b|" & mark & "|", rows(0))
+        Assert.StartsWith("1|In short, which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
+        Assert.StartsWith("Q1|In short, which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(4))
         Assert.False(File.Exists(log))
         f.ButtonItem_CommentReport.RaiseClick()
         ' The comment report's page (Mono's browser control shows nothing).
