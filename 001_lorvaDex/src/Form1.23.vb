@@ -163,7 +163,11 @@ Partial Public Class Form1
                                     If System.IO.Path.GetFileNameWithoutExtension(sav_file(i - 1)) = System.IO.Path.GetFileNameWithoutExtension(tokens(0)) Then
                                         Dim tmp_filename As String = tokens(0)
                                         ' A kit file opened in place stays clean; its saved copy opens from a temp file.
-                                        If System.IO.Path.GetFileName(tmp_filename) = tokens(1) Then tmp_filename = System.IO.Path.ChangeExtension(sav_file(i - 1), ".tmp") : g_filename = tmp_filename : g_tempfiles(g_tempfiles.Count - 1) = tmp_filename
+                                        If System.IO.Path.GetFileName(tmp_filename) = tokens(1) Then
+                                            tmp_filename = System.IO.Path.ChangeExtension(sav_file(i - 1), ".tmp")
+                                            g_filename = tmp_filename
+                                            g_tempfiles(g_tempfiles.Count - 1) = tmp_filename
+                                        End If
                                         ' The saved copy replaces the temp file before the
                                         ' document is opened, so the window shows the interrupted
                                         ' session's state rather than the clean kit file.
