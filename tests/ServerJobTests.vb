@@ -248,7 +248,7 @@ Public Class ServerJobTests
         Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C003", "safety.pdf")))
     End Sub
 
-    ' Job 11: the course provider adds a document to the meeting (it opens, joins the course on the server and the recovery list); Reload opens the meeting again with it.
+    ' Job 11: the course provider adds a document to the meeting (it opens, joins the course on the server and the recovery list); Reload opens the meeting again with it, the autosaved copies gone.
     <Fact>
     Public Sub AddedDocumentJoinsMeeting()
         Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentJoinsMeetingBody), Meeting)
@@ -267,8 +267,16 @@ Public Class ServerJobTests
         f.ButtonItem_AddDoc.RaiseClick()
         Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
         Assert.Equal(2, File.ReadAllLines(Path.Combine(Path.GetTempPath(), f.username_64, "course.tmp")).Length)
+        For Each doc In f.MdiChildren.OfType(Of lorvaDex.FormDocument)()
+            doc.RichTextBox1.Text = "autosaved"
+            doc.Timer1.Interval = 50
+        Next
+        Host.Pump(300)
+        Dim saved = Directory.GetFiles(Path.Combine(Path.GetTempPath(), f.username_64), "*.sav").Concat(Directory.GetFiles(Path.Combine(Path.GetTempPath(), f.username_64), "*.note")).ToArray()
+        Assert.Equal(4, saved.Length)
         f.ButtonItem_ReloadDoc.RaiseClick()
         Assert.Equal({"extra.pdf", "Safety Rules"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+        Assert.DoesNotContain(saved, AddressOf File.Exists)
     End Sub
 
     ' Job 45: the on-demand print order, priced for colour two pages a sheet, needs a postcode; it zips the open documents and
