@@ -237,9 +237,8 @@ Partial Public Class Form1
         save_AnnotationInfo(newForm.PdfPageView1.PageNumber, newForm)
         newForm.all_annotation_total += (newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - old_annocnt)
 
-        ' Only an admin with sync on sends anything. Participants who delete locally do not
-        ' broadcast.
-        If viewer_admin And CheckBoxItem_Sync.Checked Then
+        ' Only an admin with sync on broadcasts the delete; action recording records it either way.
+        If (viewer_admin And CheckBoxItem_Sync.Checked) Or ButtonItem_recaction.Checked Then
             Dim smsg As String = ""
             smsg = setMessageString(smsg, EncodeBase64(g_username))
             smsg = setMessageString(smsg, get_type)
