@@ -139,9 +139,10 @@ Partial Public Class Form1
         fvl.Activate()
         If Clipboard.ContainsText Then
             Dim text As String = Clipboard.GetText()
-            ' LF becomes {ENTER} and CR is dropped, so a CRLF pair sends one Enter. + % ^ ~ ( )
+            ' LF becomes {ENTER} and CR is dropped, so a CRLF pair sends one Enter. + % ^ ~ ( ) { }
             ' have special meaning to SendKeys and are wrapped in braces so they are typed
-            ' literally.
+            ' literally; { and } go first, so the braces added below are kept.
+            text = System.Text.RegularExpressions.Regex.Replace(text, "[{}]", "{$0}")
             text = text.Replace(vbLf, "{ENTER}")
             text = text.Replace(vbCr, "")
             text = text.Replace("+", "{+}")
