@@ -100,6 +100,31 @@ Public Class ServerJobTests
         f.ButtonItem_Exit.RaiseClick()
     End Sub
 
+    ' An unhandled error (Help under Mono, passed on as the message loop does) ends the program through its error handler, which keeps, as the normal close does,
+    ' the course's kit files opened in place and a PDF opened with New.
+    <Fact>
+    Public Sub ErrorKeepsOwnFiles()
+        Host.Run(GetType(ServerJobTests), NameOf(ErrorKeepsOwnFilesBody))
+    End Sub
+
+    Public Shared Sub ErrorKeepsOwnFilesBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student1")
+    End Sub
+
+    Public Shared Sub ErrorKeepsOwnFilesBody(f As lorvaDex.Form1)
+        Dim own = Path.Combine(Host.Work, "own.pdf"), kit = Path.Combine(Host.Work, "eKitPath", "C001")
+        File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C002", "agenda.pdf"), own)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then PickFile(d, own) Else SignIn(d, "student1")
+                        End Sub
+        f.ButtonItem_New.RaiseClick()
+        Assert.Contains(own, f.g_tempfiles.Cast(Of String))
+        Application.OnThreadException(Assert.Throws(Of ComponentModel.Win32Exception)(Sub() f.ButtonItem_Help.RaiseClick()))
+        Assert.StartsWith("例外が発生しました", said.Last())
+        Assert.True(File.Exists(own))
+        Assert.True(File.Exists(Path.Combine(kit, "intro.pdf")) And File.Exists(Path.Combine(kit, "slides.pdf")))
+    End Sub
+
     ' Job 2 (and job 3 for a meeting): the meeting chosen at the start opens; Connect logs out and closes it, Connect again logs in and reopens it.
     <Fact>
     Public Sub ConnectLogsOutAndIn()

@@ -500,18 +500,21 @@ Partial Public Class Form1
         Try
             System.Windows.Forms.MessageBox.Show("例外が発生しました。詳細:" & e.Exception.Message, "エラー")
         Finally
-            ' Application.Exit below makes FormClosed return early, so the temp, .xml and image
-            ' files are removed here instead. Unlike the normal close, every temp file is deleted,
-            ' including course PDFs.
+            ' Application.Exit below makes FormClosed return early, so what the normal close removes
+            ' (a course's downloaded copies, their .xml, the images) is removed here instead.
             Dim tempfile As String
+            Dim fileIndex As Integer = 0
             For Each tempfile In g_tempfiles
-                If File.Exists(tempfile) Then
-                    File.Delete(tempfile)
+                If g_opencourse AndAlso Path.GetFileName(tempfile) <> g_pdffiles(fileIndex) Then
+                    If File.Exists(tempfile) Then
+                        File.Delete(tempfile)
+                    End If
+                    Dim xmlfile As String = Path.ChangeExtension(tempfile, ".xml")
+                    If (File.Exists(xmlfile)) Then
+                        File.Delete(xmlfile)
+                    End If
                 End If
-                Dim xmlfile As String = Path.ChangeExtension(tempfile, ".xml")
-                If (File.Exists(xmlfile)) Then
-                    File.Delete(xmlfile)
-                End If
+                fileIndex = fileIndex + 1
             Next
             Dim imgfile As String
             For Each imgfile In g_imgfiles
