@@ -80,6 +80,14 @@ Public Class DocumentTests
         Assert.Equal(1, f.MdiChildren.Length)
         Assert.Equal(book, f.GetFormDocument().FileName)
         Assert.Equal({"&1 recent.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
+        ' A PDF dropped beside another open document is saved under its own name.
+        Dim dropped As String = Path.Combine(Host.Work, "dropped.pdf")
+        File.Copy(Copy("slides.pdf"), dropped)
+        Drop(f, dropped)
+        f.GetFormDocument().RichTextBox1.Text = "dropped note"
+        Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.OK)
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Contains("FileName=""dropped.pdf""", File.ReadAllText(Path.ChangeExtension(dropped, ".xml")))
     End Sub
 
     ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.

@@ -186,6 +186,8 @@ Partial Public Class Form1
                     g_filename = filename
                     g_pdf_filename = Path.GetFileName(filename)
                     g_title = g_pdf_filename
+                    g_tempfiles.Add(filename)
+                    g_pdffiles.Add(g_pdf_filename)
                     preview_click = False           'プレビュー設定を戻す
                     ButtonItem_New_Click(Nothing, Nothing)
                 End If
