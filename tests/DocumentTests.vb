@@ -647,6 +647,25 @@ Public Class DocumentTests
         Assert.EndsWith("pear tart", list.Items(0).SubItems(1).Text)
     End Sub
 
+    ' The annotation total counts every page: a rectangle on page 1 (beside its link) and one on page 3, then page 3 cleared.
+    <Fact>
+    Public Sub AnnotationTotalCountsEveryPage()
+        Run(NameOf(AnnotationTotalCountsEveryPageBody))
+    End Sub
+
+    Public Shared Sub AnnotationTotalCountsEveryPageBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(doc.PdfPageView1, New Point(100, 300), New Point(200, 340))
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(doc.PdfPageView1, New Point(100, 300), New Point(200, 340))
+        Assert.Equal({3, 3}, {doc.all_annotation_total, doc.ListViewEx_Annotation.VirtualListSize})
+        f.ButtonItem_Clear.RaiseClick()
+        Assert.Equal(2, doc.all_annotation_total)
+    End Sub
+
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
     Private Shared Function Open(f As lorvaDex.Form1, name As String, Optional answer As Boolean = True) As lorvaDex.FormDocument
         Dim pdf As String = Copy(name)

@@ -40,8 +40,8 @@ Partial Public Class Form1
         Dim idx As Integer = newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
         save_AnnotationInfo(newForm.PdfPageView1.PageNumber, newForm)
         ' The list size is read after save_AnnotationInfo so that it includes the new annotation.
-        newForm.ListViewEx_Annotation.VirtualListSize = newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
-        newForm.all_annotation_total = newForm.ListViewEx_Annotation.VirtualListSize
+        newForm.all_annotation_total += newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - idx
+        newForm.ListViewEx_Annotation.VirtualListSize = newForm.all_annotation_total
 
         If ButtonItem_ViewTab.Checked And newForm.all_annotation_total > 0 Then
             ' The panel is opened only when it is fully collapsed, so a width the user has set is
