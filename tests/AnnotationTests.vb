@@ -513,6 +513,15 @@ Public Class AnnotationTests
         f.ButtonItem_Reset.RaiseClick()
         Assert.Equal(2, Annots(d).Count)
         Assert.Equal(2, d.all_annotation_cnt(0))
+        ' a link deleted from its node in the link tree and put back by Reset: its node deletes it again
+        f.ButtonItem_Link.RaiseClick()
+        Drag(d, 300, 700, 400, 650)
+        d.TabControl1.SelectedTab = d.TabItem6
+        d.ToolStripMenuItem_DeleteFile.PerformClick()
+        f.ButtonItem_Reset.RaiseClick()
+        Assert.Equal(3, Annots(d).Count)
+        d.ToolStripMenuItem_DeleteFile.PerformClick()
+        Assert.Equal(2, Annots(d).Count)
         f.ButtonItem_Clear.RaiseClick()
         Assert.Equal(0, Annots(d).Count)
         Assert.Equal(0, Annots(SaveAndReopen(f)).Count)

@@ -186,7 +186,7 @@ Partial Public Class Form1
                             ' its children.
                             If form_doc.AdvTree2.Nodes(i).Tag = form_doc.PdfPageView1.PageNumber Then
                                 Dim c_node As New Node
-                                c_node.Tag = form_doc.reset_annotation
+                                c_node.Tag = clone_link_annotation
                                 c_node.Text = convertLinkText(form_doc.reset_annotation, form_doc.PdfDocument1)
                                 form_doc.AdvTree2.Nodes(i).Nodes.Add(c_node)
                                 find_node = c_node
@@ -194,7 +194,7 @@ Partial Public Class Form1
                                 Exit For
                             ElseIf form_doc.AdvTree2.Nodes(i).Tag > form_doc.PdfPageView1.PageNumber Then
                                 Dim c_node As New Node
-                                c_node.Tag = form_doc.reset_annotation
+                                c_node.Tag = clone_link_annotation
                                 c_node.Text = convertLinkText(form_doc.reset_annotation, form_doc.PdfDocument1)
 
                                 Dim m_node As New Node
@@ -219,7 +219,7 @@ Partial Public Class Form1
                 ' is shown again here.
                 If Not is_find Then
                     Dim c_node As New Node
-                    c_node.Tag = form_doc.reset_annotation
+                    c_node.Tag = clone_link_annotation
                     c_node.Text = convertLinkText(form_doc.reset_annotation, form_doc.PdfDocument1)
 
                     Dim m_node As New Node
