@@ -353,6 +353,11 @@ Public Class AnnotationTests
         Near(300, a.PDFRectangle.LLX)
         ' J28: its new description in Form2; closing asks to save it (Yes), and it is saved
         f.ButtonItem_EditHand.RaiseClick()
+        ' Cancel in its properties leaves its author as it was
+        a.Author = "Teacher Tanaka"
+        Host.OnDialog = Sub(dlg) dlg.DialogResult = DialogResult.Cancel
+        Click(d, (a.PDFRectangle.LLX + a.PDFRectangle.URX) / 2, (a.PDFRectangle.LLY + a.PDFRectangle.URY) / 2, 2)
+        Assert.Equal("Teacher Tanaka", a.Author)
         Dim xml = d.xmlFileName, asked = False
         Host.OnDialog = Sub(dlg)
                             If TypeOf dlg Is lorvaDex.Form2 Then
@@ -364,7 +369,7 @@ Public Class AnnotationTests
                             End If
                         End Sub
         Click(d, (a.PDFRectangle.LLX + a.PDFRectangle.URX) / 2, (a.PDFRectangle.LLY + a.PDFRectangle.URY) / 2, 2)
-        Assert.Equal("the memo", a.Description)
+        Assert.Equal({"the memo", f.g_iesUserName}, {a.Description, a.Author})
         d.Close()
         Host.Pump(300)
         Assert.True(asked)

@@ -1424,10 +1424,6 @@ Partial Public Class Form1
             Dim TheAnnotation As PDFFileAttachmentAnnotation
             Dim k As Integer
             TheAnnotation = annotation
-            ' The author is replaced by the current user before the dialog opens, so this change
-            ' does not depend on OK. It stays after Cancel, and the Reset clone taken on OK
-            ' already holds the new author.
-            TheAnnotation.Author = g_iesUserName
             ' A fresh Form2 replaces the one created at the top, so frmForm1 has to be set again
             ' on it.
             frm1 = New Form2
@@ -1481,6 +1477,7 @@ Partial Public Class Form1
 
 
                 newForm.PdfPageView1.BeginContentUpdate()
+                TheAnnotation.Author = g_iesUserName
                 TheAnnotation.Subject = frm1.TextBox_Subject.Text
                 TheAnnotation.Contents = frm1.TextBox_Contents.Text
                 TheAnnotation.Color = Common.convertColorToPDFRgbColor(frm1.ColorPicker_Color.SelectedColor)
