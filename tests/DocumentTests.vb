@@ -80,6 +80,14 @@ Public Class DocumentTests
         Assert.Equal(1, f.MdiChildren.Length)
         Assert.Equal(book, f.GetFormDocument().FileName)
         Assert.Equal({"&1 recent.pdf", "gone.pdf"}, {f.ButtonItem_File1.Text, f.ButtonItem_File2.Text})
+        ' A PDF dropped beside another open document is saved under its own name.
+        Dim dropped As String = Path.Combine(Host.Work, "dropped.pdf")
+        File.Copy(Copy("slides.pdf"), dropped)
+        Drop(f, dropped)
+        f.GetFormDocument().RichTextBox1.Text = "dropped note"
+        Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.OK)
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Contains("FileName=""dropped.pdf""", File.ReadAllText(Path.ChangeExtension(dropped, ".xml")))
     End Sub
 
     ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.
@@ -637,6 +645,25 @@ Public Class DocumentTests
         Host.Pump(300)
         Assert.Equal(1, list.VirtualListSize)
         Assert.EndsWith("pear tart", list.Items(0).SubItems(1).Text)
+    End Sub
+
+    ' The annotation total counts every page: a rectangle on page 1 (beside its link) and one on page 3, then page 3 cleared.
+    <Fact>
+    Public Sub AnnotationTotalCountsEveryPage()
+        Run(NameOf(AnnotationTotalCountsEveryPageBody))
+    End Sub
+
+    Public Shared Sub AnnotationTotalCountsEveryPageBody(f As lorvaDex.Form1)
+        Dim doc = Open(f, "book.pdf")
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(doc.PdfPageView1, New Point(100, 300), New Point(200, 340))
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_Rectangle.RaiseClick()
+        Drag(doc.PdfPageView1, New Point(100, 300), New Point(200, 340))
+        Assert.Equal({3, 3}, {doc.all_annotation_total, doc.ListViewEx_Annotation.VirtualListSize})
+        f.ButtonItem_Clear.RaiseClick()
+        Assert.Equal(2, doc.all_annotation_total)
     End Sub
 
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>
