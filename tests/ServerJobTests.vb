@@ -454,6 +454,34 @@ Public Class ServerJobTests
         Assert.False(f.g_iesSucess Or f.g_Open_ServerSync Or f.g_Save_ServerSync)
     End Sub
 
+    ' The required new password serves the rest of the session: the meeting's room list is asked for with it. The user is
+    ' the test's own (LoginRules changes newuser's password), and the server's users are left as they were.
+    <Fact>
+    Public Sub NewPasswordServesTheSession()
+        Dim users = Path.Combine(Host.ServerData(), "users.txt"), kept = File.ReadAllText(users)
+        File.AppendAllText(users, "renew,renew,N027,New Niimi,C02,Beta Corp,,1" & vbLf)
+        Try
+            Host.Run(GetType(ServerJobTests), NameOf(NewPasswordServesTheSessionBody), Meeting)
+        Finally
+            File.WriteAllText(users, kept)
+        End Try
+    End Sub
+
+    Public Shared Sub NewPasswordServesTheSessionBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.DialogLogin AndAlso CType(d, lorvaDex.DialogLogin).TextBox_Password_New.Visible Then
+                                Answer(d, Nothing, new1:="renewed", new2:="renewed")
+                            Else
+                                If TypeOf d Is lorvaDex.DialogCourse Then seen.AddRange(CType(d, lorvaDex.DialogCourse).ComboBoxEx_Room.Items.Cast(Of DevComponents.DotNetBar.ComboBoxItem)().Select(Function(i) i.Text))
+                                SignIn(d, "renew")
+                            End If
+                        End Sub
+    End Sub
+
+    Public Shared Sub NewPasswordServesTheSessionBody(f As lorvaDex.Form1)
+        Assert.Contains("Room 1", seen)
+    End Sub
+
     ' Job 8 without a course: saving a PDF from disk asks for the training company and the course, then stores the note under that course.
     <Fact>
     Public Sub SaveAsksForCourse()

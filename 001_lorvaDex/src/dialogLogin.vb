@@ -179,6 +179,7 @@ Public Class DialogLogin
             End If
 
             frmForm1.g_iesSucess = True  'Success
+            frmForm1.g_iesPassword = TextBox_Password_New.Text
             frmForm1.LabelItem_UserName.Text = My.Resources.TEXT_USERNAME & frmForm1.g_iesUserName
             Dim temp_image As Image
             ' Swapping Image and ImageSmall switches the look of the connect button. Each
