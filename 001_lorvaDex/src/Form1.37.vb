@@ -201,7 +201,7 @@ Partial Public Class Form1
 
         Try
             Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(url)
-            If Me.g_ProxySetting = True Then
+            If Me.g_ProxySetting = False Then
                 req.Proxy = Me.g_Proxy
             Else
                 req.Proxy = System.Net.WebRequest.DefaultWebProxy
@@ -296,7 +296,7 @@ Partial Public Class Form1
 
         Try
             Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(url)
-            If Me.g_ProxySetting = True Then
+            If Me.g_ProxySetting = False Then
                 req.Proxy = Me.g_Proxy
             Else
                 req.Proxy = System.Net.WebRequest.DefaultWebProxy
