@@ -486,13 +486,25 @@ Public Class MeetingTests
         Host.Pump(300)
         f.ButtonItem_Right.RaiseClick()
         f.ButtonItem_SelfTest.RaiseClick()
-        f.ButtonItem_ReportSelfTest.RaiseClick()
+        ' Page 3's test (quiz_3.xml) joins page 2's in the history: opened again, neither page's test starts again.
+        f.ButtonItem_Right.RaiseClick()
+        save = DialogResult.No
+        f.GetFormDocument().Close()
+        save = DialogResult.Yes
+        seen.Clear()
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        f.ButtonItem_Right.RaiseClick()
+        f.ButtonItem_Right.RaiseClick()
         Assert.Equal(5, rows.Count)
+        f.ButtonItem_ReportSelfTest.RaiseClick()
+        Assert.Equal(8, rows.Count)
         Assert.Equal(rows(0), rows(1))
         Assert.Equal(rows(2), rows(3))
         Assert.StartsWith("1|In short, which port does HTTPS use?|b|b|" & mark & "|", rows(0))
         Assert.StartsWith("1|In short, which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
-        Assert.StartsWith("Q1|In short, which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(4))
+        Assert.StartsWith("Q1|In short, which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(6))
+        Assert.StartsWith("Q3|Which port does SSH use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(7))
         Assert.False(File.Exists(log))
         f.ButtonItem_CommentReport.RaiseClick()
         ' The comment report's page (Mono's browser control shows nothing).

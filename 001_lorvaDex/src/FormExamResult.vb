@@ -23,9 +23,7 @@ Public Class FormExamResult
 
         '履歴に保存
         pageno = frmDocumane.PdfPageView1.PageNumber + 1
-        ' Append is False, so each save replaces the whole log, which then holds only the last
-        ' saved page.
-        Dim sw As New System.IO.StreamWriter(frmDocumane.frmForm1.g_ekitpath & "\" & frmDocumane.PdfFileName & ".history.log", False, System.Text.Encoding.GetEncoding("shift_jis"))
+        Dim sw As New System.IO.StreamWriter(frmDocumane.frmForm1.g_ekitpath & "\" & frmDocumane.PdfFileName & ".history.log", True, System.Text.Encoding.GetEncoding("shift_jis"))
         For i = 1 To frmDocumane.exam_cnt(pageno)
             line_mark = ""
             If frmDocumane.exam_response_collect(pageno, i) = True Then
