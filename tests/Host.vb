@@ -97,6 +97,8 @@ Public Module Host
         start.EnvironmentVariables("HOME") = dir
         start.EnvironmentVariables("TMPDIR") = dir
         start.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' The server stand-in's data folder, for a body that looks at or changes it while the program runs.
+        start.EnvironmentVariables("SERVER_DATA") = _serverData
         ' The child writes what it prints to a file: a program it starts (a player, a tunnel) may keep
         ' its pipes open after it has ended.
         Using child As Process = Process.Start(start)

@@ -252,6 +252,37 @@ Public Class ServerJobTests
     <Fact>
     Public Sub AddedDocumentJoinsMeeting()
         Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentJoinsMeetingBody), Meeting)
+        ' C001's document list is left as it was.
+        Dim index = Path.Combine(Host.ServerData(), "docs", "C001", "index.txt"), kept = File.ReadAllText(index)
+        Try
+            Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentAskedAsListedBody), Meeting)
+        Finally
+            File.WriteAllText(index, kept)
+        End Try
+        Dim asked = File.ReadAllText(Path.Combine(Host.ServerData(), "asked.txt"))
+        Assert.Contains("GET /member/C001/plain.pdf", asked)
+        Assert.Contains("GET /member/C001/packed.zip", asked)
+    End Sub
+
+    Public Shared Sub AddedDocumentAskedAsListedBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "teacher")
+    End Sub
+
+    ' In C001, whose Slides are zipped, each added document is asked for as it is listed: a plain PDF as .pdf, and with a
+    ' whiteboard open, a document the server lists as zipped as .zip.
+    Public Shared Sub AddedDocumentAskedAsListedBody(f As lorvaDex.Form1)
+        Dim pick = Path.Combine(Host.Work, "plain.pdf")
+        File.Copy(Path.Combine(Host.Root, "tests", "data", "book.pdf"), pick)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then PickFile(d, pick) Else SignIn(d, "teacher")
+                        End Sub
+        f.ButtonItem_AddDoc.RaiseClick()
+        f.ButtonItem_NewWhitePage.RaiseClick()
+        pick = Path.Combine(Host.Work, "packed.pdf")
+        File.Copy(Path.Combine(Host.Root, "tests", "data", "book.pdf"), pick)
+        File.AppendAllText(Path.Combine(Environment.GetEnvironmentVariable("SERVER_DATA"), "docs", "C001", "index.txt"), "packed.pdf,Packed,,true" & vbLf)
+        f.ButtonItem_AddDoc.RaiseClick()
+        Assert.Equal({"Introduction", "Slides", "plain.pdf", lorvaDex.My.Resources.Resources.TEXT_WHITEBOARD, "Packed"}, f.MdiChildren.Select(Function(c) c.Text).ToArray())
     End Sub
 
     Public Shared Sub AddedDocumentJoinsMeetingBody_Prepare(key As RegistryKey)

@@ -36,17 +36,15 @@ Partial Public Class Form1
         Dim rdr1 As XmlReader = XmlReader.Create(strm1)
         Dim fileName As String
         Dim docName As String
-        ' Declared once, so an element without a zip attribute keeps the previous element's flag.
-        Dim zipFlag As String = ""
-        Dim i As Integer = 0
-        ' Holds indexes 0 to 100. i advances for every telnoNor_eKit element, including skipped
-        ' duplicates, so more than 101 elements overflow it.
+        ' Holds indexes 0 to 100, each document's flag at its index in g_pdffiles, so more than
+        ' 101 documents overflow it.
         Dim pdfZip(100) As String
         Do While (rdr1.Read())
 
             Select Case rdr1.NodeType
                 Case XmlNodeType.Element
                     If rdr1.Name = "telnoNor_eKit" Then
+                        Dim zipFlag As String = ""
                         rdr1.ReadAttributeValue()
                         fileName = rdr1.GetAttribute("file")
                         docName = rdr1.GetAttribute("name")
@@ -64,9 +62,8 @@ Partial Public Class Form1
                         If Not g_pdffiles.Contains(fileName) AndAlso IsPathInside(Path.GetTempPath(), fileName) Then  '重複は取得しない
                             g_pdffiles.Add(fileName)
                             g_titles.Add(docName)
-                            pdfZip(i) = zipFlag
+                            pdfZip(g_pdffiles.Count - 1) = zipFlag
                         End If
-                        i = i + 1
                     End If
             End Select
         Loop

@@ -231,6 +231,10 @@ Module Server
             rs.Close()
             Return
         End If
+        ' What was asked for, a line each in asked.txt of the data folder (a zipped document is asked for as .zip).
+        SyncLock gate
+            File.AppendAllText(Path.Combine(dataDir, "asked.txt"), rq.HttpMethod & " " & rq.Url.AbsolutePath & vbLf, utf8)
+        End SyncLock
         If f.ToLowerInvariant().EndsWith(".xml") Then
             Send(rs, Manifest(Path.GetFileNameWithoutExtension(f)), head)
             Return
