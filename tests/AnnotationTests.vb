@@ -124,6 +124,8 @@ Public Class AnnotationTests
     End Sub
 
     Public Shared Sub PenBody(f As lorvaDex.Form1)
+        ' the free-line width of the options
+        f.g_Default_FreeLine_Width = 8
         Dim d = Open(f)
         f.ButtonItem_Pen.RaiseClick()
         Drag(d, 100, 500, 200, 400)
@@ -144,6 +146,7 @@ Public Class AnnotationTests
         Assert.Equal(5, ink.Points(0).Length \ 2)
         Near(100, ink.Points(0)(0))
         Near(400, ink.Points(0)(9))
+        Assert.Equal(8, ink.InkWidth)
     End Sub
 
     ' ---- J18 ----

@@ -338,7 +338,7 @@ Partial Public Class FormDocument
         If frmForm1.g_Default_FreeLine_Color <> "-1" Then
             PdfPageView1.DefaultInkAnnotationColor = Drawing.ColorTranslator.FromHtml("#" & frmForm1.g_Default_FreeLine_Color)
         End If
-        PdfPageView1.DefaultRectangleAnnotationBorderWidth = frmForm1.g_Default_FreeLine_Width
+        PdfPageView1.DefaultInkAnnotationWidth = frmForm1.g_Default_FreeLine_Width
 
 
         If frmForm1.g_Default_Rectangle_Color <> "-1" Then
