@@ -489,7 +489,9 @@ Public Class MeetingTests
         f.ButtonItem_ReportSelfTest.RaiseClick()
         Assert.Equal(5, rows.Count)
         Assert.Equal(rows(0), rows(1))
-        Assert.Equal(rows(2), rows(3))
+        ' The history log keeps times to the second, so the Time column (the sixth) is left out.
+        Dim noTime = Function(r As String) String.Join("|", r.Split("|"c).Where(Function(c, i) i <> 5))
+        Assert.Equal(noTime(rows(2)), noTime(rows(3)))
         Assert.StartsWith("1|In short, which port does HTTPS use?|b|b|" & mark & "|", rows(0))
         Assert.StartsWith("1|In short, which port does HTTPS use?|a|b|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(2))
         Assert.StartsWith("Q1|In short, which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(4))
