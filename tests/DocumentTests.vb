@@ -280,6 +280,11 @@ Public Class DocumentTests
         f.TextBoxItem_currpage.Text = "9"
         Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
         Assert.Equal({"2", "3"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
+        ' PageUp and PageDown on the page view each move one page.
+        Key(v, Keys.PageUp)
+        Assert.Equal(1, v.PageNumber)
+        Key(v, Keys.PageDown)
+        Assert.Equal(2, v.PageNumber)
         Key(v, Keys.Left)
         Assert.Equal({"1", "2", "two"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text, doc.RichTextBox1.Text})
         f.ButtonItem_Left.RaiseClick()

@@ -361,14 +361,17 @@ Namespace O2S.Components.PDFView4NET
             Return MyBase.IsInputKey(keyData)
         End Function
 
-        ' PageUp and PageDown are left to the program's KeyDown handlers, which turn the page.
+        ' PageUp and PageDown turn the page unless the program's KeyDown handlers already did.
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            Dim before = _page
             MyBase.OnKeyDown(e)
             If e.Handled Then Return
             Dim p = AutoScrollPosition
             Select Case e.KeyCode
                 Case Keys.Down : AutoScrollPosition = New Point(-p.X, -p.Y + 40)
                 Case Keys.Up : AutoScrollPosition = New Point(-p.X, -p.Y - 40)
+                Case Keys.PageDown : If _page = before Then GoToNextPage()
+                Case Keys.PageUp : If _page = before Then GoToPrevPage()
                 Case Keys.Home : PageNumber = 0
                 Case Keys.End : PageNumber = Count - 1
                 Case Else : Return
