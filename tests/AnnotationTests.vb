@@ -401,6 +401,9 @@ Public Class AnnotationTests
         Host.OnDialog = Sub(dlg) Choose(dlg, avi)
         f.ButtonItem_Video.RaiseClick()
         Click(d, 100, 300)
+        ' Enter in the empty filter box lists both stamps
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(2, d.ListViewEx_Annotation.VirtualListSize)
         d = SaveAndReopen(f)
         Dim st = Annots(d).OfType(Of PDFStampAnnotation).ToList()
         Assert.Equal({"Picture", "VideoFile"}, st.Select(Function(s) s.IconName).ToArray())

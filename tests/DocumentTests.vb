@@ -637,11 +637,19 @@ Public Class DocumentTests
         Dim list = doc.ListViewEx_Annotation
         Host.Pump(300)
         Assert.Equal(2, list.VirtualListSize)
-        doc.TextBoxX_Fillter.Text = "pear"
-        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
-        Host.Pump(300)
+        Dim filter = Sub(t As String)
+                         doc.TextBoxX_Fillter.Text = t
+                         GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
+                         Host.Pump(300)
+                     End Sub
+        filter("pear")
         Assert.Equal(1, list.VirtualListSize)
         Assert.EndsWith("pear tart", list.Items(0).SubItems(1).Text)
+        ' A word that matches nothing empties the list; the box cleared, Enter lists all again.
+        filter("plum")
+        Assert.Equal(0, list.VirtualListSize)
+        filter("")
+        Assert.Equal(2, list.VirtualListSize)
     End Sub
 
     ''' <summary>Opens a PDF of tests/data or the server stand-in's data from eKitPath with the New button.</summary>

@@ -328,12 +328,13 @@ Partial Public Class Form1
 
 
         newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.Add(sAnnotation)
-        ' This count is read after Add but before save_AnnotationInfo. The list grows by whatever
-        ' the save adds to all_annotation_cnt, so these two lines must keep this order.
+        ' This count is read after Add but before save_AnnotationInfo. The total and the list grow
+        ' by whatever the save adds to all_annotation_cnt, so these two lines must keep this order.
         annotation_cnt = newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber)
         Me.save_AnnotationInfo(newForm.PdfPageView1.PageNumber, newForm)
 
-        newForm.ListViewEx_Annotation.VirtualListSize = newForm.ListViewEx_Annotation.VirtualListSize + (newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - annotation_cnt)
+        newForm.all_annotation_total += newForm.all_annotation_cnt(newForm.PdfPageView1.PageNumber) - annotation_cnt
+        newForm.ListViewEx_Annotation.VirtualListSize = newForm.all_annotation_total
 
         gx.Dispose()
         image.Dispose()

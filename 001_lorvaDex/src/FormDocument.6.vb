@@ -255,11 +255,12 @@ Partial Public Class FormDocument
 
 
                 p_img.Dispose()
-                ' The virtual list grows by the change in this page's count across
+                ' The total and the virtual list grow by the change in this page's count across
                 ' save_AnnotationInfo, e.g. 4 to 5 adds one row.
                 Dim refcount As Integer = all_annotation_cnt(PdfPageView1.PageNumber)
                 frmForm1.save_AnnotationInfo(PdfPageView1.PageNumber, Me)
-                ListViewEx_Annotation.VirtualListSize += (all_annotation_cnt(PdfPageView1.PageNumber) - refcount)
+                all_annotation_total += (all_annotation_cnt(PdfPageView1.PageNumber) - refcount)
+                ListViewEx_Annotation.VirtualListSize = all_annotation_total
 
                 PdfPageView1.SelectAnnotation(sts)
                 selected_annotation = sts
@@ -342,7 +343,8 @@ Partial Public Class FormDocument
 
                 Dim refcount As Integer = all_annotation_cnt(PdfPageView1.PageNumber)
                 frmForm1.save_AnnotationInfo(PdfPageView1.PageNumber, Me)
-                ListViewEx_Annotation.VirtualListSize += (all_annotation_cnt(PdfPageView1.PageNumber) - refcount)
+                all_annotation_total += (all_annotation_cnt(PdfPageView1.PageNumber) - refcount)
+                ListViewEx_Annotation.VirtualListSize = all_annotation_total
 
                 PdfPageView1.SelectAnnotation(sts)
                 selected_annotation = sts
@@ -533,6 +535,7 @@ Partial Public Class FormDocument
     Private Sub TextBoxX_Fillter_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBoxX_Fillter.KeyUp
         ' The list is refreshed only on Enter, not on every key press.
         If e.KeyCode = Keys.Return Then
+            Me.ListViewEx_Annotation.VirtualListSize = all_annotation_total
             Me.ListViewEx_Annotation.Refresh()
         End If
     End Sub

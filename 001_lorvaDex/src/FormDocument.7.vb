@@ -71,7 +71,8 @@ Partial Public Class FormDocument
                 Next
             End If
         Next
-        ' Setting the size here lets the list grow or shrink as the filter changes.
+        ' Setting the size here fits the list to the filter's matches. An empty list asks for no
+        ' row, so Enter in the filter box first sets the size back to the total.
         Me.ListViewEx_Annotation.VirtualListSize = idx_cnt
 
         ' After the list shrinks, the control can still ask for an index past the new count. That
