@@ -84,7 +84,8 @@ Partial Public Class FormDocument
 
     ''' <summary>
     ''' A mouse release either places the pointer image, finishes the free-text or sticky-note drag,
-    ''' or places a picture or video stamp at mouse_down_y, depending on which mode flag is set.
+    ''' or places a picture or video stamp where the mouse went down, depending on which mode flag
+    ''' is set.
     ''' </summary>
     Private Sub PdfPageView1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PdfPageView1.MouseUp
 
