@@ -124,6 +124,8 @@ Public Class AnnotationTests
     End Sub
 
     Public Shared Sub PenBody(f As lorvaDex.Form1)
+        ' the free-line width of the options
+        f.g_Default_FreeLine_Width = 8
         Dim d = Open(f)
         f.ButtonItem_Pen.RaiseClick()
         Drag(d, 100, 500, 200, 400)
@@ -144,6 +146,7 @@ Public Class AnnotationTests
         Assert.Equal(5, ink.Points(0).Length \ 2)
         Near(100, ink.Points(0)(0))
         Near(400, ink.Points(0)(9))
+        Assert.Equal(8, ink.InkWidth)
     End Sub
 
     ' ---- J18 ----
@@ -403,6 +406,9 @@ Public Class AnnotationTests
         Host.OnDialog = Sub(dlg) Choose(dlg, avi)
         f.ButtonItem_Video.RaiseClick()
         Click(d, 100, 300)
+        ' Enter in the empty filter box lists both stamps
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(2, d.ListViewEx_Annotation.VirtualListSize)
         d = SaveAndReopen(f)
         Dim st = Annots(d).OfType(Of PDFStampAnnotation).ToList()
         Assert.Equal({"Picture", "VideoFile"}, st.Select(Function(s) s.IconName).ToArray())

@@ -288,6 +288,11 @@ Public Class DocumentTests
         f.TextBoxItem_currpage.Text = "9"
         Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
         Assert.Equal({"2", "3"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
+        ' PageUp and PageDown on the page view each move one page.
+        Key(v, Keys.PageUp)
+        Assert.Equal(1, v.PageNumber)
+        Key(v, Keys.PageDown)
+        Assert.Equal(2, v.PageNumber)
         Key(v, Keys.Left)
         Assert.Equal({"1", "2", "two"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text, doc.RichTextBox1.Text})
         f.ButtonItem_Left.RaiseClick()
@@ -640,11 +645,19 @@ Public Class DocumentTests
         Dim list = doc.ListViewEx_Annotation
         Host.Pump(300)
         Assert.Equal(2, list.VirtualListSize)
-        doc.TextBoxX_Fillter.Text = "pear"
-        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
-        Host.Pump(300)
+        Dim filter = Sub(t As String)
+                         doc.TextBoxX_Fillter.Text = t
+                         GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc.TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
+                         Host.Pump(300)
+                     End Sub
+        filter("pear")
         Assert.Equal(1, list.VirtualListSize)
         Assert.EndsWith("pear tart", list.Items(0).SubItems(1).Text)
+        ' A word that matches nothing empties the list; the box cleared, Enter lists all again.
+        filter("plum")
+        Assert.Equal(0, list.VirtualListSize)
+        filter("")
+        Assert.Equal(2, list.VirtualListSize)
     End Sub
 
     ' The annotation total counts every page: a rectangle on page 1 (beside its link) and one on page 3, then page 3 cleared.
