@@ -456,6 +456,10 @@ Public Class ServerJobTests
         Assert.Equal({"Recovered", "Slides"}, docs.Select(Function(c) c.Text))
         Assert.Equal({"Half done", "Kit note"}, docs.Select(Function(c) c.notes_text(0)))
         Assert.Equal(1, docs(1).PdfDocument1.Pages(0).Annotations.Count)
+        ' The restored annotation counts in the total, so Enter in the annotation filter lists it.
+        GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(docs(1).TextBoxX_Fillter, {New KeyEventArgs(Keys.Enter)})
+        Host.Pump(300)
+        Assert.Equal(1, docs(1).ListViewEx_Annotation.VirtualListSize)
         Assert.Equal(0, New O2S.Components.PDFView4NET.PDFDocument With {.FilePath = Path.Combine(Host.Work, "eKitPath", "C001", "slides.pdf")}.Pages(0).Annotations.Count)
         Assert.Equal({"C001", "101"}, {f.g_courseid, f.g_courseschid})
         Assert.Empty(Directory.GetFiles(Path.Combine(Path.GetTempPath(), f.username_64), "*.sav"))

@@ -276,7 +276,9 @@ Partial Public Class Form1
 
                                         ' page_count - 1 is the 0-based page index. Only pages
                                         ' that carry annotations are saved.
+                                        Dim old_cnt As Integer = doc.all_annotation_cnt(page_count - 1)
                                         save_AnnotationInfo(page_count - 1, doc)
+                                        doc.all_annotation_total += doc.all_annotation_cnt(page_count - 1) - old_cnt
                                     End If
                                 Next
                                 doc.BuildBookmarkIcon()

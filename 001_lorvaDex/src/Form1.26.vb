@@ -249,7 +249,9 @@ Partial Public Class Form1
                                         End If
                                     End If
                                 Next
+                                Dim old_cnt As Integer = targetFound.all_annotation_cnt(aj - 1)
                                 save_AnnotationInfo(aj - 1, targetFound)
+                                targetFound.all_annotation_total += targetFound.all_annotation_cnt(aj - 1) - old_cnt
                             End If
 
                         Next
@@ -818,6 +820,7 @@ Partial Public Class Form1
                         Dim pageIdx As Integer
                         For pageIdx = 0 To frmFormDocument.PdfDocument1.PageCount - 1
                             save_AnnotationInfo(pageIdx, frmFormDocument)
+                            frmFormDocument.all_annotation_total += frmFormDocument.all_annotation_cnt(pageIdx)
                         Next
                     End If
                 End If
@@ -956,6 +959,7 @@ Partial Public Class Form1
                         Dim pageIdx As Integer
                         For pageIdx = 0 To frmFormDocument_share.PdfDocument1.PageCount - 1
                             save_AnnotationInfo(pageIdx, frmFormDocument_share)
+                            frmFormDocument_share.all_annotation_total += frmFormDocument_share.all_annotation_cnt(pageIdx)
                         Next
                     End If
                 End If
