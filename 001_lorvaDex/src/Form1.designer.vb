@@ -504,7 +504,7 @@ Partial Class Form1
         'ButtonItem_EditHand
         '
         Me.ButtonItem_EditHand.Name = "ButtonItem_EditHand"
-        Me.ButtonItem_EditHand.Text = "Edit Hand"
+        Me.ButtonItem_EditHand.Text = "Edit"
         Me.ButtonItem_EditHand.Image = My.Resources.icon_cursor
         '
         'ButtonItem_HieghLight
@@ -653,7 +653,7 @@ Partial Class Form1
         'ButtonItem_Hand
         '
         Me.ButtonItem_Hand.Name = "ButtonItem_Hand"
-        Me.ButtonItem_Hand.Text = "Hand"
+        Me.ButtonItem_Hand.Text = "Move page"
         Me.ButtonItem_Hand.Image = My.Resources.icon_hand
         '
         'TextBoxItem_currpage
@@ -677,7 +677,7 @@ Partial Class Form1
         'ButtonItem_PaintInLine
         '
         Me.ButtonItem_PaintInLine.Name = "ButtonItem_PaintInLine"
-        Me.ButtonItem_PaintInLine.Text = "Paint In Line"
+        Me.ButtonItem_PaintInLine.Text = "Paint on page"
         '
         'ButtonItem_Link
         '
@@ -707,7 +707,7 @@ Partial Class Form1
         '
         Me.ButtonItem_Stamp_List.Name = "ButtonItem_Stamp_List"
         Me.ButtonItem_Stamp_List.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_Approved, Me.ButtonItem_AsIs, Me.ButtonItem_Confidential, Me.ButtonItem_Departmental, Me.ButtonItem_Draft, Me.ButtonItem_Experimental, Me.ButtonItem_Expired, Me.ButtonItem_Final, Me.ButtonItem_ForComment, Me.ButtonItem_ForPublicRelease, Me.ButtonItem_NotApproved, Me.ButtonItem_NotForPublicRelease, Me.ButtonItem_Sold, Me.ButtonItem_TopSecret, Me.ButtonItem_custom1, Me.ButtonItem_custom2, Me.ButtonItem_custom3})
-        Me.ButtonItem_Stamp_List.Text = "Stamp List"
+        Me.ButtonItem_Stamp_List.Text = "Choose stamp"
         '
         'ButtonItem_Approved
         '
@@ -803,12 +803,12 @@ Partial Class Form1
         'ButtonItem_Layout1
         '
         Me.ButtonItem_Layout1.Name = "ButtonItem_Layout1"
-        Me.ButtonItem_Layout1.Text = "Layout 1"
+        Me.ButtonItem_Layout1.Text = "Single page"
         '
         'ButtonItem_Layout2
         '
         Me.ButtonItem_Layout2.Name = "ButtonItem_Layout2"
-        Me.ButtonItem_Layout2.Text = "Layout 2"
+        Me.ButtonItem_Layout2.Text = "Two pages"
         '
         'ItemContainer_Slider
         '
@@ -823,17 +823,17 @@ Partial Class Form1
         'ButtonItem_custom1
         '
         Me.ButtonItem_custom1.Name = "ButtonItem_custom1"
-        Me.ButtonItem_custom1.Text = "custom 1"
+        Me.ButtonItem_custom1.Text = "Custom stamp 1"
         '
         'ButtonItem_custom2
         '
         Me.ButtonItem_custom2.Name = "ButtonItem_custom2"
-        Me.ButtonItem_custom2.Text = "custom 2"
+        Me.ButtonItem_custom2.Text = "Custom stamp 2"
         '
         'ButtonItem_custom3
         '
         Me.ButtonItem_custom3.Name = "ButtonItem_custom3"
-        Me.ButtonItem_custom3.Text = "custom 3"
+        Me.ButtonItem_custom3.Text = "Custom stamp 3"
         '
         'ComboItem_Fontsize14
         '
@@ -986,12 +986,12 @@ Partial Class Form1
         'ButtonItem_NextFind
         '
         Me.ButtonItem_NextFind.Name = "ButtonItem_NextFind"
-        Me.ButtonItem_NextFind.Text = "Next Find"
+        Me.ButtonItem_NextFind.Text = "Find results"
         '
         'ButtonItem_ClsFind
         '
         Me.ButtonItem_ClsFind.Name = "ButtonItem_ClsFind"
-        Me.ButtonItem_ClsFind.Text = "Cls Find"
+        Me.ButtonItem_ClsFind.Text = "Clear search"
         '
         'ButtonItem_Rectangle2
         '
@@ -1025,7 +1025,7 @@ Partial Class Form1
         'ButtonItem_Logo
         '
         Me.ButtonItem_Logo.Name = "ButtonItem_Logo"
-        Me.ButtonItem_Logo.Text = "Logo"
+        Me.ButtonItem_Logo.Text = ""
         '
         'ButtonItem_Ellipse2
         '
@@ -1067,7 +1067,7 @@ Partial Class Form1
         '
         Me.RibbonBar_VLabDisplay.Name = "RibbonBar_VLabDisplay"
         Me.RibbonBar_VLabDisplay.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ComboBoxItem_VLabView, Me.CheckBoxItem_LabSDI})
-        Me.RibbonBar_VLabDisplay.Text = "VLab Display"
+        Me.RibbonBar_VLabDisplay.Text = "Lab view"
         '
         'ComboBoxItem_VLabView
         '
@@ -1100,17 +1100,17 @@ Partial Class Form1
         'ButtonItem_Paint_Close
         '
         Me.ButtonItem_Paint_Close.Name = "ButtonItem_Paint_Close"
-        Me.ButtonItem_Paint_Close.Text = "Paint Close"
+        Me.ButtonItem_Paint_Close.Text = "Finish painting"
         '
         'ButtonItem_Paint_Pen
         '
         Me.ButtonItem_Paint_Pen.Name = "ButtonItem_Paint_Pen"
-        Me.ButtonItem_Paint_Pen.Text = "Paint Pen"
+        Me.ButtonItem_Paint_Pen.Text = "Pen"
         '
         'ButtonItem_Paint_Text
         '
         Me.ButtonItem_Paint_Text.Name = "ButtonItem_Paint_Text"
-        Me.ButtonItem_Paint_Text.Text = "Paint Text"
+        Me.ButtonItem_Paint_Text.Text = "Text"
         '
         'RibbonTabItem_Paint
         '
@@ -1121,7 +1121,7 @@ Partial Class Form1
         '
         Me.RibbonBar_PaintEdit.Name = "RibbonBar_PaintEdit"
         Me.RibbonBar_PaintEdit.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ColorPicker_Paint_Line, Me.ColorPicker_Piant_FontColor, Me.ComboBoxItem_Paint_Font, Me.ComboBoxItem_Paint_FontSize, Me.TextBoxItem_Text})
-        Me.RibbonBar_PaintEdit.Text = "Paint Edit"
+        Me.RibbonBar_PaintEdit.Text = "Colour and font"
         '
         'ColorPicker_Piant_FontColor
         '
@@ -1232,7 +1232,7 @@ Partial Class Form1
         '
         Me.RibbonBar_DisplaySetting.Name = "RibbonBar_DisplaySetting"
         Me.RibbonBar_DisplaySetting.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ComboBoxItem_AdminDisplay, Me.ComboBoxItem_Monitor})
-        Me.RibbonBar_DisplaySetting.Text = "Display Setting"
+        Me.RibbonBar_DisplaySetting.Text = "Screens"
         '
         'ComboBoxItem_AdminDisplay
         '
@@ -1255,7 +1255,7 @@ Partial Class Form1
         '
         Me.RibbonBar_RoomSetting.Name = "RibbonBar_RoomSetting"
         Me.RibbonBar_RoomSetting.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ComboBoxItem_LabServer})
-        Me.RibbonBar_RoomSetting.Text = "Room Setting"
+        Me.RibbonBar_RoomSetting.Text = "Lab computer"
         '
         'ComboBoxItem_LabServer
         '
@@ -1280,7 +1280,7 @@ Partial Class Form1
         'ButtonItem_ShowSlide
         '
         Me.ButtonItem_ShowSlide.Name = "ButtonItem_ShowSlide"
-        Me.ButtonItem_ShowSlide.Text = "Show Slide"
+        Me.ButtonItem_ShowSlide.Text = "Slide show"
         '
         'RibbonBar_Minutes
         '
@@ -1297,23 +1297,23 @@ Partial Class Form1
         '
         Me.ButtonItem_ViewMenu.Name = "ButtonItem_ViewMenu"
         Me.ButtonItem_ViewMenu.SubItems.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_ViewTab, Me.ButtonItem_ViewNote, Me.ButtonItem_ViewPdf})
-        Me.ButtonItem_ViewMenu.Text = "View Menu"
+        Me.ButtonItem_ViewMenu.Text = "View"
         '
         'ButtonItem_ViewTab
         '
         Me.ButtonItem_ViewTab.Name = "ButtonItem_ViewTab"
-        Me.ButtonItem_ViewTab.Text = "View Tab"
+        Me.ButtonItem_ViewTab.Text = "Tabs and note"
         '
         'ButtonItem_ViewNote
         '
         Me.ButtonItem_ViewNote.Name = "ButtonItem_ViewNote"
-        Me.ButtonItem_ViewNote.Text = "View Note"
+        Me.ButtonItem_ViewNote.Text = "Page and note"
         Me.ButtonItem_ViewNote.Image = My.Resources.icon_viewnote
         '
         'ButtonItem_ViewPdf
         '
         Me.ButtonItem_ViewPdf.Name = "ButtonItem_ViewPdf"
-        Me.ButtonItem_ViewPdf.Text = "View Pdf"
+        Me.ButtonItem_ViewPdf.Text = "Page only"
         Me.ButtonItem_ViewPdf.Image = My.Resources.icon_viewpdf
         '
         'ButtonItem_Window
@@ -1464,17 +1464,17 @@ Partial Class Form1
         '
         Me.RibbonBar_VLab1.Name = "RibbonBar_VLab1"
         Me.RibbonBar_VLab1.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_LabStart1, Me.ButtonItem_LabStop1})
-        Me.RibbonBar_VLab1.Text = "VLab 1"
+        Me.RibbonBar_VLab1.Text = "Lab 1"
         '
         'ButtonItem_LabStart1
         '
         Me.ButtonItem_LabStart1.Name = "ButtonItem_LabStart1"
-        Me.ButtonItem_LabStart1.Text = "Lab Start 1"
+        Me.ButtonItem_LabStart1.Text = "Start lab"
         '
         'ButtonItem_LabStop1
         '
         Me.ButtonItem_LabStop1.Name = "ButtonItem_LabStop1"
-        Me.ButtonItem_LabStop1.Text = "Lab Stop 1"
+        Me.ButtonItem_LabStop1.Text = "Stop lab"
         '
         'RibbonTabItem_Lab
         '
@@ -1508,13 +1508,13 @@ Partial Class Form1
         '
         Me.RibbonBar_VLab3.Name = "RibbonBar_VLab3"
         Me.RibbonBar_VLab3.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_LabStart3, Me.ButtonItem_LabStop3})
-        Me.RibbonBar_VLab3.Text = "VLab 3"
+        Me.RibbonBar_VLab3.Text = "Lab 3"
         '
         'RibbonBar_VLab2
         '
         Me.RibbonBar_VLab2.Name = "RibbonBar_VLab2"
         Me.RibbonBar_VLab2.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.ButtonItem_LabStart2, Me.ButtonItem_LabStop2})
-        Me.RibbonBar_VLab2.Text = "VLab 2"
+        Me.RibbonBar_VLab2.Text = "Lab 2"
         '
         'ButtonItem_LabCAD
         '
@@ -1524,22 +1524,22 @@ Partial Class Form1
         'ButtonItem_LabStart3
         '
         Me.ButtonItem_LabStart3.Name = "ButtonItem_LabStart3"
-        Me.ButtonItem_LabStart3.Text = "Lab Start 3"
+        Me.ButtonItem_LabStart3.Text = "Start lab"
         '
         'ButtonItem_LabStop3
         '
         Me.ButtonItem_LabStop3.Name = "ButtonItem_LabStop3"
-        Me.ButtonItem_LabStop3.Text = "Lab Stop 3"
+        Me.ButtonItem_LabStop3.Text = "Stop lab"
         '
         'ButtonItem_LabStart2
         '
         Me.ButtonItem_LabStart2.Name = "ButtonItem_LabStart2"
-        Me.ButtonItem_LabStart2.Text = "Lab Start 2"
+        Me.ButtonItem_LabStart2.Text = "Start lab"
         '
         'ButtonItem_LabStop2
         '
         Me.ButtonItem_LabStop2.Name = "ButtonItem_LabStop2"
-        Me.ButtonItem_LabStop2.Text = "Lab Stop 2"
+        Me.ButtonItem_LabStop2.Text = "Stop lab"
         '
         'ButtonItem_Lab_Past
         '
@@ -1564,17 +1564,17 @@ Partial Class Form1
         'ButtonItem_PageLayout_100
         '
         Me.ButtonItem_PageLayout_100.Name = "ButtonItem_PageLayout_100"
-        Me.ButtonItem_PageLayout_100.Text = "Page Layout 100"
+        Me.ButtonItem_PageLayout_100.Text = "Actual size"
         '
         'ButtonItem_Pagelayout
         '
         Me.ButtonItem_Pagelayout.Name = "ButtonItem_Pagelayout"
-        Me.ButtonItem_Pagelayout.Text = "Pagelayout"
+        Me.ButtonItem_Pagelayout.Text = "Fit page"
         '
         'ButtonItem_Pagelayout_Width
         '
         Me.ButtonItem_Pagelayout_Width.Name = "ButtonItem_Pagelayout_Width"
-        Me.ButtonItem_Pagelayout_Width.Text = "Pagelayout Width"
+        Me.ButtonItem_Pagelayout_Width.Text = "Fit width"
         '
         'ButtonItem_FullScreen
         '
@@ -1599,7 +1599,7 @@ Partial Class Form1
         'ButtonItem_ConnectLine
         '
         Me.ButtonItem_ConnectLine.Name = "ButtonItem_ConnectLine"
-        Me.ButtonItem_ConnectLine.Text = "Connect Line"
+        Me.ButtonItem_ConnectLine.Text = "Connector line"
         '
         'RibbonBar_Group
         '
@@ -1614,7 +1614,7 @@ Partial Class Form1
         'ButtonItem_ReloadDoc
         '
         Me.ButtonItem_ReloadDoc.Name = "ButtonItem_ReloadDoc"
-        Me.ButtonItem_ReloadDoc.Text = "Reload Doc"
+        Me.ButtonItem_ReloadDoc.Text = "Change meeting"
         '
         'CheckBoxItem_NoRecive
         '
@@ -1624,12 +1624,12 @@ Partial Class Form1
         'ButtonItem_OABoard
         '
         Me.ButtonItem_OABoard.Name = "ButtonItem_OABoard"
-        Me.ButtonItem_OABoard.Text = "OABoard"
+        Me.ButtonItem_OABoard.Text = "OA board"
         '
         'ButtonItem_Pointer
         '
         Me.ButtonItem_Pointer.Name = "ButtonItem_Pointer"
-        Me.ButtonItem_Pointer.Text = My.Resources.TEXT_MARK
+        Me.ButtonItem_Pointer.Text = "Pointer"
         Me.ButtonItem_Pointer.Image = My.Resources.Pointing
         '
         'ButtonItem_httpstatus
@@ -1644,7 +1644,7 @@ Partial Class Form1
         'ButtonItem_OnlySync
         '
         Me.ButtonItem_OnlySync.Name = "ButtonItem_OnlySync"
-        Me.ButtonItem_OnlySync.Text = "Only Sync"
+        Me.ButtonItem_OnlySync.Text = "Take over sync"
         '
         'RibbonBar_Meeting
         '
@@ -1685,7 +1685,7 @@ Partial Class Form1
         'ButtonItem_ReportSelfTest
         '
         Me.ButtonItem_ReportSelfTest.Name = "ButtonItem_ReportSelfTest"
-        Me.ButtonItem_ReportSelfTest.Text = "Report Self Test"
+        Me.ButtonItem_ReportSelfTest.Text = "Self-test results"
         '
         'ButtonItem_recaction
         '
@@ -1742,12 +1742,12 @@ Partial Class Form1
         'CheckBoxItem_LockItem
         '
         Me.CheckBoxItem_LockItem.Name = "CheckBoxItem_LockItem"
-        Me.CheckBoxItem_LockItem.Text = "Lock Item"
+        Me.CheckBoxItem_LockItem.Text = "Lock annotations"
         '
         'ButtonItem_AddDoc
         '
         Me.ButtonItem_AddDoc.Name = "ButtonItem_AddDoc"
-        Me.ButtonItem_AddDoc.Text = "Add Doc"
+        Me.ButtonItem_AddDoc.Text = "Add document"
         '
         'LabelItem9
         '
