@@ -88,7 +88,7 @@ Namespace DevComponents.DotNetBar
             If Not TypeOf t Is ToolStripControlHost Then t.Text = _text
             t.ToolTipText = _tip
             t.Enabled = _en
-            t.Available = Shown()
+            t.Visible = Shown()
         End Sub
 
         Friend Overridable Function Make(menu As Boolean) As ToolStripItem
