@@ -325,12 +325,7 @@ Partial Public Class Form1
         Dim tfilename As String
         ' g_tempfiles must still be filled at this point; it is cleared only after this loop.
         For Each tfilename In g_tempfiles
-            If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tfilename) + ".sav") Then
-                File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tfilename) + ".sav")
-            End If
-            If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tfilename) + ".note") Then
-                File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tfilename) + ".note")
-            End If
+            deleteAutosave(tfilename)
         Next
 
         Dim tempath As String, hash_username As String

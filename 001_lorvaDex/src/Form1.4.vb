@@ -317,17 +317,7 @@ Partial Public Class Form1
         Dim fileIndex As Integer = 0
         For Each tempfile As String In g_tempfiles
             If g_opencourse Then        'コース受講の場合はPDFのすり替えがあるため再処理
-                ' A temp file whose name matches its PDF entry is kept. Only replaced ones are
-                ' deleted, together with their .xml.
-                If Path.GetFileName(tempfile) <> g_pdffiles(fileIndex) Then
-                    If File.Exists(tempfile) Then
-                        File.Delete(tempfile)
-                    End If
-                    Dim xmlfile As String = Path.ChangeExtension(tempfile, ".xml")
-                    If (File.Exists(xmlfile)) Then
-                        File.Delete(xmlfile)
-                    End If
-                End If
+                deleteCourseCopy(tempfile, g_pdffiles(fileIndex))
                 Dim foldername As String = Path.GetDirectoryName(tempfile)
                 ' The cache files are in the folder of each temp file. A folder shared by several
                 ' temp files is scanned once for each of them.
@@ -359,12 +349,7 @@ Partial Public Class Form1
             End If
 
             ' The .sav and .note companions are deleted for every temp file, course or not.
-            If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".sav") Then
-                File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".sav")
-            End If
-            If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".note") Then
-                File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".note")
-            End If
+            deleteAutosave(tempfile)
             fileIndex = fileIndex + 1
         Next
 
@@ -497,6 +482,30 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ' A temp file whose name matches its PDF entry is kept. Only replaced ones (a course's
+    ' downloaded copies) are deleted, together with their .xml.
+    Private Sub deleteCourseCopy(ByVal tempfile As String, ByVal pdffile As String)
+        If Path.GetFileName(tempfile) <> pdffile Then
+            If File.Exists(tempfile) Then
+                File.Delete(tempfile)
+            End If
+            Dim xmlfile As String = Path.ChangeExtension(tempfile, ".xml")
+            If (File.Exists(xmlfile)) Then
+                File.Delete(xmlfile)
+            End If
+        End If
+    End Sub
+
+    ' The autosave's .sav and .note of a temp file lie in the temp folder's user folder.
+    Private Sub deleteAutosave(ByVal tempfile As String)
+        If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".sav") Then
+            File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".sav")
+        End If
+        If File.Exists(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".note") Then
+            File.Delete(temp_path + username_64 + "\" + Path.GetFileNameWithoutExtension(tempfile) + ".note")
+        End If
+    End Sub
+
     '2014.5.16 プログラム異常終了処理 仮設定
     Public Sub Application_ThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
         Try
@@ -507,14 +516,8 @@ Partial Public Class Form1
             Dim tempfile As String
             Dim fileIndex As Integer = 0
             For Each tempfile In g_tempfiles
-                If g_opencourse AndAlso Path.GetFileName(tempfile) <> g_pdffiles(fileIndex) Then
-                    If File.Exists(tempfile) Then
-                        File.Delete(tempfile)
-                    End If
-                    Dim xmlfile As String = Path.ChangeExtension(tempfile, ".xml")
-                    If (File.Exists(xmlfile)) Then
-                        File.Delete(xmlfile)
-                    End If
+                If g_opencourse Then
+                    deleteCourseCopy(tempfile, g_pdffiles(fileIndex))
                 End If
                 fileIndex = fileIndex + 1
             Next
