@@ -142,7 +142,23 @@ Public Class ServerJobTests
         f.ButtonItem_Connect.RaiseClick()
         Assert.False(f.g_iesSucess)
         Assert.Empty(f.MdiChildren)
+        ' A double-click on the course list with no row selected leaves the dialog open.
+        Dim emptyClick As Exception = Nothing, tried As Boolean = False
+        Host.OnDialog = Sub(d)
+                            If TypeOf d Is lorvaDex.DialogCourse AndAlso Not tried Then
+                                tried = True
+                                CType(d, lorvaDex.DialogCourse).ListViewEx1.SelectedItems.Clear()
+                                Try
+                                    GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(CType(d, lorvaDex.DialogCourse).ListViewEx1, {EventArgs.Empty})
+                                Catch ex As Reflection.TargetInvocationException
+                                    emptyClick = ex.InnerException
+                                End Try
+                            End If
+                            SignIn(d, "student2", "C002")
+                        End Sub
         f.ButtonItem_Connect.RaiseClick()
+        Assert.True(tried)
+        Assert.Null(emptyClick)
         Assert.True(f.g_iesSucess)
         Assert.Equal("Agenda", f.MdiChildren.Single().Text)
     End Sub

@@ -35,7 +35,7 @@ Public Class DialogCourse
 
     Private Sub ListViewEx1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListViewEx1.DoubleClick
         Dim index As Integer
-        If Not ListViewEx1.SelectedItems Is Nothing Then
+        If ListViewEx1.SelectedItems.Count > 0 Then
             index = ListViewEx1.SelectedItems(0).Tag
 
             ' index is the array position stored in the row's Tag, not the row's place in the
