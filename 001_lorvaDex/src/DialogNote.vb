@@ -530,6 +530,7 @@ Public Class DialogNote
     ''' Toggles strikeout in the same way as bold, using the button's Checked state.
     ''' </summary>
     Private Sub Button_Strike_Click(sender As Object, e As EventArgs) Handles Button_Strike.Click
+        If Me.RichTextBox1.SelectionLength = 0 Then Exit Sub
         Dim ft As Font = Me.RichTextBox1.SelectionFont
         Dim fs As FontStyle
         If Me.Button_Strike.Checked = True Then
