@@ -161,7 +161,7 @@ Partial Public Class Form1
                         newForm.AdvTree2.Nodes(Ix).Nodes.Add(node)
                         newForm.AdvTree2.SelectedNode = node
                         Exit For
-                    ElseIf newForm.AdvTree2.Nodes(Ix).Tag > newForm.PdfPageView1.PageNumber Then
+                    ElseIf newForm.AdvTree2.Nodes(Ix).Tag > newForm.PdfPageView1.PageNumber OrElse Ix = newForm.AdvTree2.Nodes.Count - 1 Then
                         Dim node As New DevComponents.AdvTree.Node
                         Dim page_node As New DevComponents.AdvTree.Node
                         Dim gotoAction As PDFGoToAction
@@ -178,8 +178,10 @@ Partial Public Class Form1
                         End If
                         page_node.Tag = newForm.PdfPageView1.PageNumber
                         page_node.Text = String.Format(My.Resources.MSG_PAGE, CStr(newForm.PdfPageView1.PageNumber + 1))
-                        newForm.AdvTree2.Nodes.Insert(Ix, page_node)
-                        newForm.AdvTree2.Nodes(Ix).Nodes.Add(node)
+                        Dim ins_idx As Integer = Ix
+                        If newForm.AdvTree2.Nodes(Ix).Tag < newForm.PdfPageView1.PageNumber Then ins_idx = Ix + 1
+                        newForm.AdvTree2.Nodes.Insert(ins_idx, page_node)
+                        newForm.AdvTree2.Nodes(ins_idx).Nodes.Add(node)
                         newForm.AdvTree2.SelectedNode = node
                         Exit For
                     End If
@@ -309,9 +311,11 @@ Partial Public Class Form1
         End If
         Dim stream As New System.IO.FileStream(g_screencapturepath + System.IO.Path.GetFileName(obj_fileattachment.FileName), System.IO.FileMode.Create, System.IO.FileAccess.Write)
         Dim wr As System.IO.BinaryWriter = New System.IO.BinaryWriter(stream)
-        wr.Write(tmp_data, 0, tmp_data.Length)
-
-        wr.Close()
+        Try
+            wr.Write(tmp_data, 0, tmp_data.Length)
+        Finally
+            wr.Close()
+        End Try
         If val.Length > 21 Then
             If newForm.ha_annotation_indexid.ContainsKey(val(21)) = True Then Exit Sub
             newForm.ha_annotation_indexid.Add(val(21), obj_fileattachment.ID)
@@ -383,18 +387,24 @@ Partial Public Class Form1
 
 
         Dim values As New Specialized.NameValueCollection()
-        Dim buffer As Byte() = client.DownloadData(URL)
+        Dim buffer As Byte() = Nothing
+        Try
+            buffer = client.DownloadData(URL)
+        Finally
+            client.Dispose()
+        End Try
         obj_fileattachment.Data = buffer
-        client.Dispose()
 
         If System.IO.File.Exists(g_screencapturepath + System.IO.Path.GetFileName(obj_fileattachment.FileName)) = True Then
             System.IO.File.Delete(g_screencapturepath + System.IO.Path.GetFileName(obj_fileattachment.FileName))
         End If
         Dim stream As New System.IO.FileStream(g_screencapturepath + System.IO.Path.GetFileName(obj_fileattachment.FileName), System.IO.FileMode.Create, System.IO.FileAccess.Write)
         Dim wr As System.IO.BinaryWriter = New System.IO.BinaryWriter(stream)
-        wr.Write(buffer, 0, buffer.Length)
-
-        wr.Close()
+        Try
+            wr.Write(buffer, 0, buffer.Length)
+        Finally
+            wr.Close()
+        End Try
 
         If val.Length > 21 Then
             If newForm.ha_annotation_indexid.ContainsKey(val(21)) = True Then Exit Sub
