@@ -203,6 +203,11 @@ Public Class SyncTests
     End Sub
 
     Public Shared Sub StudentUdpBody(f As lorvaDex.Form1)
+        ' A page change while no window is open: the status tells it is for no open document.
+        Using early As New UdpClient(New IPEndPoint(IPAddress.Parse("127.0.0.2"), 0))
+            early.Send(Text.Encoding.ASCII.GetBytes("control-page,1,two.pdf,R1,"), 26, "127.0.0.1", f.vnc_port)
+        End Using
+        WaitFor(Function() f.LabelItem_Status.Text = lorvaDex.My.Resources.Resources.STATUS_REMOTE_INVALID & "control-page", "a remote action with no window open")
         Dim v = OpenTwoPages(f).PdfPageView1
         Using other As New UdpClient(New IPEndPoint(IPAddress.Parse("127.0.0.2"), 0)), own As New UdpClient(New IPEndPoint(IPAddress.Parse(f.localhost_ip), 0))
             Dim send = Sub(c As UdpClient, line As String) c.Send(Text.Encoding.ASCII.GetBytes(line), line.Length, "127.0.0.1", f.vnc_port)

@@ -85,8 +85,11 @@ Partial Public Class Form1
             End If
             Dim stream As System.IO.FileStream = New System.IO.FileStream(g_screencapturepath & IO.Path.GetFileName(current_annot.FileName), System.IO.FileMode.Create, System.IO.FileAccess.Write)
             Dim binaryWriter As System.IO.BinaryWriter = New System.IO.BinaryWriter(stream)
-            binaryWriter.Write(imgbyte, 0, imgbyte.Length)
-            binaryWriter.Close()
+            Try
+                binaryWriter.Write(imgbyte, 0, imgbyte.Length)
+            Finally
+                binaryWriter.Close()
+            End Try
 
 
             current_annot.ModifiedDate = Now
@@ -106,7 +109,7 @@ Partial Public Class Form1
     End Sub
     Public Function change_ActiveDocuemnt(pdffilename As String) As FormDocument
         Dim bEditingMinutes As Boolean = False
-        If Me.ActiveMdiChild.Name = "FormMinutes" Then
+        If Me.ActiveMdiChild IsNot Nothing AndAlso Me.ActiveMdiChild.Name = "FormMinutes" Then
             bEditingMinutes = True
         End If
 
