@@ -131,10 +131,10 @@ Partial Public Class Form1
         ' handler skips straight to closing the overlay and restoring the ribbon.
         If Tablet.modify_flag = True Then
             Tablet.SaveScreen()
-            ' With no image file on disk the handler ends here, before the overlay is closed and
-            ' the ribbon and window buttons are restored.
+            ' With no image file on disk no stamp is made; the handler goes straight to closing
+            ' the overlay and restoring the ribbon and window buttons.
             If File.Exists(paint_png_file) = False Then
-                Return
+                GoTo CloseOverlay
             End If
             Dim img As Image
             img = Image.FromFile(paint_png_file)
@@ -187,9 +187,9 @@ Partial Public Class Form1
             ' is read only after the Image from FromFile is disposed, because FromFile keeps the
             ' file locked until then.
             Dim fsInFile As New FileStream(paint_png_file, FileMode.Open, FileAccess.Read, FileShare.Read)
-            ' A VB array declared with bound n has n+1 elements. This buffer is one byte longer
-            ' than the file, and the trailing zero byte is passed to compressData too.
-            Dim reportByte(CInt(fsInFile.Length)) As Byte
+            ' A VB array declared with bound n has n+1 elements, so the bound is the file length
+            ' minus one and the buffer matches the file exactly.
+            Dim reportByte(CInt(fsInFile.Length) - 1) As Byte
             fsInFile.Read(reportByte, 0, reportByte.Length)
             fsInFile.Close()
 
@@ -232,6 +232,7 @@ Partial Public Class Form1
             End If
 
         End If
+CloseOverlay:
         ' The overlay is closed whether or not anything was drawn. It is disposed and cleared only
         ' after the ribbon is restored.
         Tablet.Close()
