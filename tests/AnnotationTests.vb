@@ -666,6 +666,12 @@ Public Class AnnotationTests
         Assert.Equal("edited drawing", att.Description)
         Dim png As String = Path.Combine(f.g_screencapturepath, "drawing.png")
         Assert.Equal(File.ReadAllBytes(png), att.Data)
+        ' An older drawing.png in the capture folder: the save embeds the attachment's own data.
+        Using b As New Bitmap(2, 2)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Equal(Convert.ToBase64String(att.Data), XDocument.Load(d.xmlFileName).Descendants("telnoNorView_Attachment").Single().Value)
         ' preview of the placed picture on this screen
         Dim shown As Size
         Host.OnDialog = Sub(dlg)

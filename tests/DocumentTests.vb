@@ -150,6 +150,13 @@ Public Class DocumentTests
         Dim doc = f.GetFormDocument()
         Assert.Equal(pdf, doc.PdfDocument1.FilePath)
         Assert.Equal("kept", doc.notes_text(2))
+        ' Saved while a PDF opened with New is open too, the XML keeps its PDF's name.
+        Open(f, "slides.pdf")
+        doc.Activate()
+        doc.RichTextBox1.Text = "moved note"
+        Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.OK)
+        f.ButtonItem_Save.RaiseClick()
+        Assert.Contains("FileName=""moved.pdf""", File.ReadAllText(doc.xmlFileName))
     End Sub
 
     ' Job 8: the protected PDF copy (NewPDFasSave) beside the XML; not over a PDF that is open, none of a PDF that forbids edits.

@@ -241,7 +241,7 @@ Partial Public Class Form1
                 Dim sResult As String = HTTPSend_PostData(sSendURL, nvColData, -1)
                 'ファイルをサーバに保存
                 Dim xmlDoc As XmlDocument = New XmlDocument()
-                If sResult.Length = 0 Then
+                If sResult Is Nothing OrElse sResult.Length = 0 Then
                     MsgBox(My.Resources.MSG_ERR_SERVER1, MsgBoxStyle.OkOnly, oTitle)
                     Cursor.Current = Cursors.Default
                     Exit Sub
@@ -259,6 +259,9 @@ Partial Public Class Form1
                     End If
                 End If
             Catch ex As System.Net.WebException
+                MsgBox(My.Resources.MSG_ERR_SERVER1, MsgBoxStyle.OkOnly, oTitle)
+                Cursor.Current = Cursors.Default
+                Exit Sub
             End Try
             f.Document_Change(False)
         Else
@@ -290,6 +293,7 @@ Partial Public Class Form1
                     ' Cancelling with CheckBoxX1 checked ends the save. Cancelling without it goes
                     ' on with the local save only.
                     If Login_Dialog.CheckBoxX1.Checked = True Then
+                        Login_Dialog.Dispose()
                         Exit Sub
                     End If
                 End If
@@ -305,7 +309,7 @@ Partial Public Class Form1
             Dim pdffilename As String = ""
             ' g_tempfiles and g_pdffiles are parallel lists. When the open file is a temp copy,
             ' the name used for the server and for the local copy is the matching entry in
-            ' g_pdffiles. If nothing matches, pdffilename stays "".
+            ' g_pdffiles. If nothing matches, the open file's own name is used.
             If Me.g_tempfiles.Count > 0 Then
                 Dim i As Integer
                 For i = 0 To Me.g_tempfiles.Count - 1
@@ -314,6 +318,9 @@ Partial Public Class Form1
                         Exit For
                     End If
                 Next i
+                If pdffilename = "" Then
+                    pdffilename = Path.GetFileName(f.FileName)
+                End If
             Else
                 pdffilename = Path.GetFileName(f.FileName)
             End If
@@ -459,7 +466,7 @@ Partial Public Class Form1
                 ' text is left out.
                 Dim be_original As Boolean = False
                 If f.all_annotation_cnt(i - 1) > 0 Then
-                    For j = 0 To f.all_annotation_cnt(i - 1)
+                    For j = 0 To f.all_annotation_cnt(i - 1) - 1
                         If f.all_annotation(i - 1, j).original = False Then
                             be_original = True
                             Exit For
@@ -1006,9 +1013,10 @@ Partial Public Class Form1
                     writeAttribute(writer, "Description", fi.Description, "")
 
                     ' Each document attachment is extracted into g_screencapturepath under its
-                    ' file name and read back as base64. If a file of that name already exists, it
-                    ' is read as it is and not extracted again.
+                    ' file name and read back as base64. Any file of that name already there is
+                    ' replaced by a fresh extraction.
                     Dim attachmentPath As String = g_screencapturepath & Path.GetFileName(fi.FileName)
+                    System.IO.File.Delete(attachmentPath)
                     If Not System.IO.File.Exists(attachmentPath) Then
                         fi.Save(attachmentPath)
                     End If
@@ -1215,6 +1223,12 @@ Partial Public Class Form1
                     End If
                 End If
             Catch ex As System.Net.WebException
+                MsgBox(My.Resources.MSG_ERR_SERVER1, MsgBoxStyle.OkOnly, oTitle)
+                Cursor.Current = Cursors.Default
+                If filename <> g_ekitpath & Path.GetFileNameWithoutExtension(pdffilename) & ".xml" And g_greenoption = False Then
+                    System.IO.File.Copy(filename, g_ekitpath & Path.GetFileNameWithoutExtension(pdffilename) & ".xml", True)
+                End If
+                Exit Sub
             End Try
             Document_Change(False, f)
         End If
