@@ -18,7 +18,7 @@ Partial Public Class Form1
         Dim b64 As New StringBuilder
         Dim r As New IO.StringWriter(b64)
         Dim t As New System.Security.Cryptography.ToBase64Transform
-        Dim padded(t.OutputBlockSize) As Byte
+        Dim padded(t.OutputBlockSize - 1) As Byte
         Dim count As Integer = 0
         Dim blocksize As Integer = t.InputBlockSize
         ' ToBase64Transform turns 3-byte input blocks into 4 characters each. The loop stops while
@@ -217,8 +217,12 @@ Partial Public Class Form1
         ' The three fields travel as one XML document inside a single form field named "xml".
         param.Add("xml", MakeRestXML(sparam))
 
-        Dim bRes As Byte() = client.UploadValues(query_url, param)    ' POST data
-        client.Dispose()
+        Dim bRes As Byte()
+        Try
+            bRes = client.UploadValues(query_url, param)    ' POST data
+        Finally
+            client.Dispose()
+        End Try
 
         Dim strRes As String = System.Text.Encoding.UTF8.GetString(bRes)                ' Server response in String
 
@@ -270,8 +274,9 @@ Partial Public Class Form1
                 ' Reading stops at the first telnoNorView_Page or telnoNorView_Minutes element.
                 ' Any read or parse error is swallowed and leaves position_flag False, so the file
                 ' is reported as invalid.
+                Dim reader As XmlTextReader = Nothing
                 Try
-                    Dim reader As New XmlTextReader(filename)
+                    reader = New XmlTextReader(filename)
                     reader.XmlResolver = Nothing
                     Do While reader.Read
                         If reader.NodeType = XmlNodeType.Element Then
@@ -290,6 +295,8 @@ Partial Public Class Form1
                     reader.Close()
                 Catch ex As Exception
 
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
                 End Try
 
                 If position_flag = False Then
