@@ -154,10 +154,17 @@ Partial Public Class Form1
                                                 Dim child As FormDocument = CType(f, FormDocument)
                                                 If child.FileName = g_tempfiles(j) Then
                                                     exist_flag = True
+                                                    child.Activate()
                                                     Exit For
                                                 End If
                                             End If
                                         Next
+                                        If exist_flag Then
+                                            newForm.Hide()
+                                            reader.Close()
+                                            Cursor.Current = System.Windows.Forms.Cursors.Default
+                                            Return False
+                                        End If
                                         g_filename = CStr(g_tempfiles(j))
                                         Exit For
                                     End If
@@ -174,6 +181,8 @@ Partial Public Class Form1
                             Next
                             If bExist Then
                                 newForm.Hide()
+                                reader.Close()
+                                Cursor.Current = System.Windows.Forms.Cursors.Default
                                 Return False
                             End If
                         End If
@@ -305,11 +314,12 @@ Partial Public Class Form1
                         pdf_hi.Opacity = CDbl(reader.GetAttribute("Opacity"))
                         Dim s_word As String = reader.GetAttribute("QuadPoints")
                         a_op = s_word.Split(","c)
+                        Dim hi_qu_arr(a_op.Length - 1) As Double
 
                         For j As Integer = 0 To a_op.Length - 1
-                            g_qu_arr(j) = CDbl(a_op(j))
+                            hi_qu_arr(j) = CDbl(a_op(j))
                         Next
-                        pdf_hi.QuadPoints = g_qu_arr
+                        pdf_hi.QuadPoints = hi_qu_arr
                         pdf_hi.Rotation = CType(reader.GetAttribute("Rotation"), PDFRotationMode)
                         pdf_hi.Subject = reader.GetAttribute("Subject")
                         pdf_hi.PDFRectangle = convertXMLRECT(reader)
@@ -491,11 +501,13 @@ Partial Public Class Form1
                         If pdf_freetext.Color IsNot Nothing Then
                             Dim backbrush As New SolidBrush(convertPDFRgbColorToColor(CType(pdf_freetext.Color, PDFRgbColor)))
                             gra_image.FillRectangle(backbrush, 0, 0, siz_hyoukatei1, siz_hyou1)
+                            backbrush.Dispose()
                         End If
                         Dim font_stamp1 As New Font(fam_font1, siz_font1, FontStyle.Regular)
                         gra_image.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                         gra_image.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                         gra_image.DrawString(pdf_freetext.Contents, font_stamp1, text_brush, text_point)
+                        text_brush.Dispose()
 
                         If CInt(pdf_freetext.BorderWidth) > 0 Then
                             Dim PenColor1 As System.Drawing.Color = Drawing.Color.Black
@@ -504,6 +516,7 @@ Partial Public Class Form1
                             End If
                             Dim MyPen As New Pen(PenColor1, CInt(pdf_freetext.BorderWidth))
                             gra_image.DrawRectangle(MyPen, CInt(pdf_freetext.BorderWidth), CInt(pdf_freetext.BorderWidth), siz_hyoukatei1 - (CInt(pdf_freetext.BorderWidth) * 2), siz_hyou1 - (CInt(pdf_freetext.BorderWidth) * 2))
+                            MyPen.Dispose()
                         End If
                         pdf_image.Image = CType(img_back, Drawing.Bitmap)
                         pdf_stamp.Appearance = pdf_image
@@ -571,7 +584,7 @@ Partial Public Class Form1
                         End If
 
                         pdf_freetext2.PDFRectangle = convertXMLRECT(reader)
-                        pdf_freetext2.Contents = pdf_stamp.Contents
+                        pdf_freetext2.Contents = reader.ReadString()
                         Dim pdf_font1 As New Font(fam_font1, siz_font1, FontStyle.Regular)
                         pdf_trueType = New O2S.Components.PDFView4NET.Graphics.Fonts.TrueTypeFont(pdf_font1, False, True)
 
@@ -672,7 +685,7 @@ Partial Public Class Form1
                         pdf_stamp.Icon = CType(reader.GetAttribute("Icon"), PDFStampAnnotationIcon)
                         pdf_stamp.IconName = reader.GetAttribute("IconName")
                         stop_action = pdf_stamp.IconName
-                        s_Attachment = reader.GetAttribute("FileName")
+                        s_Attachment = Path.GetFileName(reader.GetAttribute("FileName"))
 
                         pdf_stamp.ModifiedDate = CDate(reader.GetAttribute("ModifiedDate"))
                         pdf_stamp.Opacity = CDbl(reader.GetAttribute("Opacity"))
@@ -697,6 +710,7 @@ Partial Public Class Form1
                         pdf_strikeout.Opacity = CDbl(reader.GetAttribute("Opacity"))
                         Dim s_word As String = reader.GetAttribute("QuadPoints")
                         a_op = s_word.Split(","c)
+                        ReDim g_qu_arr(a_op.Length - 1)
 
                         For j As Integer = 0 To a_op.Length - 1
                             g_qu_arr(j) = CDbl(a_op(j))
@@ -726,6 +740,7 @@ Partial Public Class Form1
                         pdf_underline.Opacity = CDbl(reader.GetAttribute("Opacity"))
                         Dim s_word As String = reader.GetAttribute("QuadPoints")
                         a_op = s_word.Split(","c)
+                        ReDim g_qu_arr(a_op.Length - 1)
 
                         For j As Integer = 0 To a_op.Length - 1
                             g_qu_arr(j) = CDbl(a_op(j))
@@ -771,9 +786,10 @@ Partial Public Class Form1
                         newForm.ha_annotation_indexid.Add(pdf_link.ID, pdf_link.ID)
 
                         newForm.PdfDocument1.Pages(j_page - 1).Annotations.Add(pdf_link)
+                        Dim link_added As Boolean = False
                         For i As Integer = 0 To newForm.AdvTree2.Nodes.Count - 1
                             If newForm.AdvTree2.Nodes(i).Level = 0 Then
-                                If newForm.AdvTree2.Nodes(i).Tag = newForm.PdfPageView1.PageNumber Then
+                                If newForm.AdvTree2.Nodes(i).Tag = j_page - 1 Then
                                     Dim advnode1 As New Node()
                                     advnode1.Tag = pdf_link
                                     If pdf_link.Action.Type = PDFActionType.GoTo Then
@@ -786,9 +802,10 @@ Partial Public Class Form1
                                         advnode1.Text = My.Resources.LABEL_JUMPURL & pdf_uri.Uri
                                     End If
                                     newForm.AdvTree2.Nodes(i).Nodes.Add(advnode1)
+                                    link_added = True
                                     Exit For
                                 Else
-                                    If newForm.AdvTree2.Nodes(i).Tag > newForm.PdfPageView1.PageNumber Then
+                                    If newForm.AdvTree2.Nodes(i).Tag > j_page - 1 Then
                                         Dim advnode1 As New Node()
                                         advnode1.Tag = pdf_link
                                         If pdf_link.Action.Type = PDFActionType.GoTo Then
@@ -801,16 +818,35 @@ Partial Public Class Form1
                                             advnode1.Text = My.Resources.LABEL_JUMPURL & pdf_uri.Uri
                                         End If
                                         Dim pageNode As New Node()
-                                        pageNode.Tag = newForm.PdfPageView1.PageNumber
+                                        pageNode.Tag = j_page - 1
 
-                                        pageNode.Text = String.Format(My.Resources.LABEL_JUMPPAGE, CStr(newForm.PdfPageView1.PageNumber + 1))
+                                        pageNode.Text = String.Format(My.Resources.MSG_PAGE, CStr(j_page))
                                         newForm.AdvTree2.Nodes.Insert(i, pageNode)
                                         newForm.AdvTree2.Nodes(i).Nodes.Add(advnode1)
+                                        link_added = True
                                         Exit For
                                     End If
                                 End If
                             End If
                         Next
+                        If Not link_added Then
+                            Dim advnode1 As New Node()
+                            advnode1.Tag = pdf_link
+                            If pdf_link.Action.Type = PDFActionType.GoTo Then
+                                pdf_goto = TryCast(pdf_link.Action, PDFGoToAction)
+                                advnode1.Text = My.Resources.LABEL_JUMPPAGE & CStr(newForm.PdfDocument1.Pages.IndexOf(pdf_goto.Destination.Page) + 1)
+                            End If
+                            If pdf_link.Action.Type = PDFActionType.URI Then
+                                pdf_uri = TryCast(pdf_link.Action, PDFUriAction)
+                                advnode1.Text = My.Resources.LABEL_JUMPURL & pdf_uri.Uri
+                            End If
+                            Dim pageNode As New Node()
+                            pageNode.Tag = j_page - 1
+                            pageNode.Text = String.Format(My.Resources.MSG_PAGE, CStr(j_page))
+                            newForm.AdvTree2.Nodes.Add(pageNode)
+                            pageNode.Nodes.Add(advnode1)
+                            newForm.TabItem6.Visible = True
+                        End If
                     ElseIf reader.GetAttribute("Type") = "Ellipse" Then
                         reader.ReadAttributeValue()
 
