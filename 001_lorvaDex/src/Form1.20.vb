@@ -128,7 +128,7 @@ Partial Public Class Form1
                     Ly = annot.PDFRectangle.LLY
                     Rx = annot.PDFRectangle.URX
                     Ry = annot.PDFRectangle.URY
-                    seq = getIndexID(newForm, annot.ID)
+                    seq = removeIndexID(newForm, annot.ID)
                     newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Annotations.RemoveAt(k)
                     Document_Change(True, newForm)
                     Exit For
