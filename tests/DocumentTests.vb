@@ -295,6 +295,10 @@ Public Class DocumentTests
         f.TextBoxItem_currpage.Text = "9"
         Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
         Assert.Equal({"2", "3"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
+        ' Pasted text that is not a number leaves the page as it is and shows its number again.
+        f.TextBoxItem_currpage.Text = "p2"
+        Key(f.TextBoxItem_currpage.TextBox, Keys.Enter)
+        Assert.Equal({"2", "3"}, {CStr(v.PageNumber), f.TextBoxItem_currpage.Text})
         ' PageUp and PageDown on the page view each move one page.
         Key(v, Keys.PageUp)
         Assert.Equal(1, v.PageNumber)

@@ -25,7 +25,14 @@ Partial Public Class Form1
 			If TextBoxItem_currpage.Text = "" Then
 				Exit Sub
 			End If
-			If CInt(TextBoxItem_currpage.Text) <= 0 Then
+			' Pasted text that is not a number is replaced by the current page number, because other
+			' handlers read the box as a number.
+			Dim enteredPage As Integer
+			If Not Integer.TryParse(TextBoxItem_currpage.Text, enteredPage) Then
+				If GetFormDocument() IsNot Nothing Then TextBoxItem_currpage.Text = GetFormDocument().PdfPageView1.PageNumber + 1
+				Exit Sub
+			End If
+			If enteredPage <= 0 Then
 				Exit Sub
 			End If
 
@@ -49,6 +56,7 @@ Partial Public Class Form1
 			' moving. The user has to press Enter again to go there.
 			If CInt(TextBoxItem_currpage.Text) > vdoc.PdfDocument1.PageCount Then
 				TextBoxItem_currpage.Text = vdoc.PdfDocument1.PageCount
+				vdoc.PdfPageView1.Cursor = Cursors.Default
 				Exit Sub
 			End If
 
