@@ -97,9 +97,9 @@ Partial Public Class Form1
         f = f.Replace("&4 ", "")
         preview_click = False
         If File.Exists(f) Then
-            ' The extension check is case-sensitive, so ".PDF" goes to the Open handler instead of
-            ' New.
-            If Path.GetExtension(f) = ".pdf" Then
+            ' The extension check ignores case, so ".PDF" goes to New too, not to the Open
+            ' handler.
+            If String.Equals(Path.GetExtension(f), ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ' The button itself is passed as sender, so the handler gets the clicked entry and
                 ' not this click's sender.
                 ButtonItem_New_Click(ButtonItem_File1, Nothing)
@@ -119,7 +119,7 @@ Partial Public Class Form1
         f = f.Replace("&4 ", "")
         preview_click = False
         If File.Exists(f) Then
-            If Path.GetExtension(f) = ".pdf" Then
+            If String.Equals(Path.GetExtension(f), ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ButtonItem_New_Click(ButtonItem_File2, Nothing)
             Else
                 ButtonItem_Open_Click(ButtonItem_File2, Nothing)
@@ -137,7 +137,7 @@ Partial Public Class Form1
         f = f.Replace("&4 ", "")
         preview_click = False
         If File.Exists(f) Then
-            If Path.GetExtension(f) = ".pdf" Then
+            If String.Equals(Path.GetExtension(f), ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ButtonItem_New_Click(ButtonItem_File3, Nothing)
             Else
                 ButtonItem_Open_Click(ButtonItem_File3, Nothing)
@@ -155,7 +155,7 @@ Partial Public Class Form1
         f = f.Replace("&4 ", "")
         preview_click = False
         If File.Exists(f) Then
-            If Path.GetExtension(f) = ".pdf" Then
+            If String.Equals(Path.GetExtension(f), ".pdf", StringComparison.OrdinalIgnoreCase) Then
                 ButtonItem_New_Click(ButtonItem_File4, Nothing)
             Else
                 ButtonItem_Open_Click(ButtonItem_File4, Nothing)
@@ -314,6 +314,10 @@ Partial Public Class Form1
                 SaveFileDialog1.ShowDialog(Me)
                 ' An empty name, as from a cancelled save dialog, ends the print without printing.
                 If SaveFileDialog1.FileName = "" Then
+                    If Not (sender Is Nothing) Then
+                        pdfFile.Dispose()
+                        pdfFile = Nothing
+                    End If
                     Exit Sub
                 End If
                 PrintDocument1.PrinterSettings.PrintFileName = SaveFileDialog1.FileName
