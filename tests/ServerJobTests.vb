@@ -85,6 +85,23 @@ Public Class ServerJobTests
         Dim att = File.ReadAllText(Path.Combine(Host.ServerData(), "store", "attendance.txt"))
         Assert.Contains("S001,C001,101," & Today.ToString("yyyy/MM/dd") & ",1,", att)
         Assert.Contains("S001,C001,101," & Today.ToString("yyyy/MM/dd") & ",2,", att)
+        ' A kit the server fails to send (a document listed twice) is reported, and the start opens nothing.
+        Dim index = Path.Combine(Host.ServerData(), "docs", "C003", "index.txt"), kept = File.ReadAllText(index)
+        File.AppendAllText(index, kept)
+        Try
+            Host.Run(GetType(ServerJobTests), NameOf(KitNotSentBody))
+        Finally
+            File.WriteAllText(index, kept)
+        End Try
+    End Sub
+
+    Public Shared Sub KitNotSentBody_Prepare(key As RegistryKey)
+        Host.OnDialog = Sub(d) SignIn(d, "student1", "C003")
+    End Sub
+
+    Public Shared Sub KitNotSentBody(f As lorvaDex.Form1)
+        Assert.Single(said)
+        Assert.Empty(f.MdiChildren)
     End Sub
 
     Public Shared Sub CourseKitOpensAtStartBody_Prepare(key As RegistryKey)

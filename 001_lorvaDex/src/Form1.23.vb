@@ -145,9 +145,9 @@ Partial Public Class Form1
                             Do While tmp_recover.Peek() > -1
                                 Dim recline As String = tmp_recover.ReadLine()
                                 ' Each line of course.tmp is "tempfile,pdfname,title", as written
-                                ' when a course is opened. A comma inside a path or title would
-                                ' shift the fields.
-                                Dim tokens As String() = recline.Split(New [Char]() {","c})
+                                ' when a course is opened. The split stops at the title, so a comma
+                                ' inside it stays; one inside a path would still shift the fields.
+                                Dim tokens As String() = recline.Split(New [Char]() {","c}, 3)
                                 g_tempfiles.Add(tokens(0))
                                 g_pdffiles.Add(tokens(1))
                                 g_filename = tokens(0)
@@ -567,6 +567,10 @@ Partial Public Class Form1
 
                                             Catch ex As Exception
                                                 MsgBox(ex.Message)
+                                                Cursor.Current = Cursors.Default
+                                                Exit Sub
+                                            Finally
+                                                client.Dispose()
                                             End Try
                                         Else
                                             Dim getlist As String
@@ -626,6 +630,8 @@ Partial Public Class Form1
                                                 End If
                                             Catch ex As WebException
                                                 MsgBox(ex.Message)
+                                                Cursor.Current = Cursors.Default
+                                                Exit Sub
                                             End Try
 
                                         End If
@@ -737,6 +743,7 @@ Partial Public Class Form1
                             End If
                         End If
                     Catch ex As Net.WebException
+                    Catch ex As XmlException
                     End Try
 
                 Else
@@ -992,7 +999,7 @@ Partial Public Class Form1
                 Catch ex As Net.WebException
                     ' Network failures in comment-list mode are only written to the trace log.
                     Trace.WriteLine(Date.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + "err:" + ex.Message)
-
+                Catch ex As XmlException
                 End Try
             End If
 
