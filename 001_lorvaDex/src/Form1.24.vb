@@ -67,8 +67,8 @@ Partial Public Class Form1
         End If
 
         Dim [cType] As String
-        ' These arrays hold indexes 0 to 100, one entry per telnoNor_eKit element in document
-        ' order. The same index is used for g_pdffiles and g_titles.
+        ' These arrays hold one entry per telnoNor_eKit element in document order, from index 0;
+        ' they grow past 100 as needed. The same index is used for g_pdffiles and g_titles.
         Dim filename(100) As String
         Dim degault_file(100) As String
         Dim zip_file(100) As String
@@ -126,8 +126,8 @@ Partial Public Class Form1
                 Return False
 
             End If
-            Dim sr As New System.IO.StreamReader(tempfile & "unzip\" & g_courseid & ".xml", System.Text.Encoding.UTF8)
-            Dim xr As XmlReader = XmlReader.Create(sr)
+            Using sr As New System.IO.StreamReader(tempfile & "unzip\" & g_courseid & ".xml", System.Text.Encoding.UTF8)
+            Using xr As XmlReader = XmlReader.Create(sr)
             Do While (xr.Read())
                 If xr.NodeType = System.Xml.XmlNodeType.Element Then
                     ' ノードタイプが要素だったら
@@ -140,14 +140,13 @@ Partial Public Class Form1
                         xr.ReadAttributeValue()
                         g_pdffiles.Add(xr.GetAttribute("file"))
                         g_titles.Add(xr.GetAttribute("name"))
+                        If loop1 > UBound(zip_file) Then ReDim Preserve degault_file(loop1), zip_file(loop1)
                         If xr.GetAttribute("default") IsNot Nothing Then
                             degault_file(loop1) = xr.GetAttribute("default")
                         End If
                         If xr.GetAttribute("zip") IsNot Nothing Then
                             zip_file(loop1) = xr.GetAttribute("zip")
                         End If
-                        ' A 102nd eKit element would index past the arrays, and the outer Catch
-                        ' would report it as a package error.
                         loop1 += 1
                     End If
                     If xr.Name = "telnoNor_vLab" Then
@@ -176,7 +175,8 @@ Partial Public Class Form1
                 End If
 
             Loop
-            sr.Close()
+            End Using
+            End Using
             If g_pdffiles.Count = 0 Then
                 MsgBox(My.Resources.MSG_NOEKIT, MsgBoxStyle.OkOnly, oTitle)
 
@@ -292,6 +292,7 @@ Partial Public Class Form1
                     ' There is no separator before "course.tmp", so this file sits next to the
                     ' user folder in the temp path, not inside it.
                     sw = New StreamReader(tp & UserB64 & "course.tmp", System.Text.Encoding.UTF8)
+                    Try
 
                     ' The file list from the course XML is replaced by the list recorded in
                     ' course.tmp.
@@ -303,9 +304,9 @@ Partial Public Class Form1
                         Dim sdata() As String
 
                         strbuff = sw.ReadLine()
-                        ' Each line holds "temp file,pdf name,title". Every comma splits, so a
-                        ' title containing a comma is cut at that comma.
-                        sdata = strbuff.Split(","c)
+                        ' Each line holds "temp file,pdf name,title". The split stops at the
+                        ' title, so a title containing a comma is kept whole.
+                        sdata = strbuff.Split(New Char() {","c}, 3)
 
                         g_tempfiles.Add(sdata(0))
                         g_pdffiles.Add(sdata(1))
@@ -406,6 +407,9 @@ Partial Public Class Form1
                         enableDocumentWindow(annotation)
 
                     Loop
+                    Finally
+                        sw.Close()
+                    End Try
                     d_load.Close()
                     d_load.Dispose()
 
@@ -426,6 +430,7 @@ Partial Public Class Form1
             '*** -----------------------------------------------------
 
             Dim sw2 As New StreamWriter(tp & UserB64 & "course.tmp", False, System.Text.Encoding.UTF8)
+            Try
 
             Dim activetab_id As Integer = -1
             Dim pdf_file_url As String
@@ -476,7 +481,9 @@ Partial Public Class Form1
             d_load.Close()
             d_load.Dispose()
 
-            sw2.Close()
+            Finally
+                sw2.Close()
+            End Try
 
             ProgressBarItem1.Visible = False
         Catch ex As Exception
