@@ -51,7 +51,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Signs the user in and loads the course or room list. It returns False when sign-in fails or
-    ''' a dialog is cancelled. Once the listing request starts, any exception is caught and True is
+    ''' a dialog is cancelled. Once the listing request starts, any exception is caught and False is
     ''' returned.
     ''' </summary>
     Private Function Download_Login() As Boolean
@@ -59,7 +59,7 @@ Partial Public Class Form1
         Dim s As System.IO.Stream
         Dim sr As System.IO.StreamReader
         Dim xmlRdr As System.Xml.XmlReader
-        Dim Frm As Dialog1 = New Dialog1()
+        Using Frm As Dialog1 = New Dialog1()
         Frm.frmForm1 = Me
         Dim room_id As String = ""
         If Not viewerlogo Is Nothing Then
@@ -310,7 +310,7 @@ Partial Public Class Form1
                 Dim rm_id(101) As String
                 Dim rm_select(101) As Boolean
 
-                Dim dlg As DialogCourse = New DialogCourse()
+                Using dlg As DialogCourse = New DialogCourse()
                 dlg.frmForm1 = Me
                 Dim url1 As String = server_URL + "/restroom.php"
                 Dim ReqParam As New System.Collections.Specialized.NameValueCollection()
@@ -458,12 +458,14 @@ Partial Public Class Form1
                 dlg.tbl_coursestart = Nothing
                 dlg.tbl_courseend = Nothing
                 dlg.tbl_provider = Nothing
+                End Using
             End If
             Frm.Dispose()
 
         Catch ex As Exception
-
+            Return False
         End Try
+        End Using
         Return True
     End Function
 
