@@ -620,6 +620,48 @@ Public Class ServerJobTests
     <Fact>
     Public Sub RoomCourseDownloads()
         Host.Run(GetType(ServerJobTests), NameOf(RoomCourseDownloadsBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}})
+        Host.Run(GetType(ServerJobTests), NameOf(StaleCacheRenewedBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}, {"localcash", "1"}})
+        Host.Run(GetType(ServerJobTests), NameOf(LocalCopiesOpenBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}, {"localpdf_path", "localpdf"}})
+    End Sub
+
+    ' With a cache kept one day, copies cached ten days ago (a plain and a zipped one) are fetched again and the cache renewed.
+    Public Shared Sub StaleCacheRenewedBody_Prepare(key As RegistryKey)
+        Dim d = Path.Combine(Host.Work, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Guest Ito"))), old = Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C002", "agenda.pdf")
+        Directory.CreateDirectory(d)
+        File.Copy(old, Path.Combine(d, "intro.cash"))
+        Using z = IO.Compression.ZipFile.Open(Path.Combine(d, "slides.zcash"), IO.Compression.ZipArchiveMode.Create)
+            IO.Compression.ZipFileExtensions.CreateEntryFromFile(z, old, "slides.pdf")
+        End Using
+        For Each c In Directory.GetFiles(d)
+            File.SetLastWriteTime(c, Now.AddDays(-10))
+        Next
+        Host.OnDialog = Sub(x)
+                            If TypeOf x Is lorvaDex.Dialog1 AndAlso Not busy.Contains(x) Then CType(x, lorvaDex.Dialog1).TextBox_Name.Text = "Guest Ito"
+                            SignIn(x, "student1")
+                        End Sub
+    End Sub
+
+    ' With a local PDF folder (relative to the working folder) whose copies are newer than the server's, the copies open, the zipped one too.
+    Public Shared Sub LocalCopiesOpenBody_Prepare(key As RegistryKey)
+        Directory.CreateDirectory(Path.Combine(Host.Work, "localpdf"))
+        For Each pdf In {"intro.pdf", "slides.pdf"}
+            File.Copy(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", pdf), Path.Combine(Host.Work, "localpdf", pdf))
+        Next
+        RoomCourseDownloadsBody_Prepare(key)
+    End Sub
+
+    Public Shared Sub LocalCopiesOpenBody(f As lorvaDex.Form1)
+        Assert.Equal({"Introduction", "Slides"}, f.MdiChildren.Select(Function(c) c.Text).OrderBy(Function(t) t).ToArray())
+        Assert.All(f.MdiChildren.OfType(Of lorvaDex.FormDocument), Sub(c) Assert.Equal(File.ReadAllBytes(Path.Combine(Host.Work, "localpdf", c.PdfFileName)), File.ReadAllBytes(c.FileName)))
+    End Sub
+
+    Public Shared Sub StaleCacheRenewedBody(f As lorvaDex.Form1)
+        Dim docs = Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001")
+        Assert.Equal({"intro.pdf", "slides.pdf"}, f.MdiChildren.OfType(Of lorvaDex.FormDocument).Select(Function(c) c.PdfFileName).OrderBy(Function(n) n).ToArray())
+        For Each doc In f.MdiChildren.OfType(Of lorvaDex.FormDocument)()
+            Assert.Equal(File.ReadAllBytes(Path.Combine(docs, doc.PdfFileName)), File.ReadAllBytes(doc.FileName))
+        Next
+        Assert.Equal(File.ReadAllBytes(Path.Combine(docs, "intro.pdf")), File.ReadAllBytes(Path.Combine(Path.GetTempPath(), f.username_64, "intro.cash")))
     End Sub
 
     Public Shared Sub RoomCourseDownloadsBody_Prepare(key As RegistryKey)

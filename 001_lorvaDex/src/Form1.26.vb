@@ -66,12 +66,14 @@ Partial Public Class Form1
             response = request.GetResponse
             responseStream = response.GetResponseStream
             reader = System.Xml.XmlReader.Create(responseStream)
+            Try
             Do While (reader.Read())
                 If reader.NodeType = Xml.XmlNodeType.Element Then
                     If reader.Name = "telnoNor_eKit" AndAlso StaysInFolder(temp_path, reader.GetAttribute("file")) Then
                         reader.ReadAttributeValue()
                         g_pdffiles.Add(reader.GetAttribute("file"))
                         g_titles.Add(reader.GetAttribute("name"))
+                        If fileidx > UBound(urls) Then ReDim Preserve urls(fileidx), defaultview(fileidx)
                         If reader.GetAttribute("default") IsNot Nothing Then defaultview(fileidx) = reader.GetAttribute("default")
                         If reader.GetAttribute("zip") IsNot Nothing Then
                             urls(fileidx) = reader.GetAttribute("zip")
@@ -104,7 +106,15 @@ Partial Public Class Form1
                     End If
                 End If
             Loop
-            responseStream.Close()
+            Catch ex As XmlException
+                MsgBox(My.Resources.MSG_ERR_EKITSERVER1 + " msg:" + ex.Message, MsgBoxStyle.OkOnly, oTitle)
+                ProgressBarItem1.Visible = False ' システムトレイにProgress非表示
+                Return False
+            Finally
+                reader.Close()
+                responseStream.Close()
+                response.Close()
+            End Try
 
             If g_pdffiles.Count = 0 Then
 
@@ -164,7 +174,7 @@ Partial Public Class Form1
                     Dim aryLine As String()
                     Do While sr.Peek() > -1
                         strFileName = sr.ReadLine()
-                        aryLine = strFileName.Split(",")
+                        aryLine = strFileName.Split(New Char() {","c}, 3)
                         g_tempfiles.Add(aryLine(0))
                         g_pdffiles.Add(aryLine(1))
                         g_filename = aryLine(0)
@@ -502,7 +512,7 @@ Partial Public Class Form1
                         Dim lastupd As Date
 
                         lastupd = System.IO.File.GetLastWriteTime(cashFilename)
-                        If DateDiff(DateInterval.Day, Now, lastupd) <= CInt(localcash) Then
+                        If DateDiff(DateInterval.Day, lastupd, Now) <= CInt(localcash) Then
                             blnDownload = False
                             If Path.GetExtension(cashFilename) = ".cash" Then
                                 FileCopy(cashFilename, tmpfname)
@@ -591,6 +601,7 @@ Partial Public Class Form1
                             FileCopy(tmpfname, g_localpdf + "\" & g_pdffiles(idx))
                             System.IO.File.SetLastWriteTime(g_localpdf + "\" & g_pdffiles(idx), DateTime.Parse(lastupd))
                         Else
+                            tmpfname = System.IO.Path.ChangeExtension(tmpfname, ".tmp")
                             FileCopy(g_localpdf + "\" & g_pdffiles(idx), tmpfname)
                             file_attr = IO.File.GetAttributes(tmpfname)
                             IO.File.SetAttributes(tmpfname, file_attr Or IO.FileAttributes.Hidden Or IO.FileAttributes.NotContentIndexed Or IO.FileAttributes.System)
@@ -982,6 +993,11 @@ Partial Public Class Form1
             Else
                 MsgBox(My.Resources.MSG_ERR_EKITSERVER1 + " err:" + CStr(CInt(ex.Status)) + " msg:" + ex.Message, MsgBoxStyle.OkOnly, oTitle)
             End If
+            ProgressBarItem1.Visible = False ' システムトレイにProgress非表示
+            Return False
+        Finally
+            If sw1 IsNot Nothing Then sw1.Close()
+            If DownloadScreen1 IsNot Nothing AndAlso Not DownloadScreen1.IsDisposed Then DownloadScreen1.Close()
         End Try
 
         If start_idx = -1 Then
