@@ -23,9 +23,10 @@ Partial Public Class Form1
         Dim module_name As String = System.IO.Path.GetFileName(System.Windows.Forms.Application.ExecutablePath)
 
 
+        Dim response As HttpWebResponse = Nothing
         Try
             Dim request As HttpWebRequest = CType(WebRequest.Create(url & "version.xml"), HttpWebRequest)
-            Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
+            response = CType(request.GetResponse(), HttpWebResponse)
             Dim reader As XmlReader
 
             Dim xmlStream As Stream = response.GetResponseStream()
@@ -54,6 +55,8 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
 
+        Finally
+            If response IsNot Nothing Then response.Close()
         End Try
         Return us
     End Function
@@ -76,33 +79,44 @@ Partial Public Class Form1
             AddressOf ReadCallback, responseStream)
         Catch wex As WebException
             MsgBox(My.Resources.MSG_HTTP_FILETRANSFER_ERR & wex.Status, vbOKOnly, oTitle)
+            responseData_filename = Nothing
+            responseWait = False
         End Try
     End Sub
     Private Shared Sub ReadCallback(ByVal ar As IAsyncResult)
         Dim responseStream As Stream = CType(ar.AsyncState, Stream)
-        Dim bytesRead As Integer = responseStream.EndRead(ar)
-        If bytesRead > 0 Then
-            requestData.Write(bufferData, 0, bytesRead)
-            responseSize += bytesRead
-            Dim asynchronousResult As IAsyncResult = responseStream.BeginRead(bufferData, 0, bufferData.Length(),
-            AddressOf ReadCallback, responseStream)
-        Else
+        Try
+            Dim bytesRead As Integer = responseStream.EndRead(ar)
+            If bytesRead > 0 Then
+                requestData.Write(bufferData, 0, bytesRead)
+                responseSize += bytesRead
+                Dim asynchronousResult As IAsyncResult = responseStream.BeginRead(bufferData, 0, bufferData.Length(),
+                AddressOf ReadCallback, responseStream)
+            Else
 
+                responseStream.Close()
+
+                ' Write the data to a file.
+                Dim fs As FileStream = _
+                   New FileStream(responseData_filename, FileMode.Create, FileAccess.Write)
+                Try
+                    requestData.WriteTo(fs)
+                Finally
+                    fs.Close()
+                End Try
+                requestData.Close()
+                requestData.Dispose()
+                bufferData = Nothing
+                requestData = Nothing
+                System.GC.Collect()
+                responseWait = False
+                System.GC.Collect()
+            End If
+        Catch ex As Exception
             responseStream.Close()
-
-            ' Write the data to a file.
-            Dim fs As FileStream = _
-               New FileStream(responseData_filename, FileMode.Create, FileAccess.Write)
-            requestData.WriteTo(fs)
-            fs.Close()
-            requestData.Close()
-            requestData.Dispose()
-            bufferData = Nothing
-            requestData = Nothing
-            System.GC.Collect()
+            responseData_filename = Nothing
             responseWait = False
-            System.GC.Collect()
-        End If
+        End Try
     End Sub
     Private Function Download_PDF(ByVal url_pdf As String, ByVal pdf_fileName As String, ByVal base_pdf_name As String) As Boolean
         Dim zip As ZipArchive
@@ -123,6 +137,7 @@ Partial Public Class Form1
                 Application.DoEvents()
                 System.Threading.Thread.Sleep(100)
             End While
+            If responseData_filename Is Nothing Then Return False
             ProgressBarItem1.Value = responseLength
             Application.DoEvents()
             If pdf_fileName.IndexOf(".zip") > 0 Then
@@ -139,6 +154,7 @@ Partial Public Class Form1
                 zip.CopyFilesTo(m_events, "Extracting", destinationFolder, True, True, New NameFilter("*.*"))
 
                 If localcash <> "" Then
+                    If File.Exists(base_pdf_name) Then File.Delete(base_pdf_name)
                     Rename(pdf_fileName, base_pdf_name)
                 Else
                     File.Delete(pdf_fileName)
@@ -179,13 +195,16 @@ Partial Public Class Form1
         Dim fsdecr As New System.IO.FileStream(outFileName, IO.FileMode.Create, IO.FileAccess.Write)
         ReDim buffer(255)
         Dim read As Integer = 0
-        Do
-            read = cyptostreamDe.Read(buffer, 0, buffer.Length)
-            If read > 0 Then fsdecr.Write(buffer, 0, read)
-        Loop Until read <= 0
-        cyptostreamDe.Close()
-        fsread.Close()
-        fsdecr.Close()
+        Try
+            Do
+                read = cyptostreamDe.Read(buffer, 0, buffer.Length)
+                If read > 0 Then fsdecr.Write(buffer, 0, read)
+            Loop Until read <= 0
+        Finally
+            fsdecr.Close()
+            fsread.Close()
+            cyptostreamDe.Close()
+        End Try
     End Sub
 #End Region
     Private Sub ButtonItem_ViewNote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem_ViewNote.Click, ButtonItem_ViewNote2.Click
@@ -415,7 +434,7 @@ Partial Public Class Form1
                 ButtonItem_Save_Click(ButtonItem_QuickSaveAll, Nothing)
             End If
         Next
-        activeForm.Activate()
+        If activeForm IsNot Nothing Then activeForm.Activate()
         LabelItem_Status.Text = My.Resources.STATUS_ALLSAVE
     End Sub
 
