@@ -254,6 +254,7 @@ Partial Public Class Form1
                 p_log.frmForm1 = Me
 
                 If p_log.ShowDialog(CType(Me, Windows.Forms.IWin32Window)) = Windows.Forms.DialogResult.Cancel Then
+                    p_log.Dispose()
                     Exit Sub
                 End If
 
@@ -430,6 +431,7 @@ Partial Public Class Form1
             Dim p_Log As DialogLogin
             p_Log = newLoginForm()
             If p_Log.ShowDialog(CType(Me, Windows.Forms.IWin32Window)) = Windows.Forms.DialogResult.Cancel Then
+                p_Log.Dispose()
                 Exit Sub
             End If
 
@@ -559,6 +561,7 @@ Partial Public Class Form1
                             Dim def As Integer = 0
                             g_pdffiles.Clear()
                             g_tempfiles.Clear()
+                            Try
                             Do While (reader.Read())
                                 If reader.NodeType = XmlNodeType.Element Then
                                     If reader.Name = "telnoNor_eKit" Then
@@ -589,7 +592,9 @@ Partial Public Class Form1
                                     End If
                                 End If
                             Loop
-                            reader.Close()
+                            Finally
+                                reader.Close()
+                            End Try
 
                             TabStrip1.SelectedTabIndex = def
                             If Not g_cashe Then
@@ -612,6 +617,8 @@ Partial Public Class Form1
 
             End If
         Catch e1 As WebException
+
+        Catch e2 As XmlException
 
         End Try
     End Sub
