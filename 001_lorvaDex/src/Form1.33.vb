@@ -60,6 +60,7 @@ Partial Public Class Form1
             txt = HTTPSend_PostData(Url, ReqPars, -1)
             ' When no text comes back, the dialog is not opened and nothing is shown.
             If (txt Is Nothing) Then
+                dlg.Dispose()
                 Return
             End If
             xmlDoc.InnerXml = txt
@@ -111,12 +112,14 @@ Partial Public Class Form1
             ' A non-numeric price from CInt or malformed XML in the response ends up here, so the
             ' dialog is not opened.
             MsgBox(My.Resources.MSG_ERR_SERVER1 & " msg=" & ex.Message, MsgBoxStyle.OkOnly, Me.oTitle)
+            dlg.Dispose()
             Return
         End Try
         ' A server Message stops the dialog unless g_debug is set. In debug the message is ignored
         ' and the dialog opens.
         If (Not msg = "") And (g_debug = False) Then
             MsgBox(msg, MsgBoxStyle.OkOnly, Me.oTitle)
+            dlg.Dispose()
             Return
         End If
 
@@ -181,6 +184,7 @@ Partial Public Class Form1
             dlg.ButtonX1.Enabled = False
         End If
         dlg.ShowDialog(Me)
+        dlg.Dispose()
 
     End Sub
 
