@@ -108,6 +108,7 @@ Partial Public Class Form1
             Dim logindialog As New DialogLogin
             logindialog.frmForm1 = Me
             If logindialog.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then ' ログイン出来たかどうか？
+                logindialog.Dispose()
                 Exit Sub
             Else
                 'ログイン出来たけど　値が入ってない場合？
@@ -190,7 +191,7 @@ Partial Public Class Form1
 
 
             If array_CourseID.Count > 0 Then
-                Dim clist As New FormServerList
+                Using clist As New FormServerList
                 clist.frmForm1 = Me
                 clist.Panel1.Visible = True
                 clist.ListViewEx1.Top = 30
@@ -303,6 +304,8 @@ Partial Public Class Form1
                             End If
                         Catch exWeb As WebException
                             MsgBox(exWeb.Message)
+                            Me.Cursor = System.Windows.Forms.Cursors.Default
+                            Exit Sub
                         End Try
                         Application.DoEvents()
 
@@ -389,6 +392,7 @@ Partial Public Class Form1
                             cash = g_pdffiles.Count
                         End If
 
+                        Try
                         While reader3.Read()
                             Select Case reader3.NodeType
                                 Case XmlNodeType.Element
@@ -401,7 +405,7 @@ Partial Public Class Form1
 
                                         g_pdffiles.Add(reader3.GetAttribute("file"))
                                         g_titles.Add(reader3.GetAttribute("name"))
-
+                                        If counter + cash > UBound(zips) Then ReDim Preserve defaults(counter + cash), zips(counter + cash)
 
                                         If (reader3.GetAttribute("default")) IsNot Nothing Then
                                             defaults(counter + cash) = reader3.GetAttribute("default")
@@ -418,8 +422,9 @@ Partial Public Class Form1
 
                             End Select
                         End While
-
-                        responseStream.Close()
+                        Finally
+                            responseStream.Close()
+                        End Try
 
                         Dim TempPath As String = System.IO.Path.GetTempPath()
                         Dim digestData As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(g_username))
@@ -505,6 +510,7 @@ Partial Public Class Form1
                                 Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + " 関連参照のPDFのダウンロード開始 " + filename_)
                                 If Download_PDF(pdf_url, filename_, fullPathCash) = False Then
                                     Me.Close()
+                                    Exit For
                                 End If
 
                                 Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + " 関連参照のPDFのダウンロード終了 " + filename_)
@@ -529,6 +535,7 @@ Partial Public Class Form1
                     End If
 
                 End If
+                End Using
             Else
                 If array_Message.Count > 0 Then
                     Dim str As String = CStr(array_Message(0))
@@ -537,6 +544,9 @@ Partial Public Class Form1
 
             End If
         Catch ex As WebException
+            MsgBox(ex.Message)
+        Catch ex As XmlException
+            MsgBox(ex.Message)
         End Try
 
         Me.Cursor = System.Windows.Forms.Cursors.Default
