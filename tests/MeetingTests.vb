@@ -183,6 +183,20 @@ Public Class MeetingTests
         Assert.EndsWith("C001_whitepage.pdf", f.GetFormDocument().FileName)
         Assert.Equal(1, f.GetFormDocument().PdfDocument1.PageCount)
         Assert.Equal("", Queue(f, "S001"))
+        ' A board of more than 101 pages, opened from its file, gets one more page as well.
+        Dim board = f.GetFormDocument().FileName, big As New O2S.Components.PDF4NET.PDFDocument()
+        f.GetFormDocument().Close()
+        For i = 1 To 102
+            big.AddPage()
+        Next
+        big.Save(board)
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then Choose(d, board) Else d.DialogResult = DialogResult.No
+                        End Sub
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        f.ButtonItem_NewWhitePage.RaiseClick()
+        Assert.Equal(103, f.GetFormDocument().PdfDocument1.PageCount)
     End Sub
 
     <Fact>

@@ -50,11 +50,12 @@ Partial Public Class Form1
         For Each ChildForm As Form In Me.MdiChildren
             If ChildForm.Text = default_title Then
                 ' The existing annotations are copied out before PdfDocument1 is closed, then
-                ' re-added by page index after the file is reopened. The table holds pages 0 to
-                ' 100 with up to 1001 annotations each, so a larger document overruns it.
-                Dim AnnotationCount() As Integer, all_annotation(100, 1000) As PDFAnnotation, old_pdfpagecount As Integer
-                ReDim AnnotationCount(100)
+                ' re-added by page index after the file is reopened. The table holds one row per
+                ' page with up to 1001 annotations each, so more annotations on a page overrun it.
+                Dim AnnotationCount() As Integer, all_annotation(,) As PDFAnnotation, old_pdfpagecount As Integer
                 old_pdfpagecount = CType(ChildForm, FormDocument).PdfDocument1.PageCount
+                ReDim AnnotationCount(old_pdfpagecount)
+                ReDim all_annotation(old_pdfpagecount, 1000)
                 For c = 0 To CType(ChildForm, FormDocument).PdfDocument1.PageCount - 1
                     AnnotationCount(c) = CType(ChildForm, FormDocument).PdfDocument1.Pages(c).Annotations.Count
                     For a = 0 To CType(ChildForm, FormDocument).PdfDocument1.Pages(c).Annotations.Count - 1
@@ -375,6 +376,7 @@ Partial Public Class Form1
             End If
             SetData(1, html_reply)
         Catch ex
+            MsgBox(My.Resources.MSG_OABOARD, , oTitle)
         End Try
     End Sub
 
