@@ -92,7 +92,7 @@ Partial Public Class Form1
 
                     ' A type with no branch above, such as Squiggly, leaves the stream empty, so
                     ' its img tag gets empty base64 data.
-                    buf = stream.GetBuffer
+                    buf = stream.ToArray
                     b64str = System.Convert.ToBase64String(buf)
                     stream.Close()
 
@@ -190,6 +190,8 @@ Partial Public Class Form1
         Dim encoding As System.Text.Encoding = System.Text.Encoding.GetEncoding("UTF-8")
         ' The boundary must be identical in the Content-Type header and in every part delimiter.
         Dim boundary As String = Environment.TickCount.ToString()
+        Dim stream As System.IO.FileStream = Nothing
+        Dim requestStream As System.IO.Stream = Nothing
 
         ' An unset or empty relay URL is reported to the user and yields "". Callers treat "" as
         ' failure, and every error path below returns it as well.
@@ -234,7 +236,7 @@ Partial Public Class Form1
             formData = vbCrLf & "--" & boundary & "--" & vbCrLf
             Dim formFooter As Byte() = encoding.GetBytes(formData)
 
-            Dim stream As New System.IO.FileStream(p_filename,
+            stream = New System.IO.FileStream(p_filename,
                     System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
             ' ContentLength must equal the exact byte count written: header part, file body,
@@ -242,7 +244,7 @@ Partial Public Class Form1
             ' must be set before GetRequestStream.
             req.ContentLength = formBuf.Length + formFooter.Length + stream.Length
 
-            Dim requestStream As System.IO.Stream = req.GetRequestStream
+            requestStream = req.GetRequestStream
 
             requestStream.Write(formBuf, 0, formBuf.Length)
             ' A VB array bound is the upper index, so this buffer holds 4097 bytes.
@@ -275,9 +277,16 @@ Partial Public Class Form1
 
             ' Reaching this line means the upload succeeded. The returned URL is the relay address
             ' plus room and file name.
-            Dim down_url As String = Me.serverRelayURL & "/getfile.php?room=" & Me.my_room & "&file=" & System.IO.Path.GetFileName(p_filename)
+            Dim down_url As String = Me.serverRelayURL & "/getfile.php?room=" & Me.my_room & "&file=" & System.Uri.EscapeDataString(System.IO.Path.GetFileName(p_filename))
             Return down_url
         Catch ex As Exception
+            If stream IsNot Nothing Then stream.Close()
+            If requestStream IsNot Nothing Then
+                Try
+                    requestStream.Close()
+                Catch
+                End Try
+            End If
             MsgBox(My.Resources.MSG_FILEATT_SEND_ERR & ex.Message, MsgBoxStyle.OkOnly, Me.oTitle)
             Return ""
 
