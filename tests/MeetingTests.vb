@@ -450,6 +450,17 @@ Public Class MeetingTests
     Public Shared Sub SelfTestBody(f As Form1)
         Dim pdf = Path.Combine(Host.Work, "eKitPath", "quiz.pdf")
         File.Copy(Path.Combine(Host.Root, "tests", "data", "quiz.pdf"), pdf)
+        ' A quiz XML that declares its document type (here in place of the XML declaration, same length) is read as well.
+        Dim dtd = Path.Combine(Host.Work, "eKitPath", "dtd.pdf"), latin = Text.Encoding.GetEncoding(28591)
+        File.WriteAllBytes(dtd, latin.GetBytes(latin.GetString(File.ReadAllBytes(pdf)).Replace("<?xml version=""1.0"" encoding=""utf-8""?>", "<!DOCTYPE questestinterop" & Space(12) & ">")))
+        Host.OnDialog = Sub(d)
+                            If d.GetType().Name = "DialogForm" Then Choose(d, dtd) Else d.DialogResult = DialogResult.No
+                        End Sub
+        f.ButtonItem_New.RaiseClick()
+        Host.Pump(300)
+        f.ButtonItem_Right.RaiseClick()
+        Assert.Equal(1, f.GetFormDocument().exam_cnt(2))
+        f.GetFormDocument().Close()
         Dim rows As New List(Of String)
         Dim seen As New HashSet(Of Form)
         ' The first time the right answer (b), on the retake the wrong one (a).

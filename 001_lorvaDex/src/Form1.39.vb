@@ -58,7 +58,7 @@ Partial Public Class Form1
                         Dim dataBuffer As String = strmReader.ReadToEnd()
                         Dim settings As New XmlReaderSettings()
                         settings.DtdProcessing = DtdProcessing.Ignore
-                        Dim reader = XmlReader.Create(New System.IO.StringReader(dataBuffer))
+                        Dim reader = XmlReader.Create(New System.IO.StringReader(dataBuffer), settings)
                         Dim isXMLExamSelect As Boolean = False
                         Dim isXMLExamAnswer As Boolean = False
                         reader.Read()         'Read the start of the document
@@ -125,7 +125,7 @@ Partial Public Class Form1
 
 
             If System.IO.File.Exists(g_ekitpath & "\" & newForm.PdfFileName + ".history.log") Then
-                Dim reader As New System.IO.StreamReader(g_ekitpath & "\" & newForm.PdfFileName + ".history.log", Encoding.GetEncoding("shift_jis"))
+                Using reader As New System.IO.StreamReader(g_ekitpath & "\" & newForm.PdfFileName + ".history.log", Encoding.GetEncoding("shift_jis"))
                 Do While reader.Peek() >= 0
                     Dim strBuffer As String = reader.ReadLine()
                     Dim output As String() = strBuffer.Split(New Char() {","c})
@@ -147,6 +147,7 @@ Partial Public Class Form1
                     Next
                 Loop
                 reader.Close()
+                End Using
             End If
         End If
 
