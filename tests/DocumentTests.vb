@@ -88,6 +88,14 @@ Public Class DocumentTests
         Host.OnDialog = Sub(d) d.DialogResult = If(TypeOf d Is lorvaDex.DialogLogin, DialogResult.Cancel, DialogResult.OK)
         f.ButtonItem_Save.RaiseClick()
         Assert.Contains("FileName=""dropped.pdf""", File.ReadAllText(Path.ChangeExtension(dropped, ".xml")))
+        ' A PDF whose extension is upper case opens when dropped, and again from the recent list.
+        Dim upper As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UPPER.PDF")
+        File.Copy(Copy("book.pdf"), upper, True)
+        Drop(f, upper)
+        Assert.Equal(upper, f.GetFormDocument().FileName)
+        f.ButtonItem_Close.RaiseClick()
+        f.ButtonItem_File1.RaiseClick()
+        Assert.Equal(upper, f.GetFormDocument().FileName)
     End Sub
 
     ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.
@@ -136,6 +144,10 @@ Public Class DocumentTests
                         End Sub
         f.ButtonItem_Open.RaiseClick()
         Assert.Single(shown)
+        Assert.Empty(f.MdiChildren)
+        ' Dropped on the window, a file that is not well-formed XML is passed over.
+        File.WriteAllText(other, "<root><item>")
+        Drop(f, other)
         Assert.Empty(f.MdiChildren)
         Dim xml As String = Path.Combine(Host.Work, "moved.xml")
         File.WriteAllText(xml, "<telnoNorView_View FileName=""moved.pdf"" CourseID="""" PageCount=""3""><telnoNorView_Page page=""3""><telnoNorView_Annotations /><telnoNorView_Notes>kept</telnoNorView_Notes></telnoNorView_Page></telnoNorView_View>")

@@ -179,8 +179,8 @@ Partial Public Class Form1
     Private Sub Form1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
         If (e.Data.GetDataPresent(DataFormats.FileDrop)) Then
             For Each filename As String In e.Data.GetData(DataFormats.FileDrop)
-                ' The extension check is case-sensitive, so ".PDF" files are not opened.
-                If Path.GetExtension(filename) = ".pdf" Then
+                ' The extension check ignores case, so ".PDF" files are opened too.
+                If String.Equals(Path.GetExtension(filename), ".pdf", StringComparison.OrdinalIgnoreCase) Then
                     ' ButtonItem_New_Click reads g_filename, g_pdf_filename and g_title. Each
                     ' dropped PDF overwrites them and is opened in turn.
                     g_filename = filename
@@ -197,6 +197,7 @@ Partial Public Class Form1
                     ' the file.
                     xmlDocument1.XmlResolver = Nothing
                     Dim xmlread As Boolean = False
+                    Try
                     While xmlDocument1.Read
                         If xmlDocument1.NodeType = XmlNodeType.Element Then
                             ' Only files that contain a telnoNorView_View element are opened.
@@ -208,7 +209,11 @@ Partial Public Class Form1
                             End If
                         End If
                     End While
-                    xmlDocument1.Close()
+                    Catch ex As XmlException
+                        xmlread = False
+                    Finally
+                        xmlDocument1.Close()
+                    End Try
                     If xmlread Then
                         g_xml_filename = filename
                         ButtonItem_Open_Click(Nothing, Nothing)
@@ -253,12 +258,17 @@ Partial Public Class Form1
             Dim datas As New System.Collections.Specialized.NameValueCollection()
 
             Dim status As String
+            Dim retrySend As Boolean
+            Do
+                retrySend = False
             Try
                 status = HTTPSend_PostData(url, datas, -1)
             Catch ex As Exception
                 Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + "err:" + ex.StackTrace)
                 Dim result As MsgBoxResult = MsgBox(String.Format(My.Resources.MSG_SENDERROR, ex.Message), MsgBoxStyle.RetryCancel, oTitle)
+                retrySend = (result = MsgBoxResult.Retry)
             End Try
+            Loop While retrySend
         End If
 
         'レジストリ操作
@@ -391,7 +401,7 @@ Partial Public Class Form1
             'Windows8,8.1,10であればPCの電源を切るボタンのクリックでWindowsKeyを起動
             Dim os As OperatingSystem = Environment.OSVersion
             If os.Platform = PlatformID.Win32NT Then
-                If os.Version.Major >= 6 AndAlso os.Version.Minor >= 2 Then
+                If os.Version.Major > 6 OrElse (os.Version.Major = 6 AndAlso os.Version.Minor >= 2) Then
                     ' Ctrl+Esc opens the Start menu instead of leaving the viewer on a blank
                     ' desktop.
                     System.Windows.Forms.SendKeys.Send("^{ESC}")
