@@ -925,6 +925,7 @@ Partial Public Class Form1
                     If frm1.ColorPicker_Color.SelectedColor <> Nothing Then
                         Dim brush2 As New SolidBrush(frm1.ColorPicker_Color.SelectedColor)
                         g.FillRectangle(brush2, 0, 0, bmpw, bmph)
+                        brush2.Dispose()
                     End If
 
                     If frm1.ComboBox_FontSize.Text <> "" Then
@@ -944,6 +945,8 @@ Partial Public Class Form1
                     g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                     g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
                     g.DrawString(frm1.TextBox_Contents.Text, TheFont, brush, rect)
+                    brush.Dispose()
+                    TheFont.Dispose()
 
                     ' The pen is as wide as the border and centred on the inset rectangle. With
                     ' border 4 the stroke covers pixels 2 to 6 from each edge, and a border of 0
@@ -956,6 +959,7 @@ Partial Public Class Form1
                         End If
                         p = New Pen(bcolor, CInt(frm1.TextBox_BorderWidth.Text))
                         g.DrawRectangle(p, CInt(frm1.TextBox_BorderWidth.Text), CInt(frm1.TextBox_BorderWidth.Text), bmpw - CInt(frm1.TextBox_BorderWidth.Text) * 2, bmph - CInt(frm1.TextBox_BorderWidth.Text) * 2)
+                        p.Dispose()
                     End If
                     tmpimg.Image = mybitmap
                     mybitmap.Dispose()
@@ -1387,7 +1391,7 @@ Partial Public Class Form1
                         Next
                     End If
                 Next
-                If b Or ButtonItem_recaction.Checked Then
+                If (b Or ButtonItem_recaction.Checked) AndAlso Not TheAnnotation.Action Is Nothing Then
                     messagestr = ""
                     messagestr = Common.setMessageString(messagestr, Common.EncodeBase64(TheAnnotation.Author))
                     messagestr = messagestr & Common.convertRECT2String(TheAnnotation.PDFRectangle)
@@ -1426,6 +1430,7 @@ Partial Public Class Form1
             TheAnnotation = annotation
             ' A fresh Form2 replaces the one created at the top, so frmForm1 has to be set again
             ' on it.
+            frm1.Dispose()
             frm1 = New Form2
             frm1.Type = O2S.Components.PDFView4NET.Annotations.PDFAnnotationType.FileAttachment
             frm1.frmForm1 = Me
