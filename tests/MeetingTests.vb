@@ -557,6 +557,27 @@ Public Class MeetingTests
         f.Timer3.Interval = 200
         Wait(Function() f.LabelItem_MeetingStatus.Text <> "")
         Assert.StartsWith(lorvaDex.My.Resources.Resources.TEXT_HAED_ELAPSE, f.LabelItem_MeetingStatus.Text)
+        ' A reply without the separator, such as an error text, is passed over and the polling goes on.
+        Using l As New Net.HttpListener()
+            l.Prefixes.Add("http://127.0.0.1:18650/")
+            l.Start()
+            Dim asked As Boolean = False
+            Task.Run(Sub()
+                         Do
+                             Dim c = l.GetContext()
+                             Dim b = Text.Encoding.UTF8.GetBytes("Service unavailable")
+                             c.Response.OutputStream.Write(b, 0, b.Length)
+                             c.Response.Close()
+                             asked = asked Or c.Request.Url.Query.Contains("mode=cost")
+                         Loop
+                     End Sub)
+            Dim url = f.server_URL
+            f.server_URL = "http://127.0.0.1:18650"
+            Wait(Function() asked)
+            f.server_URL = url
+        End Using
+        f.LabelItem_MeetingStatus.Text = ""
+        Wait(Function() f.LabelItem_MeetingStatus.Text <> "")
         Join(f, "S001")
         f.ButtonItem_UserList.RaiseClick()
         Dim list = Open(Of FormList)()

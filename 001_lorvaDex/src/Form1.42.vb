@@ -289,6 +289,7 @@ Partial Public Class Form1
         If colorx <> Drawing.Color.Empty Then
             Dim m_brush As Drawing.Brush = New SolidBrush(colorx)
             gx.FillRectangle(m_brush, 0, 0, nWidth, nHeight)
+            m_brush.Dispose()
         End If
 
         Dim text_size As Integer = 10
@@ -316,10 +317,12 @@ Partial Public Class Form1
             Dim drawPen As System.Drawing.Pen = New System.Drawing.Pen(borderColor, CInt(borderWidth))
 
             gx.DrawRectangle(drawPen, CInt(borderWidth), CInt(borderWidth), nWidth - (CInt(borderWidth) * 2), nHeight - (CInt(borderWidth) * 2))
+            drawPen.Dispose()
         End If
 
 
         drawFont.Dispose()
+        drawBrush.Dispose()
 
         appearance.Image = CType(image, System.Drawing.Bitmap)
         sAnnotation.Appearance = appearance
@@ -399,7 +402,9 @@ Partial Public Class Form1
 
             ' The reply must hold at least two fields split by '|'. For example "00:12:30|1500"
             ' shows elapsed 00:12:30 and cost 1500.
-            Me.LabelItem_MeetingStatus.Text = My.Resources.Resources.TEXT_HAED_ELAPSE & body(0) & " " & My.Resources.Resources.TEXT_HEAD_COST & My.Resources.Resources.TEXT_CURENCY & body(1)
+            If body.Length > 1 Then
+                Me.LabelItem_MeetingStatus.Text = My.Resources.Resources.TEXT_HAED_ELAPSE & body(0) & " " & My.Resources.Resources.TEXT_HEAD_COST & My.Resources.Resources.TEXT_CURENCY & body(1)
+            End If
 
             Timer3.Enabled = True
         End If
@@ -445,6 +450,9 @@ Partial Public Class Form1
 
             'バイナリファイルの読み込み 
             Dim myData() As Byte
+            Dim fstream As FileStream = Nothing
+            Dim requestStream As Stream = Nothing
+            Dim response As System.Net.HttpWebResponse = Nothing
 
             Try
 
@@ -504,13 +512,13 @@ Partial Public Class Form1
                 wsform = vbCrLf & "--" & boundary & "--" & vbCrLf
                 Dim endData() As Byte = encoding.GetBytes(wsform)
 
-                Dim fstream As New FileStream(fileName, FileMode.Open, FileAccess.Read)
+                fstream = New FileStream(fileName, FileMode.Open, FileAccess.Read)
 
                 ' HTTPヘッダのContent-Lengthを指定する 
                 request.ContentLength = myData.Length + endData.Length + fstream.Length
 
                 ' POSTデータの書き込み 
-                Dim requestStream As Stream = request.GetRequestStream()
+                requestStream = request.GetRequestStream()
 
                 'データの書き込み 
                 requestStream.Write(myData, 0, myData.Length)
@@ -551,7 +559,7 @@ Partial Public Class Form1
                 requestStream.Close()
 
                 ' POSTデータ送信、レスポンスを受信する 
-                Dim response As System.Net.HttpWebResponse = CType(request.GetResponse(), System.Net.HttpWebResponse)
+                response = CType(request.GetResponse(), System.Net.HttpWebResponse)
 
 
                 ' レスポンスデータの読み込み 
@@ -574,6 +582,14 @@ Partial Public Class Form1
                 End If
                 responseReader.Close()
             Catch ex As Exception
+                If fstream IsNot Nothing Then fstream.Close()
+                If requestStream IsNot Nothing Then
+                    Try
+                        requestStream.Close()
+                    Catch
+                    End Try
+                End If
+                If response IsNot Nothing Then response.Close()
                 MsgBox(My.Resources.Resources.MSG_PDFDailog_MSG19 & ex.Message)
 
             End Try
