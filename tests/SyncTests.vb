@@ -228,6 +228,11 @@ Public Class SyncTests
             WaitFor(Function() v.PageNumber = 1, "next page")
             send(other, "start,10,20,640,480,R1")
             WaitFor(Function() f.Bounds = New Rectangle(10, 20, 640, 480), "window placed")
+            ' Sync-off with no document window open still turns sync off.
+            v.FindForm().Close()
+            f.CheckBoxItem_Sync.Checked = True
+            send(other, "control-syncoff,R1,")
+            WaitFor(Function() Not f.CheckBoxItem_Sync.Checked, "sync off without a document")
         End Using
     End Sub
 

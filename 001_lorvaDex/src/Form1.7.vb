@@ -265,7 +265,7 @@ Partial Public Class Form1
                 If ss(2) <> "" And ss(2) <> g_group Then Exit Sub
                 LabelItem_Status.Text = My.Resources.STATUS_REMOTE_ACTION + ss(0)
                 Dim frm As Form = Me.ActiveMdiChild
-                If frm.Name = "FormDocument" Then
+                If Not frm Is Nothing AndAlso frm.Name = "FormDocument" Then
                     FormDoc = Me.ActiveMdiChild
                     If Not FormDoc Is Nothing Then
                         If FormDoc.FileName.EndsWith("_whiteshare.pdf") Then
@@ -398,11 +398,11 @@ Partial Public Class Form1
                     a = 0
                 End If
                 If Me.ComboBoxItem_AdminDisplay.SelectedIndex = 2 Then
-                    a = 1
+                    a = Math.Min(1, System.Windows.Forms.Screen.AllScreens.Length - 1)
                 End If
 
-                PostMsg.Left = (System.Windows.Forms.Screen.AllScreens(a).WorkingArea.Left + (System.Windows.Forms.Screen.AllScreens(a1).WorkingArea.Width / 2)) - (PostMsg.Width / 2)
-                PostMsg.Top = (System.Windows.Forms.Screen.AllScreens(a).WorkingArea.Top + (System.Windows.Forms.Screen.AllScreens(a1).WorkingArea.Height / 2)) - (PostMsg.Height / 2)
+                PostMsg.Left = (System.Windows.Forms.Screen.AllScreens(a).WorkingArea.Left + (System.Windows.Forms.Screen.AllScreens(a).WorkingArea.Width / 2)) - (PostMsg.Width / 2)
+                PostMsg.Top = (System.Windows.Forms.Screen.AllScreens(a).WorkingArea.Top + (System.Windows.Forms.Screen.AllScreens(a).WorkingArea.Height / 2)) - (PostMsg.Height / 2)
                 System.Windows.Forms.Application.DoEvents()
                 PostMsg.setPostMessage(msg, from, dt, title)
             End If
@@ -662,7 +662,9 @@ Partial Public Class Form1
                     requestFile.Headers.Add("Accept-Language", g_Locale)
                 End If
                 Dim myResponseFile As HttpWebResponse = requestFile.GetResponse
-                Dim imagefile As Image = Image.FromStream(myResponseFile.GetResponseStream)
+                Dim srcImage As Image = Image.FromStream(myResponseFile.GetResponseStream)
+                Dim imagefile As Image = New Bitmap(srcImage)
+                srcImage.Dispose()
                 myResponseFile.Close()
 
                 fileshow.PictureBox1.Height = fileshow.Height
