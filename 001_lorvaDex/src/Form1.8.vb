@@ -104,6 +104,7 @@ Partial Public Class Form1
         FormQResponse1.request_ip = str_val(i + 1)
 
         FormQResponse1.ShowDialog(Me)
+        FormQResponse1.Dispose()
     End Sub
 
     Private Sub Process_Pooling_Response(ByVal newForm As FormDocument, ByVal str_val() As String)
@@ -207,7 +208,7 @@ Partial Public Class Form1
             select_pos = 0
         End If
         If ComboBoxItem_AdminDisplay.SelectedIndex = 2 Then
-            select_pos = 1
+            select_pos = Math.Min(1, System.Windows.Forms.Screen.AllScreens.Length - 1)
         End If
 
         QGraph.Left = System.Windows.Forms.Screen.AllScreens(select_pos).WorkingArea.Left + System.Windows.Forms.Screen.AllScreens(select_pos).WorkingArea.Width / 2 - QGraph.Width / 2
