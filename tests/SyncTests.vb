@@ -429,6 +429,7 @@ Public Class SyncTests
             sent1 = sent1 Or ss(0) = "annotation-paint"
         Next
         Assert.Equal(12, annots.Count)
+        Assert.All(annots.OfType(Of O2S.Components.PDFView4NET.Annotations.PDFTextMarkupAnnotation)(), Sub(a) Assert.Equal(8, a.QuadPoints.Length))
         ' An image shown full screen (no sender in the program: the layout its receiver reads), here the teacher's picture.
         Dim picUrl = sent.First(Function(l) l.StartsWith("annotation-picture,")).Split(","c)(1).Split(ChrW(1))(19)
         Send(f, "annotation-showfile," & picUrl & ",R1,")

@@ -101,7 +101,7 @@ Partial Public Class Form1
         Dim textLine As PDFUnderlineAnnotation
 
         '0. 문서페이지 찾기
-        Dim quadPoint(8) As Double
+        Dim quadPoint(7) As Double
 
         newForm = change_ActiveDocuemnt(arra_val(16))
         If newForm Is Nothing Then
@@ -131,8 +131,8 @@ Partial Public Class Form1
 
         ' Quad points arrive as one field, separated by semicolons.
         Dim arri_val() As String = arra_val(6).Split(Microsoft.VisualBasic.ChrW(&H3B))
-        ' Dim quadPoint(8) gives nine slots, 0 to 8. At most nine values are copied, and any slot
-        ' without a value keeps 0, so "1;2;3;4;5;6;7;8" leaves slot 8 at 0.
+        ' Dim quadPoint(7) gives eight slots, 0 to 7. At most eight values are copied, and any slot
+        ' without a value keeps 0.
         For j = 0 To Math.Min(arri_val.Length, quadPoint.Length) - 1
             quadPoint(j) = CDbl(arri_val(j))
         Next
