@@ -543,7 +543,7 @@ Partial Public Class Form1
     ''' matches anything, and zero comes back when no window matches.
     ''' </summary>
     <DllImport("user32.dll", EntryPoint:="FindWindowEx", CharSet:=CharSet.Auto)>
-    Public Shared Function FindWindowEx(ByVal hWnd1 As Long, ByVal hWnd2 As Long, ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+    Public Shared Function FindWindowEx(ByVal hWnd1 As IntPtr, ByVal hWnd2 As IntPtr, ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
     End Function
 
     ''' <summary>
