@@ -115,7 +115,6 @@ Partial Public Class FormDocument
         If frmForm1.CheckBoxItem_Sync.Checked Then
             Exit Sub
         End If
-        AdvTree1.Nodes.Clear()
         If TextBox_Text.Text = "" Then
             MsgBox(My.Resources.MESSAGE_SEARCH_REQ, MsgBoxStyle.OkOnly, frmForm1.oTitle)
             TextBox_Text.Focus()
@@ -134,6 +133,7 @@ Partial Public Class FormDocument
             Exit Sub
         End If
         'Search Start
+        AdvTree1.Nodes.Clear()
         Button_Find.Text = My.Resources.TEXT_ABORT
         Button_Find.Tag = 1
         Dim currPage As Integer = PdfPageView1.PageNumber
@@ -289,13 +289,13 @@ Partial Public Class FormDocument
         If e.Delta < 0 Then
             ' The code treats ScrollPosition.Y as the negated offset and moves 17 units per wheel
             ' step. At Y = -34 the offset is 34, so down gives 51 and up gives 17.
-            PdfPageView1.ScrollPosition = New Point(0, 0 - PdfPageView1.ScrollPosition.Y + 17)
+            PdfPageView1.ScrollPosition = New Point(0 - PdfPageView1.ScrollPosition.X, 0 - PdfPageView1.ScrollPosition.Y + 17)
             PdfPageView1.Refresh()
         Else
             ' Scrolling up happens only if the new offset is not below 0, which keeps the view
             ' from passing the top.
             If 0 - PdfPageView1.ScrollPosition.Y - 17 >= 0 Then
-                PdfPageView1.ScrollPosition = New Point(0, 0 - PdfPageView1.ScrollPosition.Y - 17)
+                PdfPageView1.ScrollPosition = New Point(0 - PdfPageView1.ScrollPosition.X, 0 - PdfPageView1.ScrollPosition.Y - 17)
                 PdfPageView1.Refresh()
             End If
         End If
@@ -305,11 +305,11 @@ Partial Public Class FormDocument
 
     Private Sub FormDocument_MouseWheel(sender As Object, e As MouseEventArgs)
         If e.Delta < 0 Then
-            Me.PdfPageView1.ScrollPosition = New Point(0, 0 - PdfPageView1.ScrollPosition.Y + 17)
+            Me.PdfPageView1.ScrollPosition = New Point(0 - PdfPageView1.ScrollPosition.X, 0 - PdfPageView1.ScrollPosition.Y + 17)
             Me.PdfPageView1.Refresh()
         Else
             If 0 - PdfPageView1.ScrollPosition.Y - 17 >= 0 Then
-                Me.PdfPageView1.ScrollPosition = New Point(0, 0 - PdfPageView1.ScrollPosition.Y - 17)
+                Me.PdfPageView1.ScrollPosition = New Point(0 - PdfPageView1.ScrollPosition.X, 0 - PdfPageView1.ScrollPosition.Y - 17)
                 Me.PdfPageView1.Refresh()
             End If
         End If
