@@ -636,6 +636,10 @@ Public Class DocumentTests
         Assert.Equal({2}, doc.PdfPageThumbnailView1.SelectedPages)
         doc.RichTextBox1.Text = "mountain note"
         Assert.Equal({4, 6}, {marks(0).ImageIndex, marks(1).ImageIndex})
+        ' A bookmark that opens a web link takes no icon slot; the others keep theirs.
+        CType(marks(0).Tag, O2S.Components.PDFView4NET.PDFBookmark).Action = New O2S.Components.PDFView4NET.Actions.PDFUriAction("http://example.com/")
+        doc.BuildBookmarkIcon()
+        Assert.Equal({1, 2}, {doc.bookmark_count, doc.bookmark_info(0).page})
         doc.RichTextBox1.Select(0, 9)
         ' Mono's clipboard gives no data object while it is empty, which the menu's Opening does not expect.
         Clipboard.SetText("x")

@@ -34,10 +34,10 @@ Partial Public Class FormDocument
             If bookmark.Action Is Nothing Then
                 Continue For
             End If
-            ' Every bookmark action reaching this point is taken to be a go-to action; CType
-            ' throws for any other action type.
-            Dim pdfAction As PDFGoToAction = CType(bookmark.Action, PDFGoToAction)
-            Dim pdfGoto As PDFPageDestination = pdfAction.Destination
+            ' A bookmark whose action is not a go-to action, or has no page destination, is
+            ' skipped like a bookmark without an action.
+            Dim pdfAction As PDFGoToAction = TryCast(bookmark.Action, PDFGoToAction)
+            Dim pdfGoto As PDFPageDestination = If(pdfAction IsNot Nothing, pdfAction.Destination, Nothing)
             Dim j As Integer
             If pdfGoto Is Nothing Then
                 Continue For
@@ -80,9 +80,12 @@ Partial Public Class FormDocument
                     If sbookmark.Action Is Nothing Then
                         Continue For
                     End If
-                    Dim spdfAction As PDFGoToAction = CType(sbookmark.Action, PDFGoToAction)
+                    Dim spdfAction As PDFGoToAction = TryCast(sbookmark.Action, PDFGoToAction)
 
-                    Dim spdfGoto As PDFPageDestination = spdfAction.Destination
+                    Dim spdfGoto As PDFPageDestination = If(spdfAction IsNot Nothing, spdfAction.Destination, Nothing)
+                    If spdfGoto Is Nothing Then
+                        Continue For
+                    End If
                     bookmark_info(bm_count).page = -1
                     For k As Integer = 0 To PdfDocument1.Pages.Count - 1
                         If spdfGoto.Page.Equals(PdfDocument1.Pages.Item(k)) Then
@@ -113,9 +116,12 @@ Partial Public Class FormDocument
                             If ssbookmark.Action Is Nothing Then
                                 Continue For
                             End If
-                            Dim ssPdfAction As PDFGoToAction = CType(ssbookmark.Action, PDFGoToAction)
+                            Dim ssPdfAction As PDFGoToAction = TryCast(ssbookmark.Action, PDFGoToAction)
 
-                            Dim ssPdfGoto As PDFPageDestination = ssPdfAction.Destination
+                            Dim ssPdfGoto As PDFPageDestination = If(ssPdfAction IsNot Nothing, ssPdfAction.Destination, Nothing)
+                            If ssPdfGoto Is Nothing Then
+                                Continue For
+                            End If
                             bookmark_info(bm_count).page = -1
                             For m As Integer = 0 To PdfDocument1.Pages.Count - 1
                                 If ssPdfGoto.Page.Equals(PdfDocument1.Pages.Item(m)) Then
@@ -207,7 +213,7 @@ Partial Public Class FormDocument
         Else
             If PdfPageView1.WorkMode = UserInteractiveWorkMode.Selection Then
                 ' Edit is offered only for line tool annotations, in Selection and PDFTool modes.
-                If selected_annotation.Type = PDFAnnotationType.LineTool Then
+                If selected_annotation IsNot Nothing AndAlso selected_annotation.Type = PDFAnnotationType.LineTool Then
                     ToolStripMenuItem_Edit.Visible = True
                 Else
                     ToolStripMenuItem_Edit.Visible = False
@@ -219,7 +225,7 @@ Partial Public Class FormDocument
                 If (frmForm1.viewer_admin) Then
                     ToolStripMenuItem_SendTo.Visible = True
                     ToolStripMenuItem1.Visible = True
-                    If frmForm1.ipaduse = True Then
+                    If frmForm1.ipaduse = True AndAlso selected_annotation IsNot Nothing Then
                         If selected_annotation.Type = PDFAnnotationType.Link Then
                             ToolStripMenuItem_SendTo.Visible = False
                             ToolStripMenuItem1.Visible = False
@@ -233,7 +239,7 @@ Partial Public Class FormDocument
                             ToolStripMenuItem1.Visible = False
                         End If
                     End If
-                    If selected_annotation.Type = PDFAnnotationType.Pushpin Then
+                    If selected_annotation IsNot Nothing AndAlso selected_annotation.Type = PDFAnnotationType.Pushpin Then
                         ' A Pushpin annotation is taken to be a PDFStampAnnotation; the assignment
                         ' throws for any other class.
                         Dim stamp_annotation As PDFStampAnnotation = selected_annotation
@@ -248,7 +254,7 @@ Partial Public Class FormDocument
                 End If
                 ToolStripMenuItem_EditCopy.Visible = False
                 ' Preview is offered only for line tool annotations and only in Selection mode.
-                If selected_annotation.Type = PDFAnnotationType.LineTool Then
+                If selected_annotation IsNot Nothing AndAlso selected_annotation.Type = PDFAnnotationType.LineTool Then
                     ToolStripMenuItem_Preview.Visible = True
                 Else
                     ToolStripMenuItem_Preview.Visible = False
@@ -262,7 +268,7 @@ Partial Public Class FormDocument
                 If (frmForm1.viewer_admin) Then
                     ToolStripMenuItem_SendTo.Visible = True
                     ToolStripMenuItem1.Visible = True
-                    If frmForm1.ipaduse = True Then
+                    If frmForm1.ipaduse = True AndAlso selected_annotation IsNot Nothing Then
                         If selected_annotation.Type = PDFAnnotationType.Link Then
                             ToolStripMenuItem_SendTo.Visible = False
                             ToolStripMenuItem1.Visible = False
@@ -276,7 +282,7 @@ Partial Public Class FormDocument
                             ToolStripMenuItem1.Visible = False
                         End If
                     End If
-                    If selected_annotation.Type = PDFAnnotationType.Pushpin Then
+                    If selected_annotation IsNot Nothing AndAlso selected_annotation.Type = PDFAnnotationType.Pushpin Then
                         Dim stamp_annotation As PDFStampAnnotation = selected_annotation
                         If stamp_annotation.IconName = "VideoFile" Then
                             ToolStripMenuItem_SendTo.Visible = False
@@ -429,8 +435,10 @@ Partial Public Class FormDocument
             ' The boundary is the decimal tick count; it must not occur anywhere in the body.
             boundary = Environment.TickCount.ToString()
             Dim doc As Xml.XmlDocument = New Xml.XmlDocument
+            Dim req As HttpWebRequest = Nothing
+            Dim Fst As System.IO.FileStream = Nothing
             Try
-                Dim req As HttpWebRequest = System.Net.WebRequest.Create(url)
+                req = System.Net.WebRequest.Create(url)
                 If (frmForm1.g_ProxySetting = False) Then
                     req.Proxy = frmForm1.g_Proxy
                 Else
@@ -452,7 +460,7 @@ Partial Public Class FormDocument
                 Dim postDataStartBytes As Byte() = enc.GetBytes(postDataStart)
                 Dim postDataEnd As String = vbCrLf & "--" & boundary & "--" & vbCrLf
                 Dim postDataEndBytes As Byte() = enc.GetBytes(postDataEnd)
-                Dim Fst As System.IO.FileStream = New System.IO.FileStream(kfileName, System.IO.FileMode.Open, IO.FileAccess.Read)
+                Fst = New System.IO.FileStream(kfileName, System.IO.FileMode.Open, IO.FileAccess.Read)
                 ' ContentLength must equal the bytes written below: multipart header, file,
                 ' closing boundary. For example, a 180-byte header, a 6000-byte file and a 20-byte
                 ' trailer give 6200.
@@ -495,6 +503,12 @@ Partial Public Class FormDocument
             Catch ex As Exception
                 ' Any failure while uploading shows the error and returns before anything is
                 ' broadcast or recorded.
+                If Fst IsNot Nothing Then
+                    Fst.Close()
+                End If
+                If req IsNot Nothing Then
+                    req.Abort()
+                End If
                 MsgBox(My.Resources.Resources.MSG_FILEATT_SEND_ERR & ex.Message, vbOKOnly, frmForm1.oTitle)
                 Exit Sub
             End Try
