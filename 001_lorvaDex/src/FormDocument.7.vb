@@ -64,6 +64,10 @@ Partial Public Class FormDocument
                         If all_annotation(p, i).original = True Then
                             Continue For
                         End If
+                        If idx_cnt > UBound(idx_lpage) Then
+                            ReDim Preserve idx_lpage(idx_cnt * 2)
+                            ReDim Preserve idx_lanno(idx_cnt * 2)
+                        End If
                         idx_lpage(idx_cnt) = p
                         idx_lanno(idx_cnt) = i
                         idx_cnt += 1
