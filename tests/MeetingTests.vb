@@ -533,6 +533,25 @@ Public Class MeetingTests
         Assert.StartsWith("Q1|In short, which port does HTTPS use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(6))
         Assert.StartsWith("Q3|Which port does SSH use?|a|" & lorvaDex.My.Resources.Resources.TEXT_MARK_NO & "|", rows(7))
         Assert.False(File.Exists(log))
+        ' A picture question with two answer areas: two clicks in the first area find only one of them.
+        Dim doc = f.GetFormDocument(), q = doc.PdfPageView1.PageNumber + 1
+        ' The image's path ("eKitPath\areas.png") reaches Mono's GDI+ with its backslash, so the picture lies under both names.
+        Using b As New Bitmap(80, 80)
+            For Each name In {"areas.png", "\areas.png"}
+                b.Save(Path.Combine(Host.Work, "eKitPath") & Path.DirectorySeparatorChar & name, Imaging.ImageFormat.Png)
+            Next
+        End Using
+        doc.exam_cnt(q) = 1 : doc.exam_type(q, 1) = 2 : doc.exam_anscount(q, 1) = 2 : doc.exam_imagefile(q, 1) = "areas.png"
+        doc.exam_selectvalue(q, 1, 1) = "a@0,0,20,20" : doc.exam_selectvalue(q, 1, 2) = "b@40,40,60,60"
+        Dim exam As New FormExam With {.frmDocumane = doc}
+        exam.Display_Item()
+        exam.Show()
+        For Each p In {5, 10}
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(exam.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, p, p, 0)})
+        Next
+        exam.ButtonX2.PerformClick()
+        Assert.Equal("5,5;10,10", doc.exam_response_ans(q, 1))
+        Assert.False(doc.exam_response_collect(q, 1))
         f.ButtonItem_CommentReport.RaiseClick()
         ' The comment report's page (Mono's browser control shows nothing).
         Assert.Equal(lorvaDex.My.Resources.Resources.TEXT_REPORT_TITLE & " - quiz.pdf", f.MdiChildren.OfType(Of FormWebBrowser)().Single().Text)

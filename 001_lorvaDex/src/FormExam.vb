@@ -24,6 +24,12 @@ Public Class FormExam
 
     End Sub
 
+    Private Sub FormExam_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Dim img As Image = PictureBox1.Image
+        PictureBox1.Image = Nothing
+        If img IsNot Nothing Then img.Dispose()
+    End Sub
+
 
     Public Sub Display_Item()
         ' The exam arrays are read with PageNumber + 1, so viewer page 0 uses row 1. Every later
@@ -217,12 +223,14 @@ Public Class FormExam
             point_cnt = 0
             Panel1.Location = New System.Drawing.Point(12, 185)
             Panel1.Visible = True
+            Dim oldImg As Image = PictureBox1.Image
             Dim img1 As Image = Image.FromFile(frmDocumane.frmForm1.g_ekitpath & "\" & frmDocumane.exam_imagefile(pageno, current_index))
             ' The box is sized to the image so that click coordinates match image pixels, which is
             ' the space the answer rectangles use.
             PictureBox1.Width = img1.Width
             PictureBox1.Height = img1.Height
             PictureBox1.Image = img1
+            If oldImg IsNot Nothing Then oldImg.Dispose()
         End If
         If current_index = frmDocumane.exam_cnt(pageno) Then
             ButtonX2.Text = My.Resources.TEXT_QUIZ_FINISH
@@ -303,6 +311,7 @@ Public Class FormExam
                 ' Only indices 1 to 5 are used, so a picture question can have at most five answer
                 ' areas. A higher exam_anscount would index past the end of this array.
                 Dim ar(5) As Common.RECT
+                Dim hit(5) As Boolean
                 For i As Integer = 1 To frmDocumane.exam_anscount(pageno, current_index)
                     Dim sa As String = ""
                     Dim s() As String
@@ -331,7 +340,8 @@ Public Class FormExam
                     For j As Integer = 1 To frmDocumane.exam_anscount(pageno, current_index)
                         ' Bounds are inclusive. Exit For makes a click count once even if it falls
                         ' inside several overlapping areas.
-                        If ans_point(i).X >= ar(j).left And ans_point(i).X <= ar(j).right And ans_point(i).Y >= ar(j).top And ans_point(i).Y <= ar(j).bottom Then
+                        If ans_point(i).X >= ar(j).left And ans_point(i).X <= ar(j).right And ans_point(i).Y >= ar(j).top And ans_point(i).Y <= ar(j).bottom And Not hit(j) Then
+                            hit(j) = True
                             point_ok += 1
                             Exit For
                         End If
