@@ -44,6 +44,7 @@ Public Class FormExamReport
         Dim group(newForm.PdfDocument1.PageCount + 1) As ListViewGroup
 
         Dim sr As New StreamReader(frmForm1.g_ekitpath & "\" & newForm.PdfFileName & ".history.log", System.Text.Encoding.GetEncoding("shift_jis"))
+        Try
 
         Do While sr.Peek() >= 0
             rec_line(rec_cnt) = sr.ReadLine
@@ -106,9 +107,11 @@ Public Class FormExamReport
             ListViewEx1.Items.Add(item)
             rec_cnt += 1
         Loop
+        Finally
 
         'ファイルを閉じる
         sr.Close()
+        End Try
     End Sub
 
 
@@ -117,6 +120,7 @@ Public Class FormExamReport
         ret = MsgBox(My.Resources.MSG_REST_HISTORY_CONFIRM, MsgBoxStyle.YesNo)
         If ret = MsgBoxResult.Yes Then
             System.IO.File.Delete(frmForm1.g_ekitpath & "\" & newForm.PdfFileName & ".history.log")
+            Display_Data()
         End If
 
     End Sub
