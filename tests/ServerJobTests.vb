@@ -377,6 +377,7 @@ Public Class ServerJobTests
         Assert.Contains("<Dist_Zip>100-0001</Dist_Zip>", File.ReadAllText(order & ".xml"))
         Assert.Contains("<TotalAmount>530</TotalAmount>", File.ReadAllText(order & ".xml"))
         Assert.Contains("slides.pdf", File.ReadAllText(order & ".zip"))
+        Assert.DoesNotContain("stale.pdf", File.ReadAllText(order & ".zip"))
     End Sub
 
     Public Shared Sub PrintOrderUploadsBody_Prepare(key As RegistryKey)
@@ -401,6 +402,9 @@ Public Class ServerJobTests
                                 SignIn(d, "student2")
                             End If
                         End Sub
+        ' A file left in the order folder by an earlier order that failed is not sent with this one.
+        Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), f.username_64, "ondemand"))
+        File.WriteAllText(Path.Combine(Path.GetTempPath(), f.username_64, "ondemand", "stale.pdf"), "old order")
         f.ButtonItem_OnDemandPrint.RaiseClick()
         Assert.True(paid)
         Assert.StartsWith("郵便番号", said(0))

@@ -18,7 +18,7 @@ Public Class FormOnPrint
 
     Private WithEvents m_events As New ZipEvents()
 
-    Public Declare Ansi Function CopyFile Lib "KERNEL32" Alias "CopyFileA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal bFailIfExists As Long) As Long
+    Public Declare Ansi Function CopyFile Lib "KERNEL32" Alias "CopyFileA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal bFailIfExists As Integer) As Integer
 
     Private Sub ButtonX2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonX2.Click
         Me.Close()
@@ -98,6 +98,9 @@ Public Class FormOnPrint
         If System.IO.Directory.Exists(work_dir + user_name + "\ondemand") = False Then
             MkDir(work_dir + user_name + "\ondemand")
         End If
+        For Each old_file As String In System.IO.Directory.GetFiles(work_dir + user_name + "\ondemand")
+            System.IO.File.Delete(old_file)
+        Next
 
         Dim zipfname As String = "print_" + frmForm1.g_iesUserID + ".zip"
 
@@ -122,7 +125,13 @@ Public Class FormOnPrint
             Dim filter1 As Xceed.FileSystem.Filter = New Xceed.FileSystem.NameFilter("*.*")
             For i As Integer = 0 To pdf_file_count - 1
                 If ListViewEx1.Items(i).Checked Then
-                    CopyFile(pdf_file_list(i + 1), work_dir + user_name + "\ondemand\" + pdf_name_list(i + 1), 0)
+                    If CopyFile(pdf_file_list(i + 1), work_dir + user_name + "\ondemand\" + pdf_name_list(i + 1), 0) = 0 Then
+                        MsgBox("ファイルのコピーでエラーが発生しました " + pdf_name_list(i + 1), MsgBoxStyle.OkOnly, frmForm1.oTitle)
+                        ButtonX1.Enabled = True
+                        ButtonX2.Enabled = True
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     total += 1
                 End If
             Next i
@@ -253,13 +262,13 @@ Public Class FormOnPrint
                 vbCrLf
             Dim senddata2 As Byte() = enc.GetBytes(msg_data)
 
-            Dim ifs As New FileStream(work_dir + user_name + "\" + zipfname, FileMode.Open, FileAccess.Read)
+            Using ifs As New FileStream(work_dir + user_name + "\" + zipfname, FileMode.Open, FileAccess.Read)
 
 
             'データが送信できるようにContentLengthを設定する
             req.ContentLength = senddata1.Length + senddata2.Length + ifs.Length
             'ストリームを取得
-            Dim svst As Stream = req.GetRequestStream()
+            Using svst As Stream = req.GetRequestStream()
             '送信するデータを書き込む
             svst.Write(senddata1, 0, senddata1.Length)
 
@@ -281,6 +290,8 @@ Public Class FormOnPrint
             svst.Write(senddata2, 0, senddata2.Length)
             'ストリームを閉じる
             svst.Close()
+            End Using
+            End Using
             'サーバーからの応答を受信
             Dim wes As HttpWebResponse = CType(req.GetResponse(), HttpWebResponse)
             Dim st As Stream = wes.GetResponseStream()
@@ -302,8 +313,19 @@ Public Class FormOnPrint
             order_no = root.GetElementsByTagName("order_no")
             print_course_id = root.GetElementsByTagName("print_course_id")
             LabelX_Msg.Text = errorCodeNodes.Item(0).InnerText
+            If order_no.Count = 0 OrElse print_course_id.Count = 0 Then
+                Throw New Exception(LabelX_Msg.Text)
+            End If
         Catch ex As Exception
             MsgBox("印刷要求でエラーが発生しました err=" + ex.Message, MsgBoxStyle.OkOnly, frmForm1.oTitle)
+            If File.Exists(work_dir + user_name + "\" + zipfname) Then
+                File.Delete(work_dir + user_name + "\" + zipfname)
+            End If
+            For Each tmp_file As String In Directory.GetFiles(work_dir + user_name + "\ondemand")
+                File.Delete(tmp_file)
+            Next
+            ButtonX1.Enabled = True
+            Me.Cursor = Cursors.Default
             ButtonX2.Enabled = True
             Exit Sub
         End Try

@@ -165,7 +165,7 @@ static char *unix_path(const char *path)
     return p;
 }
 
-int64_t CopyFileA(const char *from, const char *to, int64_t failIfExists)
+int CopyFileA(const char *from, const char *to, int failIfExists)
 {
     char buf[65536], *src = unix_path(from), *dst = unix_path(to);
     int in = open(src, O_RDONLY), out = -1, ok = 0;
