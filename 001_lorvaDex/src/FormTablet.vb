@@ -186,6 +186,8 @@ Public Class FormTablet
             Dim f As Font = New Font(frmForm1.ComboBoxItem_Paint_Font.Text, CInt(f1))
             mybrush = New SolidBrush(frmForm1.ColorPicker_Piant_FontColor.SelectedColor)
             gx.DrawString(frmForm1.TextBoxItem_Text.Text, f, mybrush, text_x, text_y)
+            f.Dispose()
+            mybrush.Dispose()
             frmForm1.ButtonItem_Paint_Text.Checked = False
             modify_flag = True
             Me.Cursor = Cursors.Default
