@@ -11,7 +11,7 @@ Imports O2S.Components.PDFView4NET.Graphics
 ''' </summary>
 Public Class iViewerPDFFreeTextAnnotation
 
-    Private _Color As PDFRgbColor
+    Private _Color As PDFDeviceColor
 
     Public Property Appearance As PDFAnnotationAppearance
     Public Property Author As String
@@ -19,7 +19,7 @@ Public Class iViewerPDFFreeTextAnnotation
     Public Property BorderStyle As PDFBorderStyle
     Public Property BorderWidth As Double
     ''' <summary>
-    ''' The value is kept in an RGB-typed field, so it must convert to PDFRgbColor.
+    ''' The value is kept as given in a device-color field.
     ''' </summary>
     Public Property Color As PDFDeviceColor
         Get
