@@ -220,10 +220,9 @@ Partial Public Class Form1
                         If System.IO.File.Exists(String.Concat(g_screencapturepath, o_annot.IconName, ".png")) Then
                             Dim newFile As FileStream
                             newFile = New FileStream(String.Concat(g_screencapturepath, o_annot.IconName, ".png"), FileMode.Open, FileAccess.Read, FileShare.Read)
-                            ' A VB array is declared by its upper bound, so this buffer is one
-                            ' byte longer than the file. The extra byte stays zero and is
-                            ' compressed along with the file's bytes.
-                            Dim temp_name_content(newFile.Length) As Byte
+                            ' A VB array is declared by its upper bound, so the bound is the
+                            ' file length minus one and the buffer matches the file exactly.
+                            Dim temp_name_content(newFile.Length - 1) As Byte
                             newFile.Read(temp_name_content, 0, temp_name_content.Length)
                             newFile.Close()
                             message_string = message_string & vbCtrlA & compressData(temp_name_content)
