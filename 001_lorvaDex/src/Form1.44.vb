@@ -356,9 +356,11 @@ Partial Public Class Form1
             client.Proxy = WebRequest.DefaultWebProxy
         End If
         client.Headers.Add("Accept-Language", If(g_Locale = "", "ja", g_Locale))
-        Dim buffer As Byte() = client.DownloadData(url)
-        client.Dispose()
-        Return buffer
+        Try
+            Return client.DownloadData(url)
+        Finally
+            client.Dispose()
+        End Try
     End Function
 #End Region
 
