@@ -519,7 +519,7 @@ Partial Public Class FormDocument
     End Sub
 
     Private Sub ListViewEx_Annotation_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewEx_Annotation.DoubleClick
-        If Me.ListViewEx_Annotation.SelectedItems IsNot Nothing Then
+        If Me.ListViewEx_Annotation.SelectedIndices.Count > 0 Then
             ' Only the first selected item is used.
             Dim ps As String = Me.ListViewEx_Annotation.Items.Item(ListViewEx_Annotation.SelectedIndices(0)).SubItems(2).Text
             If ps <> "" Then
