@@ -64,6 +64,7 @@ Partial Public Class Form1
         If (g_iesSucess = False) Then
             Dim newLoginForm As DialogLogin = Me.newLoginForm()
             If (newLoginForm.ShowDialog(Me) = DialogResult.Cancel) Then
+                newLoginForm.Dispose()
                 Cursor = Cursors.Default
                 Return
             End If
@@ -225,6 +226,7 @@ Partial Public Class Form1
         If (g_iesSucess = False) Then
             Dim newLoginForm As DialogLogin = Me.newLoginForm()
             If (newLoginForm.ShowDialog(Me) = DialogResult.Cancel) Then
+                newLoginForm.Dispose()
                 Return
             End If
             newLoginForm.Dispose()
