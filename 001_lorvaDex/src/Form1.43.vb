@@ -198,6 +198,7 @@ Partial Public Class Form1
                     ' the file is not fetched again.
                     System.IO.File.SetLastWriteTime(g_localpdf & "\" & g_pdffiles.Item(count), DateTime.Parse(strUpdate))
                 Else
+                    tempPath = Path.ChangeExtension(tempPath, ".tmp")
                     FileCopy(g_localpdf & "\" & g_pdffiles.Item(count), tempPath)
                     Dim attribute As FileAttributes = System.IO.File.GetAttributes(tempPath)
                     System.IO.File.SetAttributes(tempPath, attribute Or IO.FileAttributes.Hidden Or IO.FileAttributes.NotContentIndexed Or IO.FileAttributes.System)
