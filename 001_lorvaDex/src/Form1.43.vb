@@ -36,8 +36,7 @@ Partial Public Class Form1
         Dim rdr1 As XmlReader = XmlReader.Create(strm1)
         Dim fileName As String
         Dim docName As String
-        ' Holds indexes 0 to 100, each document's flag at its index in g_pdffiles, so more than
-        ' 101 documents overflow it.
+        ' Holds each document's flag at its index in g_pdffiles, growing past 100 as needed.
         Dim pdfZip(100) As String
         Do While (rdr1.Read())
 
@@ -62,6 +61,7 @@ Partial Public Class Form1
                         If Not g_pdffiles.Contains(fileName) AndAlso IsPathInside(Path.GetTempPath(), fileName) Then  '重複は取得しない
                             g_pdffiles.Add(fileName)
                             g_titles.Add(docName)
+                            If g_pdffiles.Count > pdfZip.Length Then ReDim Preserve pdfZip(g_pdffiles.Count - 1)
                             pdfZip(g_pdffiles.Count - 1) = zipFlag
                         End If
                     End If
