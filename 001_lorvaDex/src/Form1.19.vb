@@ -337,8 +337,8 @@ Partial Public Class Form1
                             ' With no resolver, DTDs and external entities referenced in the
                             ' response are not fetched.
                             myDoc.XmlResolver = Nothing
-                            ' Only WebException is caught around this block, so a response that is
-                            ' not well-formed XML raises XmlException out of this method.
+                            ' A response that is not well-formed XML ends in the XmlException catch
+                            ' below, as a network error does.
                             myDoc.InnerXml = response
                             rootElement = myDoc.DocumentElement
 
@@ -399,6 +399,7 @@ Partial Public Class Form1
                             End If
                         End If
                     Catch ex As WebException
+                    Catch ex As XmlException
                     End Try
 
                 End If
