@@ -249,8 +249,7 @@ Partial Public Class Form1
             If result_xml Is Nothing Then Return
 
             Dim doc As XmlDocument = New XmlDocument()
-            ' A reply that is not well-formed XML throws XmlException. The catch below does not
-            ' handle that.
+            ' A reply that is not well-formed XML throws XmlException, which the catch below ends.
             doc.InnerXml = result_xml
             Dim objRoot As XmlElement = doc.DocumentElement
 
@@ -303,6 +302,7 @@ Partial Public Class Form1
             End If
 
         Catch ex As WebException
+        Catch ex As XmlException
         End Try
     End Sub
 
