@@ -344,7 +344,7 @@ Partial Public Class Form1
             monitor = 0
         End If
         If ComboBoxItem_AdminDisplay.SelectedIndex = 2 Then
-            monitor = 1
+            monitor = Math.Min(1, Screen.AllScreens.Length - 1)
         End If
         ' Centres the window in the working area. For example, Left 1920, width 1920 and a
         ' 400-wide form give 1920 + 960 - 200 = 2680.
@@ -460,7 +460,7 @@ Partial Public Class Form1
             monitor = 0
         End If
         If ComboBoxItem_AdminDisplay.SelectedIndex = 2 Then
-            monitor = 1
+            monitor = Math.Min(1, Screen.AllScreens.Length - 1)
         End If
         QGraph.Left = Screen.AllScreens(monitor).WorkingArea.Left + Screen.AllScreens(monitor).WorkingArea.Width / 2 - QGraph.Width / 2
         QGraph.Top = Screen.AllScreens(monitor).WorkingArea.Top + Screen.AllScreens(monitor).WorkingArea.Height / 2 - QGraph.Height / 2
