@@ -352,7 +352,7 @@ Partial Public Class Form1
         xml_string = str_val(1)
         Dim delimitter As String = Chr(1)
         Dim split_string() As String
-        Dim quad_array(8) As Double
+        Dim quad_array(7) As Double
         Dim ch As Char = delimitter
 
         split_string = xml_string.Split(ch)
