@@ -3,7 +3,7 @@ Imports O2S.Components.PDFView4NET
 Imports O2S.Components.PDFView4NET.Annotations
 Imports O2S.Components.PDFView4NET.Graphics
 
-''' <summary>Jobs 16-29: the annotation tools, from the ribbon and the mouse to the saved file read back (issues 14, 16, 17).</summary>
+''' <summary>The annotation tools, from the ribbon and the mouse to the saved file read back.</summary>
 <Collection("program")>
 Public Class AnnotationTests
 

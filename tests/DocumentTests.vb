@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Microsoft.Win32
 
-''' <summary>Document jobs of the main window and the document window: open, save, close, pages, zoom, full screen, search (issues 16 and 17).</summary>
+''' <summary>Document jobs of the main window and the document window: open, save, close, pages, zoom, full screen, search.</summary>
 <Collection("program")>
 Public Class DocumentTests
 
@@ -11,7 +11,7 @@ Public Class DocumentTests
         Host.Run(GetType(DocumentTests), body, Local)
     End Sub
 
-    ' Job 5 with the document window's panes: bookmarks, links, attachments.
+    ' The document window's panes: bookmarks, links, attachments.
     <Fact>
     Public Sub NewOpensPdfWithPanes()
         Run(NameOf(NewOpensPdfWithPanesBody))
@@ -37,7 +37,7 @@ Public Class DocumentTests
     End Sub
 
 
-    ' Job 5: drag and drop and the recent-file buttons; a file already open is activated, a missing one or a name not single-byte reported, none listed twice.
+    ' Drag and drop and the recent-file buttons; a file already open is activated, a missing one or a name not single-byte reported, none listed twice.
     <Fact>
     Public Sub RecentAndDroppedFilesOpen()
         Run(NameOf(RecentAndDroppedFilesOpenBody))
@@ -98,7 +98,7 @@ Public Class DocumentTests
         Assert.Equal(upper, f.GetFormDocument().FileName)
     End Sub
 
-    ' Jobs 6 and 8: notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.
+    ' Notes saved to the local XML (the login is declined), the document closed, the XML opened again and dropped.
     <Fact>
     Public Sub SavedNotesOpenAgain()
         Run(NameOf(SavedNotesOpenAgainBody))
@@ -129,7 +129,7 @@ Public Class DocumentTests
         Assert.Equal("second note", f.GetFormDocument().notes_text(1))
     End Sub
 
-    ' Job 6's checks: a file that is not an annotation XML is refused; a PDF not in eKitPath is asked for.
+    ' Opening an XML: a file that is not an annotation XML is refused; a PDF not in eKitPath is asked for.
     <Fact>
     Public Sub OpenChecksXmlAndAsksForPdf()
         Run(NameOf(OpenChecksXmlAndAsksForPdfBody))
@@ -171,7 +171,7 @@ Public Class DocumentTests
         Assert.Contains("FileName=""moved.pdf""", File.ReadAllText(doc.xmlFileName))
     End Sub
 
-    ' Job 8: the protected PDF copy (NewPDFasSave) beside the XML; not over a PDF that is open, none of a PDF that forbids edits.
+    ' The protected PDF copy (NewPDFasSave) beside the XML; not over a PDF that is open, none of a PDF that forbids edits.
     <Fact>
     Public Sub SaveWritesProtectedCopy()
         Run(NameOf(SaveWritesProtectedCopyBody))
@@ -213,7 +213,7 @@ Public Class DocumentTests
         Assert.Contains(">copy note<", File.ReadAllText(Path.ChangeExtension(target, ".xml")))
     End Sub
 
-    ' Job 8: QuickSaveAll saves every changed document; autosave keeps a copy in the temp folder; closing asks to save.
+    ' QuickSaveAll saves every changed document; autosave keeps a copy in the temp folder; closing asks to save.
     <Fact>
     Public Sub QuickSaveAllAutosaveAndCloseQuestion()
         Run(NameOf(QuickSaveAllAutosaveAndCloseQuestionBody))
@@ -246,7 +246,7 @@ Public Class DocumentTests
         Assert.Contains(">autosaved<", File.ReadAllText(Path.ChangeExtension(slides.FileName, ".xml")))
     End Sub
 
-    ' Job 7: tabs switch documents, windows tile and maximise, the view modes stay with their document, Close closes.
+    ' Tabs switch documents, windows tile and maximise, the view modes stay with their document, Close closes.
     <Fact>
     Public Sub TabsWindowsViewModesAndClose()
         Run(NameOf(TabsWindowsViewModesAndCloseBody))
@@ -282,7 +282,7 @@ Public Class DocumentTests
         Assert.Same(slides, f.ActiveMdiChild)
     End Sub
 
-    ' Job 12: arrows, the page box and the page view's keys move pages, each page keeping its note.
+    ' Arrows, the page box and the page view's keys move pages, each page keeping its note.
     <Fact>
     Public Sub PagesMoveAndKeepTheirNotes()
         Run(NameOf(PagesMoveAndKeepTheirNotesBody))
@@ -323,7 +323,7 @@ Public Class DocumentTests
         Assert.Equal({"one", "two"}, doc.notes_text.Take(2))
     End Sub
 
-    ' Job 13: 100 %, fit page, fit width, the zoom slider, one or two columns, the page turned by 90 degrees and back.
+    ' 100 %, fit page, fit width, the zoom slider, one or two columns, the page turned by 90 degrees and back.
     <Fact>
     Public Sub ZoomLayoutAndRotation()
         Run(NameOf(ZoomLayoutAndRotationBody))
@@ -352,7 +352,7 @@ Public Class DocumentTests
         Assert.Equal(0, CInt(doc.PdfDocument1.Pages(0).Rotation))
     End Sub
 
-    ' Job 14 with FormFull: full screen and the slide show page on their own and with the document, show the pointer, and close on Escape.
+    ' FormFull: full screen and the slide show page on their own and with the document, show the pointer, and close on Escape.
     <Fact>
     Public Sub FullScreenAndSlideShow()
         Run(NameOf(FullScreenAndSlideShowBody))
@@ -379,7 +379,7 @@ Public Class DocumentTests
         Assert.Equal({"1,1,81,200", "2,2,81,200"}, seen)
     End Sub
 
-    ' Job 15: find, find again, clear; the search tab lists the hits by page; selected text and a part of the page text are copied.
+    ' Find, find again, clear; the search tab lists the hits by page; selected text and a part of the page text are copied.
     <Fact>
     Public Sub SearchSelectAndCopyText()
         Run(NameOf(SearchSelectAndCopyTextBody))
@@ -456,7 +456,7 @@ Public Class DocumentTests
 
 
 
-    ' Job 44: printing is refused while unsaved; then all pages, rendered by the PDFRender4NET stand-in with the notes beside them (PrintMode 1), or a range of them, go to a file.
+    ' Printing is refused while unsaved; then all pages, rendered by the PDFRender4NET stand-in with the notes beside them (PrintMode 1), or a range of them, go to a file.
     <Fact>
     Public Sub PrintRendersPagesWithNotes()
         Run(NameOf(PrintRendersPagesWithNotesBody))
@@ -508,7 +508,7 @@ Public Class DocumentTests
         Assert.StartsWith("Chaptertwo", pages(0))
     End Sub
 
-    ' Job 44: the print preview draws every page through the program's own PrintPage; print and preview, taking turns in
+    ' The print preview draws every page through the program's own PrintPage; print and preview, taking turns in
     ' one session, each do their own: Print sends one job to the printer (the queue PDF), the preview none.
     <Fact>
     Public Sub PreviewShowsPages()

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 Imports lorvaDex
 
-''' <summary>Jobs 30, 31, 36-43, 47, 49: minutes, whiteboard, messages, quiz, self-test, participants, screen share, lab, news and capture, between a teacher's and a student's client.</summary>
+''' <summary>Minutes, whiteboard, messages, quiz, self-test, participants, screen share, lab, news and capture, between a teacher's and a student's client.</summary>
 <Collection("program")>
 Public Class MeetingTests
 

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Job 46: the options dialog shows the current settings and saves what the user changes.</summary>
+''' <summary>The options dialog shows the current settings and saves what the user changes.</summary>
 <Collection("program")>
 Public Class OptionTests
 

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs 1-4, 8-11, 45: the start-up and the jobs that talk to the server, through the server stand-in.</summary>
+''' <summary>The start-up and the jobs that talk to the server, through the server stand-in.</summary>
 <Collection("program")>
 Public Class ServerJobTests
 
@@ -78,7 +78,7 @@ Public Class ServerJobTests
         End If
     End Sub
 
-    ' Job 3: the course kit chosen after the login downloads, unzips into the kit folder and opens; the enrolment is recorded, and the exit withdraws it.
+    ' The course kit chosen after the login downloads, unzips into the kit folder and opens; the enrolment is recorded, and the exit withdraws it.
     <Fact>
     Public Sub CourseKitOpensAtStart()
         Host.Run(GetType(ServerJobTests), NameOf(CourseKitOpensAtStartBody))
@@ -142,7 +142,7 @@ Public Class ServerJobTests
         Assert.True(File.Exists(Path.Combine(kit, "intro.pdf")) And File.Exists(Path.Combine(kit, "slides.pdf")))
     End Sub
 
-    ' Job 2 (and job 3 for a meeting): the meeting chosen at the start opens; Connect logs out and closes it, Connect again logs in and reopens it.
+    ' The meeting chosen at the start opens; Connect logs out and closes it, Connect again logs in and reopens it.
     <Fact>
     Public Sub ConnectLogsOutAndIn()
         Host.Run(GetType(ServerJobTests), NameOf(ConnectLogsOutAndInBody), Meeting)
@@ -180,7 +180,7 @@ Public Class ServerJobTests
         Assert.Equal("Agenda", f.MdiChildren.Single().Text)
     End Sub
 
-    ' Job 4 (after a meeting start with its start page): Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp and the autosaved copy.
+    ' After a meeting start with its start page, Exit leaves the meeting on the server, keeps the window place in the key the start reads, and deletes course.tmp and the autosaved copy.
     <Fact>
     Public Sub ExitLeavesAndKeepsState()
         Host.Run(GetType(ServerJobTests), NameOf(ExitLeavesAndKeepsStateBody), New Dictionary(Of String, String)(Meeting) From {{"startpage_url", Host.ServerUrl & "start.html"}})
@@ -211,7 +211,7 @@ Public Class ServerJobTests
         End Using
     End Sub
 
-    ' Jobs 8 and 9: Save stores the page note on the server and Share brings it back (replacing the newer annotation, as DialogSync was told); on a plain server a student's List
+    ' Save stores the page note on the server and Share brings it back (replacing the newer annotation, as DialogSync was told); on a plain server a student's List
     ' shows the course provider's public set and restores it into the same course document.
     <Fact>
     Public Sub SavedNoteComesBackFromServer()
@@ -262,7 +262,7 @@ Public Class ServerJobTests
         Assert.Empty(doc.PdfDocument1.Pages(0).Annotations)
     End Sub
 
-    ' Job 10 on a plain server: after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens
+    ' On a plain server, after a start without login, RefDoc logs in and opens the one document picked; OpenSrv opens
     ' another course's kit. In a meeting, RefDoc adds the picked document.
     <Fact>
     Public Sub ServerDocumentsDownload()
@@ -306,7 +306,7 @@ Public Class ServerJobTests
         Assert.True(File.Exists(Path.Combine(Host.Work, "eKitPath", "C003", "safety.pdf")))
     End Sub
 
-    ' Job 11: the course provider adds a document to the meeting (it opens, joins the course on the server and the recovery list); Reload opens the meeting again with it, the autosaved copies gone.
+    ' The course provider adds a document to the meeting (it opens, joins the course on the server and the recovery list); Reload opens the meeting again with it, the autosaved copies gone.
     <Fact>
     Public Sub AddedDocumentJoinsMeeting()
         Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentJoinsMeetingBody), Meeting)
@@ -368,7 +368,7 @@ Public Class ServerJobTests
         Assert.DoesNotContain(saved, AddressOf File.Exists)
     End Sub
 
-    ' Job 45: the on-demand print order, priced for colour two pages a sheet, needs a postcode; it zips the open documents and
+    ' The on-demand print order, priced for colour two pages a sheet, needs a postcode; it zips the open documents and
     ' uploads them with the address; the payment page follows.
     <Fact>
     Public Sub PrintOrderUploads()
@@ -410,7 +410,7 @@ Public Class ServerJobTests
         Assert.StartsWith("郵便番号", said(0))
     End Sub
 
-    ' Job 3 from a kit folder (doc_url "cddrive"): the encrypted .iekit in CDPath is unpacked, its course file read, the
+    ' From a kit folder (doc_url "cddrive"): the encrypted .iekit in CDPath is unpacked, its course file read, the
     ' user's name asked (Dialog1) and each eKit opened in its tab.
     <Fact>
     Public Sub KitFolderLoadsCourse()
@@ -442,7 +442,7 @@ Public Class ServerJobTests
         Assert.Equal({"C900", "Kit course"}, {f.g_courseid, f.g_coursename})
     End Sub
 
-    ' Job 3, crash recovery: the .sav copies of an interrupted session (a temp copy, and a kit file opened in place, which stays clean)
+    ' Crash recovery: the .sav copies of an interrupted session (a temp copy, and a kit file opened in place, which stays clean)
     ' reopen after the login with their annotations, page notes and titles.
     <Fact>
     Public Sub InterruptedSessionRecovers()
@@ -587,7 +587,7 @@ Public Class ServerJobTests
         Assert.Contains("Room 1", seen)
     End Sub
 
-    ' Job 8 without a course: saving a PDF from disk asks for the training company and the course, then stores the note under that course.
+    ' Without a course, saving a PDF from disk asks for the training company and the course, then stores the note under that course.
     <Fact>
     Public Sub SaveAsksForCourse()
         Host.Run(GetType(ServerJobTests), NameOf(SaveAsksForCourseBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}})
@@ -620,7 +620,7 @@ Public Class ServerJobTests
         Assert.Equal("C003", f.g_courseid)
     End Sub
 
-    ' Job 3 on a plain course server: the room's course from control.xml, the sign-in with a name (a blank one is refused), the zipped PDFs unpacked with the kit password; the login comes with the first document.
+    ' On a plain course server: the room's course from control.xml, the sign-in with a name (a blank one is refused), the zipped PDFs unpacked with the kit password; the login comes with the first document.
     <Fact>
     Public Sub RoomCourseDownloads()
         Host.Run(GetType(ServerJobTests), NameOf(RoomCourseDownloadsBody), New Dictionary(Of String, String) From {{"autoconfig", "0"}})
@@ -709,7 +709,7 @@ Public Class ServerJobTests
         Assert.Empty(f.MdiChildren)
     End Sub
 
-    ' Job 2 with Windows authentication: the meeting viewer signs in as the Windows account, without a dialog.
+    ' With Windows authentication, the meeting viewer signs in as the Windows account, without a dialog.
     <Fact>
     Public Sub WindowsAccountSignsIn()
         File.AppendAllText(Path.Combine(Host.ServerData(), "users.txt"), Environment.UserName & "@lab,*,W001,Windows Watanabe,C01,Alpha Corp,,0" & vbLf)
@@ -730,7 +730,7 @@ Public Class ServerJobTests
         Assert.Equal({"DialogCourse"}, seen.Distinct())
     End Sub
 
-    ' Job 3 on a plain server: the next start lists the user's saved sets and reopens the chosen course's document with its note.
+    ' On a plain server, the next start lists the user's saved sets and reopens the chosen course's document with its note.
     <Fact>
     Public Sub SavedSetReopensAtStart()
         Host.Run(GetType(ServerJobTests), NameOf(KitNoteSavedBody), Plain)
@@ -759,7 +759,7 @@ Public Class ServerJobTests
         Assert.Equal("Read chapter 2", doc.notes_text(0))
     End Sub
 
-    ' Job 3 for a simple course viewer without an enrolment server: the kit opens with no enrolment asked.
+    ' For a simple course viewer without an enrolment server: the kit opens with no enrolment asked.
     <Fact>
     Public Sub EasyCourseOpensWithoutEnrolment()
         Host.Run(GetType(ServerJobTests), NameOf(EasyCourseOpensWithoutEnrolmentBody), New Dictionary(Of String, String) From {{"configserver_url", Host.ServerUrl & "easy"}, {"enroll_server", Nothing}})

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Job 1: the start reads the registry and the config file, configures itself from the server and opens its sockets.</summary>
+''' <summary>The start reads the registry and the config file, configures itself from the server and opens its sockets.</summary>
 <Collection("program")>
 Public Class StartTests
 

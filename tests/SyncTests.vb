@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
 
-''' <summary>Jobs 32-35 and 48: a teacher's actions mirrored to a student's client (server messages, event stream, UDP).</summary>
+''' <summary>A teacher's actions mirrored to a student's client (server messages, event stream, UDP).</summary>
 <Collection("program")>
 Public Class SyncTests
 

@@ -457,7 +457,7 @@ Partial Public Class Form1
             ' indexed from 0 with i - 1.
             writeAttribute(writer, "PageCount", f.PdfDocument1.PageCount, "")
             For i = 1 To f.PdfDocument1.PageCount
-                'JIRA ISM-103　2016/03/06 orginalの区別を行う。
+                'orginalの区別を行う。
                 If f.all_annotation_cnt(i - 1) = 0 And f.notes_text(i - 1) = "" Then
                     Continue For
                 End If
@@ -769,7 +769,7 @@ Partial Public Class Form1
                             writeAttribute(writer, "Subject", annotation.Subject, "")
                             writePFDRectangle(writer, annotation.PDFRectangle)
                             writer.WriteString(annotation.Contents)
-                            'JIRA ISM-59　2015/10/15 iconnameで保存するイメージは同一のため、その方針を利用
+                            'iconnameで保存するイメージは同一のため、その方針を利用
                             If System.IO.File.Exists(g_screencapturepath & annotation.IconName & ".png") Then
                                 writer.WriteStartElement("telnoNorView_StampImage")
                                 Dim objImage As Image

@@ -360,7 +360,7 @@ Partial Public Class Form1
         full.PdfPageView1.ZoomMode = O2S.Components.PDFView4NET.PDFZoomMode.FitToPageBoundaries
         full.PdfPageView1.PageDisplayLayout = O2S.Components.PDFView4NET.PDFPageDisplayLayout.Continuous
         full.PdfPageView1.PageNumber = newForm.PdfPageView1.PageNumber
-        full.PdfPageView1.WorkMode = O2S.Components.PDFView4NET.UserInteractiveWorkMode.Scroll ' QA 80 
+        full.PdfPageView1.WorkMode = O2S.Components.PDFView4NET.UserInteractiveWorkMode.Scroll
         full.PdfPageView1.RenderingProgressDisplay = O2S.Components.PDFView4NET.PDFRenderingProgressDisplayMode.Hide
         full.PdfPageView1.CacheRenderedPages = False
 
