@@ -12,7 +12,7 @@ Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
 
-#Region "滴+"
+#Region "Download"
     Private Function Download_Module(ByVal url As String) As Boolean
         Dim version As Boolean = False
         Dim attrName As String = ""

@@ -7,7 +7,7 @@ Imports O2S.Components.PDFView4NET.Annotations
 Imports System.Net.Sockets
 Imports O2S.Components.PDF4NET
 Imports O2S.Components.PDF4NET.PDFFile
-Imports EventSourceNET4NET
+Imports EventSource4Net
 Imports O2S.Components.PDFRender4NET
 Imports System.Security.Permissions
 Imports O2S.Components.PDFRender
