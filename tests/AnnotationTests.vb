@@ -89,7 +89,6 @@ Public Class AnnotationTests
         Return lorvaDex.Common.convertPDFRgbColorToColor(c)
     End Function
 
-    ' ---- J16 ----
     <Fact>
     Public Sub Markup()
         Run(NameOf(MarkupBody))
@@ -117,7 +116,6 @@ Public Class AnnotationTests
         Assert.NotEqual(CType(Annots(d)(0), PDFTextMarkupAnnotation).QuadPoints(1), CType(Annots(d)(2), PDFTextMarkupAnnotation).QuadPoints(1))
     End Sub
 
-    ' ---- J17 ----
     <Fact>
     Public Sub Pen()
         Run(NameOf(PenBody))
@@ -149,7 +147,6 @@ Public Class AnnotationTests
         Assert.Equal(8, ink.InkWidth)
     End Sub
 
-    ' ---- J18 ----
     <Fact>
     Public Sub Lines()
         Run(NameOf(LinesBody))
@@ -169,7 +166,6 @@ Public Class AnnotationTests
         Near(300, lines(1).EndPoint.X)
     End Sub
 
-    ' ---- J19 ----
     <Fact>
     Public Sub Rectangle()
         Run(NameOf(RectangleBody))
@@ -185,7 +181,6 @@ Public Class AnnotationTests
         Assert.Equal(d.PdfPageView1.DefaultRectangleAnnotationBorderColor.ToArgb(), Rgb(r.Color).ToArgb())
     End Sub
 
-    ' ---- J20 ----
     <Fact>
     Public Sub Ellipse()
         Run(NameOf(EllipseBody))
@@ -200,7 +195,6 @@ Public Class AnnotationTests
         Near(200, r.PDFRectangle.LLY)
     End Sub
 
-    ' ---- J21 ----
     <Fact>
     Public Sub Texts()
         Run(NameOf(TextsBody))
@@ -254,7 +248,6 @@ Public Class AnnotationTests
         Assert.Equal({lorvaDex.My.Resources.TEXT_FREETEXT & "2", lorvaDex.My.Resources.TEXT_STICKY_SUBJECT & "3"}, {Annots(d)(1).Subject, Annots(d)(2).Subject})
     End Sub
 
-    ' ---- J22 ----
     <Fact>
     Public Sub Link()
         Run(NameOf(LinkBody))
@@ -298,7 +291,6 @@ Public Class AnnotationTests
         Assert.Equal("slides.pdf", f.GetFormDocument().PdfFileName)
     End Sub
 
-    ' ---- J23 ----
     <Fact>
     Public Sub Stamps()
         Run(NameOf(StampsBody))
@@ -330,7 +322,6 @@ Public Class AnnotationTests
         End Using
     End Function
 
-    ' ---- J24 ----
     <Fact>
     Public Sub Attachment()
         Run(NameOf(AttachmentBody))
@@ -354,7 +345,7 @@ Public Class AnnotationTests
         Assert.Equal("memo.txt", Path.GetFileName(a.FileName))
         Assert.Equal("attached memo", System.Text.Encoding.ASCII.GetString(a.Data))
         Near(300, a.PDFRectangle.LLX)
-        ' J28: its new description in Form2; closing asks to save it (Yes), and it is saved
+        ' Its new description in Form2; closing asks to save it (Yes), and it is saved
         f.ButtonItem_EditHand.RaiseClick()
         ' Cancel in its properties leaves its author as it was
         a.Author = "Teacher Tanaka"
@@ -382,7 +373,6 @@ Public Class AnnotationTests
         Assert.Equal("the memo", Annots(f.GetFormDocument()).OfType(Of PDFFileAttachmentAnnotation).Single().Description)
     End Sub
 
-    ' ---- J25 ----
     <Fact>
     Public Sub PictureVideo()
         Run(NameOf(PictureVideoBody))
@@ -423,7 +413,6 @@ Public Class AnnotationTests
         Assert.Equal({1, 2, 3, 4}, File.ReadAllBytes(Path.Combine(f.g_screencapturepath, "clip.avi")).Select(Function(x) CInt(x)).ToArray())
     End Sub
 
-    ' ---- J27 ----
     <Fact>
     Public Sub Pointer()
         Run(NameOf(PointerBody))
@@ -440,7 +429,6 @@ Public Class AnnotationTests
         Assert.Null(d.pointerimg)
     End Sub
 
-    ' ---- J28 ----
     <Fact>
     Public Sub EditAnnotation()
         Run(NameOf(EditAnnotationBody))
@@ -496,7 +484,6 @@ Public Class AnnotationTests
         Assert.Equal(Color.Lime.ToArgb(), Rgb(r.InteriorColor).ToArgb())
     End Sub
 
-    ' ---- J29 ----
     <Fact>
     Public Sub DeleteClearUndo()
         Run(NameOf(DeleteClearUndoBody))
@@ -538,7 +525,6 @@ Public Class AnnotationTests
         Assert.Equal(0, Annots(SaveAndReopen(f)).Count)
     End Sub
 
-    ' ---- J26 ----
     <Fact>
     Public Sub PaintProgram()
         Run(NameOf(PaintProgramBody))

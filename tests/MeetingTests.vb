@@ -78,7 +78,7 @@ Public Class MeetingTests
         Return Common.EncodeBase64(s)
     End Function
 
-#Region "J30 minutes"
+#Region "Minutes"
     <Fact>
     Public Sub MinutesWrittenSavedReopened()
         Host.Run(GetType(MeetingTests), NameOf(MinutesBody), Teacher)
@@ -157,7 +157,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J31 whiteboard"
+#Region "Whiteboard"
     <Fact>
     Public Sub SharedWhitePageReachesStudents()
         Host.Run(GetType(MeetingTests), NameOf(SharedWhitePageBody), Teacher)
@@ -253,7 +253,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J36 messages"
+#Region "Messages"
     <Fact>
     Public Sub StudentGetsMessageAndWritesToTeacher()
         Host.Run(GetType(MeetingTests), NameOf(StudentMessageBody))
@@ -307,7 +307,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J37, J38 quiz"
+#Region "Quiz"
     <Fact>
     Public Sub TeacherSendsQuizAndGraphsAnswers()
         Host.Run(GetType(MeetingTests), NameOf(TeacherQuizBody), Teacher)
@@ -440,7 +440,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J39 self-test and reports"
+#Region "Self-test and reports"
     <Fact>
     Public Sub SelfTestAndReports()
         Host.Run(GetType(MeetingTests), NameOf(SelfTestBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
@@ -558,7 +558,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J40 participants and cost"
+#Region "Participants and cost"
     <Fact>
     Public Sub ParticipantsAndCost()
         Host.Run(GetType(MeetingTests), NameOf(ParticipantsBody), New Dictionary(Of String, String)(Meeting) From {{"viewer_admin", "1"}})
@@ -606,7 +606,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J41, J42 screen share"
+#Region "Screen share"
     <Fact>
     Public Sub TeacherSharesScreen()
         Host.Run(GetType(MeetingTests), NameOf(TeacherSharesBody), New Dictionary(Of String, String)(Teacher) From {{"vnc_pass", "vncpw"}, {"vnc_global", "203.0.113.7"}})
@@ -692,7 +692,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J43 virtual lab"
+#Region "Virtual lab"
     <Fact>
     Public Sub LabStartsAndStops()
         Host.Run(GetType(MeetingTests), NameOf(LabBody), Meeting)
@@ -772,7 +772,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J47 news and voice meeting"
+#Region "News and voice meeting"
     <Fact>
     Public Sub NewsAndVoiceMeeting()
         Host.Run(GetType(MeetingTests), NameOf(NewsBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing},
@@ -816,7 +816,7 @@ Public Class MeetingTests
     End Sub
 #End Region
 
-#Region "J49 screen capture"
+#Region "Screen capture"
     <Fact>
     Public Sub ScreenCaptureByButtonAndHotKey()
         Host.Run(GetType(MeetingTests), NameOf(CaptureBody), New Dictionary(Of String, String) From {{"OpenCourse", "0"}, {"autoconfig", "0"}, {"server_url", Nothing}})
