@@ -478,19 +478,19 @@ Partial Public Class Form1
 
                         Dim gra_image As System.Drawing.Graphics
                         Dim img_back As Image
-                        Dim siz_hyou1 As Integer
-                        Dim siz_hyoukatei1 As Integer
+                        Dim bmp_height As Integer
+                        Dim bmp_width As Integer
 
                         If pdf_stamp.Rotation = PDFRotationMode.None Or pdf_stamp.Rotation = 180 Then
-                            siz_hyoukatei1 = CInt(pdf_stamp.PDFRectangle.Width / 0.7)
-                            siz_hyou1 = CInt(pdf_stamp.PDFRectangle.Height / 0.7)
+                            bmp_width = CInt(pdf_stamp.PDFRectangle.Width / 0.7)
+                            bmp_height = CInt(pdf_stamp.PDFRectangle.Height / 0.7)
                         Else
-                            siz_hyou1 = CInt(pdf_stamp.PDFRectangle.Width / 0.7)
-                            siz_hyoukatei1 = CInt(pdf_stamp.PDFRectangle.Height / 0.7)
+                            bmp_height = CInt(pdf_stamp.PDFRectangle.Width / 0.7)
+                            bmp_width = CInt(pdf_stamp.PDFRectangle.Height / 0.7)
                         End If
 
                         pdf_image = New PDFImageAppearance
-                        img_back = New Bitmap(siz_hyoukatei1, siz_hyou1)
+                        img_back = New Bitmap(bmp_width, bmp_height)
                         gra_image = System.Drawing.Graphics.FromImage(img_back)
                         Dim text_brush As New SolidBrush(convertPDFRgbColorToColor(pdf_freetext.TextColor))
 
@@ -500,7 +500,7 @@ Partial Public Class Form1
 
                         If pdf_freetext.Color IsNot Nothing Then
                             Dim backbrush As New SolidBrush(convertPDFRgbColorToColor(CType(pdf_freetext.Color, PDFRgbColor)))
-                            gra_image.FillRectangle(backbrush, 0, 0, siz_hyoukatei1, siz_hyou1)
+                            gra_image.FillRectangle(backbrush, 0, 0, bmp_width, bmp_height)
                             backbrush.Dispose()
                         End If
                         Dim font_stamp1 As New Font(fam_font1, siz_font1, FontStyle.Regular)
@@ -515,7 +515,7 @@ Partial Public Class Form1
                                 PenColor1 = convertPDFRgbColorToColor(CType(pdf_freetext.BorderColor, PDFRgbColor))
                             End If
                             Dim MyPen As New Pen(PenColor1, CInt(pdf_freetext.BorderWidth))
-                            gra_image.DrawRectangle(MyPen, CInt(pdf_freetext.BorderWidth), CInt(pdf_freetext.BorderWidth), siz_hyoukatei1 - (CInt(pdf_freetext.BorderWidth) * 2), siz_hyou1 - (CInt(pdf_freetext.BorderWidth) * 2))
+                            gra_image.DrawRectangle(MyPen, CInt(pdf_freetext.BorderWidth), CInt(pdf_freetext.BorderWidth), bmp_width - (CInt(pdf_freetext.BorderWidth) * 2), bmp_height - (CInt(pdf_freetext.BorderWidth) * 2))
                             MyPen.Dispose()
                         End If
                         pdf_image.Image = CType(img_back, Drawing.Bitmap)

@@ -304,8 +304,8 @@ Partial Public Class Form1
 			End If
 			For Each cf As Form In Me.MdiChildren
 				If cf.Name = "FormDocument" Then
-					Dim duc As FormDocument = CType(cf, FormDocument)
-					If duc.DocumentChange = True Then
+					Dim doc As FormDocument = CType(cf, FormDocument)
+					If doc.DocumentChange = True Then
 						ButtonItem_QuickSaveAll.Enabled = True
 					End If
 				End If

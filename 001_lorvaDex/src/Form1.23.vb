@@ -756,9 +756,9 @@ Partial Public Class Form1
 
                     frmList.ListViewEx1.Items.Clear()
 
-                    Dim ITTdirectory As String()
-                    ITTdirectory = System.IO.Directory.GetDirectories(g_ekitpath)
-                    If ITTdirectory.Length > 0 Then
+                    Dim kit_dirs As String()
+                    kit_dirs = System.IO.Directory.GetDirectories(g_ekitpath)
+                    If kit_dirs.Length > 0 Then
                         ' These arrays advance once per telnoNor_Course element, but a row is
                         ' added once per folder. selected_index lines up with them only while each
                         ' manifest holds exactly one course element.
@@ -769,9 +769,9 @@ Partial Public Class Form1
                         Dim file_coursename As String = ""
                         Dim file_courseSchid As String = ""
                         Dim count As Integer = 0
-                        For i As Integer = 0 To ITTdirectory.Length - 1
-                            If File.Exists(g_ekitpath + "\" + System.IO.Path.GetFileName(ITTdirectory(i)) + "\" + System.IO.Path.GetFileName(ITTdirectory(i)) + ".xml") Then
-                                Dim ir As New XmlTextReader(g_ekitpath + "\" + System.IO.Path.GetFileName(ITTdirectory(i)) + "\" + System.IO.Path.GetFileName(ITTdirectory(i)) + ".xml")
+                        For i As Integer = 0 To kit_dirs.Length - 1
+                            If File.Exists(g_ekitpath + "\" + System.IO.Path.GetFileName(kit_dirs(i)) + "\" + System.IO.Path.GetFileName(kit_dirs(i)) + ".xml") Then
+                                Dim ir As New XmlTextReader(g_ekitpath + "\" + System.IO.Path.GetFileName(kit_dirs(i)) + "\" + System.IO.Path.GetFileName(kit_dirs(i)) + ".xml")
                                 ir.XmlResolver = Nothing
                                 ' Reset so that a folder whose manifest has no telnoNor_Course
                                 ' element adds no row.

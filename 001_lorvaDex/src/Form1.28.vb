@@ -240,10 +240,10 @@ Partial Public Class Form1
         End If
 
         Dim Table As New NameValueCollection
-        Dim Table_z As New NameValueCollection
-        Table_z.Add("UserID", g_iesUserID)
+        Dim xml_data As New NameValueCollection
+        xml_data.Add("UserID", g_iesUserID)
         Try
-            Table.Add("xml", MakeRestXML(Table_z))
+            Table.Add("xml", MakeRestXML(xml_data))
 
             Dim result_xml As String = HTTPSend_PostData(getSaveUrlString, Table, -1)
             If result_xml Is Nothing Then Return

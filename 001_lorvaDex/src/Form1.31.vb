@@ -101,14 +101,14 @@ Partial Public Class Form1
 
             Dim fs As New FileStream(newfilename, FileMode.Open, FileAccess.Read, FileShare.Read)
             ' VB array bounds are inclusive, so the buffer holds exactly fs.Length bytes.
-            Dim foo(fs.Length - 1) As Byte
+            Dim paint_bytes(fs.Length - 1) As Byte
 
-            fs.Read(foo, 0, foo.Length)
+            fs.Read(paint_bytes, 0, paint_bytes.Length)
             fs.Close()
 
             If objPic.CheckBox_InFile.Checked Then
                 Dim pdfAttachment As PDFFileAttachment = New PDFFileAttachment()
-                pdfAttachment.Data = foo
+                pdfAttachment.Data = paint_bytes
                 pdfAttachment.Description = objPic.TextBoxX2.Text
                 pdfAttachment.FileName = System.IO.Path.GetFileName(newfilename)
                 ' Add the attachment

@@ -17,7 +17,7 @@ Partial Public Class Form1
         If ButtonItem_ViewMenu.Tag = 3 Then ButtonItem_Window_Click(ButtonItem_ViewMenu, Nothing)
     End Sub
     Private Sub ButtonItem_NewWhitePage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem_NewWhitePage.Click, ButtonItem_NewSharePage.Click
-        Dim sun_filename As String
+        Dim new_filename As String
         Dim default_title As String = "", default_postfix As String = ""
         If (DirectCast(sender, DevComponents.DotNetBar.ButtonItem).Name = "ButtonItem_NewWhitePage") Then
             default_title = My.Resources.TEXT_WHITEBOARD
@@ -100,7 +100,7 @@ Partial Public Class Form1
         Next
 
         ' This is plain concatenation, so g_ekitpath must end with a directory separator.
-        sun_filename = g_ekitpath + g_courseid + default_postfix
+        new_filename = g_ekitpath + g_courseid + default_postfix
         ' Create the document instance.
         Dim document2 As New O2S.Components.PDF4NET.PDFDocument()
         ' Set the serial number (optional step, only needed in commercial version).
@@ -111,7 +111,7 @@ Partial Public Class Form1
         ' Add the bookmark for the page.
         Dim bookmark2 As O2S.Components.PDF4NET.PDFBookmark = CreateBookmark(String.Format(My.Resources.LABEL_PAGE, "1"), New PDFRgbColor(Color.Black), O2S.Components.PDFView4NET.PDFBookmarkDisplayStyle.Regular, document2.Pages(0))
         document2.Bookmarks.Add(bookmark2)
-        document2.Save(sun_filename)
+        document2.Save(new_filename)
         document2 = Nothing
 
         Dim newMDIChild As FormDocument = New FormDocument()
@@ -120,23 +120,23 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
         newMDIChild.frmForm1 = Me
-        newMDIChild.FileName = sun_filename
+        newMDIChild.FileName = new_filename
         newMDIChild.Text = default_title
         newMDIChild.ViewMode = "viewtab"
-        newMDIChild.FileName = sun_filename
-        newMDIChild.PdfFileName = Path.GetFileName(sun_filename)
+        newMDIChild.FileName = new_filename
+        newMDIChild.PdfFileName = Path.GetFileName(new_filename)
         newMDIChild.PdfDocument1.SerialNumber = "YOUR-PDFVIEW4NET-SERIAL"
         newMDIChild.docuemnt_open = True
         ' These three lists are kept in step, one entry per opened file, and are cleared together
         ' on reload.
-        g_tempfiles.Add(sun_filename)
-        g_pdffiles.Add(Path.GetFileName(sun_filename))
+        g_tempfiles.Add(new_filename)
+        g_pdffiles.Add(Path.GetFileName(new_filename))
         g_titles.Add(default_title)
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
 
-        newMDIChild.PdfDocument1.FilePath = sun_filename
+        newMDIChild.PdfDocument1.FilePath = new_filename
         newMDIChild.PdfPageView1.PageDisplayLayout = PDFPageDisplayLayout.Single
         If CheckBoxItem_ToolTips.Checked = True Then
             newMDIChild.PdfPageView1.AnnotationToolTips = New PDFAnnotationToolTip()
@@ -167,7 +167,7 @@ Partial Public Class Form1
         For p = 0 To newMDIChild.PdfDocument1.PageCount - 1
             save_AnnotationInfo(p, newMDIChild)
         Next
-        newMDIChild.xmlFileName = Path.ChangeExtension(sun_filename, ".xml")
+        newMDIChild.xmlFileName = Path.ChangeExtension(new_filename, ".xml")
 
         newMDIChild.Show()
         ' The ratio is 9/37 of the client width, so a width of 740 gives 180. The lower split gets

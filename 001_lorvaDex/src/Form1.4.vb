@@ -338,8 +338,8 @@ Partial Public Class Form1
                         ' of days. For example, with "7", a file 8 days old is deleted and one 7
                         ' days old is kept.
                         If localcash <> "" Then     '0の時は宣言のみ
-                            Dim Stm As DateTime = File.GetLastWriteTime(Files(i))
-                            If DateDiff(DateInterval.Day, Stm, Now) > CInt(localcash) Then       '日
+                            Dim last_write As DateTime = File.GetLastWriteTime(Files(i))
+                            If DateDiff(DateInterval.Day, last_write, Now) > CInt(localcash) Then       '日
                                 File.Delete(Files(i))
                             End If
                         End If
@@ -349,8 +349,8 @@ Partial Public Class Form1
                 If zcashFiles.Length > 0 Then
                     For i = 0 To zcashFiles.Length - 1
                         If localcash <> "" Then     '0の時は宣言のみ
-                            Dim Stm As DateTime = File.GetLastWriteTime(zcashFiles(i))
-                            If DateDiff(DateInterval.Day, Stm, Now) > CInt(localcash) Then       '日
+                            Dim last_write As DateTime = File.GetLastWriteTime(zcashFiles(i))
+                            If DateDiff(DateInterval.Day, last_write, Now) > CInt(localcash) Then       '日
                                 File.Delete(zcashFiles(i))
                             End If
                         End If
@@ -376,9 +376,9 @@ Partial Public Class Form1
         Dim path_temp As String = System.IO.Path.GetTempPath    'テンポラリディレクトリに出力する
         ' The per-user temp folder is named by the Base64 of the UTF-8 user name. For example,
         ' "abc" gives "YWJj".
-        Dim Vno As String = System.Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(g_username))
-        If File.Exists(path_temp + CStr(Vno) + "\course.tmp") Then
-            File.Delete(path_temp + CStr(Vno) + "\course.tmp")
+        Dim user_folder As String = System.Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(g_username))
+        If File.Exists(path_temp + user_folder + "\course.tmp") Then
+            File.Delete(path_temp + user_folder + "\course.tmp")
         End If
 
         'ショートカットキー解除 2016/01/22                '登録解除しなくても強制終了なため残らない

@@ -884,12 +884,12 @@ Partial Public Class Form1
 
                 If frm1.Type = O2S.Components.PDFView4NET.Annotations.PDFAnnotationType.FreeText Then
                     Dim tmpimg As PDFImageAppearance = New PDFImageAppearance
-                    Dim fox As Integer
+                    Dim page_rotation As Integer
                     ' On a page rotated 90 or 270 degrees, the rectangle's width sets the bitmap
                     ' height and its height sets the bitmap width.
-                    fox = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Rotation
+                    page_rotation = newForm.PdfDocument1.Pages(newForm.PdfPageView1.PageNumber).Rotation
                     Dim bmpw, bmph As Integer
-                    If fox = 0 Or fox = 180 Then
+                    If page_rotation = 0 Or page_rotation = 180 Then
                         ' Each side is divided by 0.7 and rounded to a whole pixel when assigned
                         ' to Integer. A 140 x 70 rectangle gives a 200 x 100 bitmap, and a width
                         ' of 100 gives 142.857, stored as 143.

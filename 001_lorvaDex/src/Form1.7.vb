@@ -686,10 +686,10 @@ Partial Public Class Form1
                 End If
             End If
             If ss(0) = "pooling" Then
-                Process_Pooling(FormDoc, ss)
+                Process_Poll(FormDoc, ss)
             End If
             If ss(0) = "pooling_response" Then
-                Process_Pooling_Response(FormDoc, ss)
+                Process_Poll_Response(FormDoc, ss)
             End If
             If ss(0) = "control-clear" Then
                 Process_Control_Clear(FormDoc, ss)

@@ -18,7 +18,7 @@ Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
 
-    Private Sub Process_Pooling(ByVal newForm As FormDocument, ByVal str_val() As String)
+    Private Sub Process_Poll(ByVal newForm As FormDocument, ByVal str_val() As String)
 
         If str_val.Length < 3 OrElse CInt(str_val(2)) < 0 Then
             Exit Sub
@@ -107,7 +107,7 @@ Partial Public Class Form1
         FormQResponse1.Dispose()
     End Sub
 
-    Private Sub Process_Pooling_Response(ByVal newForm As FormDocument, ByVal str_val() As String)
+    Private Sub Process_Poll_Response(ByVal newForm As FormDocument, ByVal str_val() As String)
 
         Dim i, select_pos As Integer
         Dim tmp_select_str() As String

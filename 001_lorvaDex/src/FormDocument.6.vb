@@ -225,8 +225,8 @@ Partial Public Class FormDocument
                 Dim ts As Integer = CInt(PdfDocument1.Pages.Item(Me.PdfPageView1.PageNumber).Rotation)
 
                 Dim sts As New PDFStampAnnotation
-                Dim stsia As New PDFImageAppearance(CType(p_img, Bitmap))
-                sts.Appearance = stsia
+                Dim sts_appearance As New PDFImageAppearance(CType(p_img, Bitmap))
+                sts.Appearance = sts_appearance
                 sts.Contents = My.Resources.TEXT_PICTURE
                 ' The number is the page's annotation count plus one, taken before the add. With 2
                 ' existing annotations the subject ends in 3.
@@ -320,9 +320,9 @@ Partial Public Class FormDocument
             ElseIf frmForm1.g_videomode = True Then
                 PdfPageView1.Cursor = Cursors.WaitCursor
                 Dim sts As New PDFStampAnnotation
-                Dim stsia As New PDFImageAppearance()
-                stsia.Image = CType(My.Resources.videoblack, Bitmap)
-                sts.Appearance = stsia
+                Dim sts_appearance As New PDFImageAppearance()
+                sts_appearance.Image = CType(My.Resources.videoblack, Bitmap)
+                sts.Appearance = sts_appearance
                 sts.Contents = My.Resources.TEXT_VIDEOFILE
                 sts.Subject = My.Resources.TEXT_VIDEOFILE & (PdfDocument1.Pages.Item(Me.PdfPageView1.PageNumber).Annotations.Count + 1)
                 sts.Icon = 14

@@ -1,7 +1,7 @@
 ''' <summary>
-''' A student answers a received quiz (Form1.Process_Pooling fills it) within timelimit seconds.
+''' A student answers a received quiz (Form1.Process_Poll fills it) within timelimit seconds.
 ''' One choice may be ticked. The answer goes back to request_ip as pooling_response:
-''' n,choice,b64(name),seconds taken,request_ip,room,group (Form1.Process_Pooling_Response).
+''' n,choice,b64(name),seconds taken,request_ip,room,group (Form1.Process_Poll_Response).
 ''' </summary>
 Public Class FormQResponse
 

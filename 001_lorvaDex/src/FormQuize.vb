@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The teacher composes a single-answer question with 2 to 6 choices and a time limit, and sends
 ''' it as pooling: b64(question),n,seconds,b64(choice 1..n),mode,teacher IP,b64(teacher), to which
-''' sendBroadcastMessage adds room and group (Form1.Process_Pooling reads this layout).
+''' sendBroadcastMessage adds room and group (Form1.Process_Poll reads this layout).
 ''' </summary>
 Public Class FormQuize
 

@@ -68,7 +68,7 @@ Public Class testCompare
         Dim dl As Date
         ' RFC 822 style pubDate formats, parsed with en-US day and month names; a date matching
         ' none throws FormatException.
-        Dim Dtextr As String() = New String(6) {"ddd, d MMM yyyy HH':'mm':'ss zzz", _
+        Dim date_formats As String() = New String(6) {"ddd, d MMM yyyy HH':'mm':'ss zzz", _
                                          "ddd, d MMM yyyy H':'m':'s zzz", _
                                          "d MMM yyyy HH':'mm':'ss zzz", _
                                          "ddd, d MMM yyyy HH':'mm':'ss", _
@@ -76,8 +76,8 @@ Public Class testCompare
                                          "d MMM yyyy HH':'mm':'ss", _
                                          "r"}
 
-        dr = DateTime.ParseExact(CType(right, RssItem).pubDate, Dtextr, Globalization.CultureInfo.GetCultureInfo("en-US"), Globalization.DateTimeStyles.None)
-        dl = DateTime.ParseExact(CType(left, RssItem).pubDate, Dtextr, Globalization.CultureInfo.GetCultureInfo("en-US"), Globalization.DateTimeStyles.None)
+        dr = DateTime.ParseExact(CType(right, RssItem).pubDate, date_formats, Globalization.CultureInfo.GetCultureInfo("en-US"), Globalization.DateTimeStyles.None)
+        dl = DateTime.ParseExact(CType(left, RssItem).pubDate, date_formats, Globalization.CultureInfo.GetCultureInfo("en-US"), Globalization.DateTimeStyles.None)
         ' A later first item returns -1, so it sorts ahead.
         If Date.Compare(dr, dl) > 0 Then
             Return -1

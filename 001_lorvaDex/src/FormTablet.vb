@@ -41,7 +41,7 @@ Public Class FormTablet
         System.Diagnostics.Trace.WriteLine("change prs=" + CStr(prs) + " stat=" + CStr(e.pkts.pkStatus))
     End Sub
     Private Sub m_wtMessenger_CursorMove(ByVal e As PacketEventArgs)
-        Dim deta As Integer
+        Dim dot_size As Integer
         Dim pen_x As Integer
         Dim pen_y As Integer
         pen_px = e.pkts.pkX
@@ -58,13 +58,13 @@ Public Class FormTablet
         cur_point.X = pen_x
         cur_point.Y = pen_y
         Cursor.Position = cur_point
-        deta = 1
+        dot_size = 1
         ' Pressure sets the size of the square mark: above 400 gives 2, above 700 gives 3, above
         ' 900 gives 4, above 1000 gives 5. A reading of 800 draws a 3x3 square.
-        If prs > 400 Then deta = 2
-        If prs > 700 Then deta = 3
-        If prs > 900 Then deta = 4
-        If prs > 1000 Then deta = 5
+        If prs > 400 Then dot_size = 2
+        If prs > 700 Then dot_size = 3
+        If prs > 900 Then dot_size = 4
+        If prs > 1000 Then dot_size = 5
         ' Only pressure above zero draws or taps; otherwise the pen just moves the cursor.
         If prs > 0 Then
             ' The regions are tested independently, so a point inside more than one region
@@ -80,7 +80,7 @@ Public Class FormTablet
             End If
             ' Marks are drawn relative to this form, so points left of or above it are dropped.
             If pen_x - Me.Left < 0 Or pen_y - Me.Top < 0 Then Exit Sub
-            gx.FillRectangle(Drawing.Brushes.Black, pen_x - Me.Left, pen_y - Me.Top, deta, deta)
+            gx.FillRectangle(Drawing.Brushes.Black, pen_x - Me.Left, pen_y - Me.Top, dot_size, dot_size)
             PictureBox1.Invalidate()
             modify_flag = True
         End If
