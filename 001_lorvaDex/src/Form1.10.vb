@@ -92,8 +92,8 @@ Partial Public Class Form1
             LabelItem_Status.Text = My.Resources.STATUS_REMOTE_INVALID & str_val(0)
             Exit Sub
         End If
-        SharedPageCount(newForm, split_string(WM_CLOSE))
-        change_PageNumber(newForm, split_string(WM_CLOSE))
+        SharedPageCount(newForm, split_string(16))
+        change_PageNumber(newForm, split_string(16))
 
         myfreetext_annotation = New iViewerPDFFreeTextAnnotation
         myfreetext_annotation.Author = DecodeBase64(split_string(0))

@@ -439,7 +439,7 @@ Partial Public Class Form1
                         End If
 
                         fam_font1 = My.Resources.PRINT_FONT
-                        siz_font1 = WAC_BUTTON5_UP
+                        siz_font1 = 10
                         If reader.GetAttribute("FontName") <> "" Then
                             fam_font1 = reader.GetAttribute("FontName")
                         End If
@@ -563,7 +563,7 @@ Partial Public Class Form1
                         End If
 
                         fam_font1 = My.Resources.PRINT_FONT
-                        siz_font1 = WAC_BUTTON5_UP
+                        siz_font1 = 10
                         If reader.GetAttribute("FontName") <> "" Then
                             fam_font1 = reader.GetAttribute("FontName")
                         End If

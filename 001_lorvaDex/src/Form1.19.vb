@@ -169,7 +169,7 @@ Partial Public Class Form1
         ReDim newForm.all_annotation_cnt(newForm.PdfDocument1.PageCount + 1)
         ' The upper bound is (PageCount + 1) * 10, so a 100-page document gets bound 1010, that is
         ' 1011 slots.
-        ReDim newForm.bookmark_info((newForm.PdfDocument1.PageCount + 1) * WAC_BUTTON5_UP)
+        ReDim newForm.bookmark_info((newForm.PdfDocument1.PageCount + 1) * 10)
 
         '↓は不動なので追加。CheckBoxItem_Multipageを修正時これもコピー！
         newForm.PdfPageView1.PageDisplayLayout = PDFPageDisplayLayout.SinglePage

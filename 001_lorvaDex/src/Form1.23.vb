@@ -1019,7 +1019,7 @@ Partial Public Class Form1
                 ' timer rejects a value of zero or less. For example, 1000 * 5 polls every 5000
                 ' ms.
                 If g_serverversion < 3 Then
-                    Timer2.Interval = serverMessgae_Interval * max_bookmark_count
+                    Timer2.Interval = serverMessgae_Interval * 1000
                     Timer2.Enabled = True
                 Else
                     sseStart()
@@ -1036,7 +1036,7 @@ Partial Public Class Form1
 
 
                     If g_serverversion < 3 Then
-                        Timer2.Interval = serverMessgae_Interval * max_bookmark_count
+                        Timer2.Interval = serverMessgae_Interval * 1000
                         Timer2.Enabled = True
                     Else
                         sseStart()

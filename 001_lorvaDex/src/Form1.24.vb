@@ -611,7 +611,7 @@ Partial Public Class Form1
             url = url & "&reset=yes"
         End If
 
-        eventSource = New EventSource(New Uri(url), max_bookmark_count)
+        eventSource = New EventSource(New Uri(url), 1000)
         AddHandler eventSource.StateChanged, AddressOf eventSource_stateChaged
         AddHandler eventSource.EventReceived, AddressOf eventSource_eventReceived
         eventSource.Start(cts.Token)

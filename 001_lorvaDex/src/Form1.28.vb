@@ -516,9 +516,9 @@ Partial Public Class Form1
 
     Private Sub ColorPicker_Line_PopupOpen(ByVal sender As System.Object, ByVal e As DevComponents.DotNetBar.PopupOpenEventArgs) Handles ColorPicker_Line.PopupOpen
         ColorPicker_Line.SubItems(0).Text = My.Resources.COLORPICKER_1
-        ' The "no line" item is added only while the sub-item count equals WAC_BUTTON5_UP (10).
+        ' The "no line" item is added only while the sub-item count equals 10.
         ' Adding it raises the count to 11, so reopening the popup never adds a second copy.
-        If (ColorPicker_Line.SubItems.Count = WAC_BUTTON5_UP) Then
+        If (ColorPicker_Line.SubItems.Count = 10) Then
             ColorPicker_Line_ButtonItem = New DevComponents.DotNetBar.ButtonItem
             ColorPicker_Line_ButtonItem.Text = My.Resources.COLORPICKER_NOLINE
             ColorPicker_Line_ButtonItem.BeginGroup = True

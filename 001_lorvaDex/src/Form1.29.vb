@@ -53,7 +53,7 @@ Partial Public Class Form1
             ColorPicker_BoxLine.SubItems(9).Text = My.Resources.COLORPICKER_LINE
         End If
 
-        If ColorPicker_BoxLine.SubItems.Count = WAC_BUTTON5_UP Then
+        If ColorPicker_BoxLine.SubItems.Count = 10 Then
             ColorPicker_BoxLine_ButtonItem = New ButtonItem()
             ColorPicker_BoxLine_ButtonItem.Text = My.Resources.COLORPICKER_NOLINE
             ColorPicker_BoxLine_ButtonItem.BeginGroup = True
@@ -338,7 +338,7 @@ Partial Public Class Form1
         End If
 
 
-        If ColorPicker_BackColor.SubItems.Count = WAC_BUTTON5_UP Then
+        If ColorPicker_BackColor.SubItems.Count = 10 Then
             ColorPicker_BackColor_ButtonItem = New ButtonItem()
             ColorPicker_BackColor_ButtonItem.Text = My.Resources.COLORPICKER_NOFILL
             ColorPicker_BackColor_ButtonItem.BeginGroup = True

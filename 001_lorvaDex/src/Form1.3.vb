@@ -37,9 +37,9 @@ Partial Public Class Form1
             message = m.WParam
             lParam = m.LParam
 
-            ' The WParam code picks the button. Code 4 turns to the previous page and
+            ' The WParam code picks the button. WAC_BUTTON2_UP turns to the previous page and
             ' WAC_BUTTON5_UP to the next.
-            If message = 4 Then
+            If message = WAC_BUTTON2_UP Then
                 ButtonItem_Left_Click(ButtonItem_Left, Nothing)
             End If
             If message = WAC_BUTTON5_UP Then

@@ -265,7 +265,7 @@ Partial Public Class Form1
                 If g_opencourse Then
                     If g_iesSucess And g_messagemode Then
                         If g_serverversion < 3 Then
-                            Timer2.Interval = serverMessgae_Interval * max_bookmark_count
+                            Timer2.Interval = serverMessgae_Interval * 1000
                             Timer2.Enabled = True
                         Else
                             sseStart()
@@ -279,7 +279,7 @@ Partial Public Class Form1
                 Download_Contents()
                 If g_iesSucess And g_messagemode Then
                     If g_serverversion < 3 Then
-                        Timer2.Interval = serverMessgae_Interval * max_bookmark_count
+                        Timer2.Interval = serverMessgae_Interval * 1000
                         Timer2.Enabled = True
                     Else
                         sseStart()

@@ -284,10 +284,10 @@ Partial Public Class Form1
 
                 message_string = message_string & CType(newForm.PdfPageView1.PageNumber, String) & vbCtrlA
                 message_string = message_string & o_annot.ID
-                ' max_bookmark_count caps the length of an ink message sent inline. At or above
+                ' 1000 characters cap the length of an ink message sent inline. At or above
                 ' it, the stroke data is uploaded as a string and only a short reference is
                 ' broadcast and recorded.
-                If message_string.Length < max_bookmark_count Then
+                If message_string.Length < 1000 Then
                     If send_client Then
                         sendBroadcastMessage("annotation-ink", message_string)
                         LabelItem_Status.Text = My.Resources.STATUS_SENT_PEN

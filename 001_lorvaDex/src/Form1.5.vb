@@ -250,7 +250,7 @@ Partial Public Class Form1
         splash.Show()
 
         'splash time duration
-        System.Threading.Thread.Sleep(max_bookmark_count)
+        System.Threading.Thread.Sleep(1000)
         splash.Close()
         splash.Dispose()
         Me.Activate()

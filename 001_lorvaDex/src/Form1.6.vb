@@ -21,7 +21,6 @@ Imports System.Text
 Partial Public Class Form1
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
-    Private Const max_bookmark_count As Integer = 1000
 
 
     ''' <summary>
@@ -251,7 +250,7 @@ Partial Public Class Form1
         ' CompareExchange with equal values is only an atomic read of stopFlg.
         While Interlocked.CompareExchange(stopFlg, 0, 0) = 0
             ' Waits 1000 ms before each receive.
-            System.Threading.Thread.Sleep(max_bookmark_count)
+            System.Threading.Thread.Sleep(1000)
             ' Receive overwrites this endpoint with the sender's address, which the filters below
             ' use.
             Dim RemoteIpEndPoint As New System.Net.IPEndPoint(System.Net.IPAddress.Any, vnc_port_admin)

@@ -106,7 +106,7 @@ Partial Public Class Form1
                 End If
                 Dim wRandom As Random = New Random()                ' 乱数発生オブジェクトを生成
                 Dim a As Integer = wRandom.Next(5)
-                System.Threading.Thread.Sleep(max_bookmark_count * a)
+                System.Threading.Thread.Sleep(1000 * a)
 
                 formVNC.WindowState = FormWindowState.Normal
                 formVNC.Bounds = System.Windows.Forms.Screen.AllScreens(a1).Bounds

@@ -600,13 +600,13 @@ Partial Public Class FormDocument
                 Dim pos_y As Integer = GetScrollPos(PdfPageView1.Handle, 1) - mouse_variation_y
 
                 If SetScrollPos(PdfPageView1.Handle, 1, pos_y, True) <> -1 Then
-                    PostMessageA(PdfPageView1.Handle, WM_VSCROLL, 4 + (65536 * pos_y), 0)
+                    PostMessageA(PdfPageView1.Handle, WM_VSCROLL, SB_THUMBPOSITION + (65536 * pos_y), 0)
                 End If
             ElseIf mouse_variation_x > 10 Or mouse_variation_x < -10 Then
                 Dim pos_x As Integer = GetScrollPos(PdfPageView1.Handle, 0) - (mouse_variation_x * 2)
 
                 If SetScrollPos(PdfPageView1.Handle, 0, pos_x, True) <> -1 Then
-                    PostMessageA(PdfPageView1.Handle, WM_HSCROLL, 4 + (65536 * pos_x), 0)
+                    PostMessageA(PdfPageView1.Handle, WM_HSCROLL, SB_THUMBPOSITION + (65536 * pos_x), 0)
                 End If
             End If
 

@@ -2,7 +2,6 @@ Imports DevComponents.DotNetBar
 Imports Microsoft.Win32
 Partial Public Class FormOption
 
-    Private Const WAC_BUTTON5_UP As Integer = 10
 
     ''' <summary>
     ''' The inverse of Button1_Click: each control shows the current value. Values that OK saves
@@ -111,14 +110,14 @@ Partial Public Class FormOption
 
     ''' <summary>
     ''' As Form1's colour pickers: relabels the menu and, while the sub-item count is still
-    ''' WAC_BUTTON5_UP, adds the "no line" (or "no fill") item that clears the colour.
+    ''' 10, adds the "no line" (or "no fill") item that clears the colour.
     ''' </summary>
     Private Function PopupColorPicker(ByVal cp As ColorPickerButton, ByVal bi As ButtonItem) As ButtonItem
         Dim bFill As Boolean = cp Is ColorPickerButton_Rect_BackColor Or cp Is ColorPickerButton_Ellipse_BackColor
         cp.SubItems(0).Text = My.Resources.COLORPICKER_1
         cp.SubItems(7).Text = My.Resources.COLORPICKER_2
         cp.SubItems(9).Text = If(bFill, My.Resources.COLORPICKER_FILL, My.Resources.COLORPICKER_LINE)
-        If cp.SubItems.Count = WAC_BUTTON5_UP Then
+        If cp.SubItems.Count = 10 Then
             bi = New ButtonItem
             bi.Text = If(bFill, My.Resources.COLORPICKER_NOFILL, My.Resources.COLORPICKER_NOLINE)
             bi.BeginGroup = True
