@@ -259,9 +259,6 @@ Partial Public Class Form1
                     End If
                 End If
             Catch ex As System.Net.WebException
-                MsgBox(My.Resources.MSG_ERR_SERVER1, MsgBoxStyle.OkOnly, oTitle)
-                Cursor.Current = Cursors.Default
-                Exit Sub
             End Try
             f.Document_Change(False)
         Else
@@ -1223,12 +1220,6 @@ Partial Public Class Form1
                     End If
                 End If
             Catch ex As System.Net.WebException
-                MsgBox(My.Resources.MSG_ERR_SERVER1, MsgBoxStyle.OkOnly, oTitle)
-                Cursor.Current = Cursors.Default
-                If filename <> g_ekitpath & Path.GetFileNameWithoutExtension(pdffilename) & ".xml" And g_greenoption = False Then
-                    System.IO.File.Copy(filename, g_ekitpath & Path.GetFileNameWithoutExtension(pdffilename) & ".xml", True)
-                End If
-                Exit Sub
             End Try
             Document_Change(False, f)
         End If
