@@ -83,7 +83,7 @@ Public Class DialogLogin
                 ComboBox_CustCD.Focus()
                 Exit Sub
             End If
-            If frmForm1.g_CustCourseOnly Then
+            If frmForm1.g_CustCourseOnly And ComboBox_CustCD.Visible Then
                 If node_CustCD.Item(ComboBox_CustCD.SelectedIndex).InnerText = "PER" Then
                     MessageBox.Show(My.Resources.MSG_LIMITPERS, frmForm1.oTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ComboBox_CustCD.Focus()
@@ -99,6 +99,7 @@ Public Class DialogLogin
 
             Dim url_pw As String
             url_pw = frmForm1.server_URL & "?mode=password"
+            If frmForm1.g_servertype = 2 Then url_pw = frmForm1.server_URL & "/RestViewer.php?mode=password"
 
             Dim client_pw As New WebClient()
             If frmForm1.g_ProxySetting = False Then

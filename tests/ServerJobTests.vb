@@ -557,6 +557,29 @@ Public Class ServerJobTests
                        End Sub)
         f.ButtonItem_OpenSrv.RaiseClick()
         Assert.False(f.g_iesSucess Or f.g_Open_ServerSync Or f.g_Save_ServerSync)
+        ' On a server of type 2 the new password goes to its script too, also for one organisation when only its courses count.
+        Dim url = f.server_URL, asked As String = Nothing
+        f.g_servertype = 2
+        f.g_CustCourseOnly = True
+        Using l As New Net.HttpListener()
+            l.Prefixes.Add("http://127.0.0.1:18650/")
+            l.Start()
+            Task.Run(Sub()
+                         Do
+                             Dim c = l.GetContext()
+                             If c.Request.Url.Query.Contains("mode=password") Then asked = c.Request.Url.AbsolutePath
+                             Dim b = Text.Encoding.UTF8.GetBytes(If(c.Request.Url.Query.Contains("mode=auth"), "<XMLData><UserID>N001</UserID><UserName>New</UserName><CustCD>C02</CustCD><RequireChangePassword>1</RequireChangePassword><Message>Set</Message></XMLData>", "<XMLData/>"))
+                             c.Response.OutputStream.Write(b, 0, b.Length)
+                             c.Response.Close()
+                         Loop
+                     End Sub)
+            f.server_URL = "http://127.0.0.1:18650/srv"
+            script.Enqueue(Sub(d) Answer(d, Nothing, "newuser", "fresh1"))
+            script.Enqueue(Sub(d) Answer(d, Nothing, new1:="fresh2", new2:="fresh2"))
+            f.ButtonItem_OpenSrv.RaiseClick()
+            f.server_URL = url
+        End Using
+        Assert.Equal("/srv/RestViewer.php", asked)
     End Sub
 
     ' The required new password serves the rest of the session: the meeting's room list is asked for with it. The user is
