@@ -246,13 +246,13 @@ Partial Public Class Form1
         If width > height Then
             PrintDialog1.PrinterSettings.DefaultPageSettings.Landscape = True
             ' The later test wins, so the order matters. Only the first page is measured.
-            ' Examples: 1191 gives A3, 700 gives B4, 595 gives A5 even though it also passed the
-            ' B4 test, and 800 stays A4.
+            ' Examples: 1191 gives A3, 700 gives B5, 595 gives A5 even though it also passed the
+            ' B5 test, and 800 stays A4.
             If width > 842 Then
                 pagekind = PaperKind.A3
             End If
             If width < 720 Then
-                pagekind = PaperKind.B4
+                pagekind = PaperKind.B5
             End If
             If width <= 595 Then
                 pagekind = PaperKind.A5
@@ -262,7 +262,7 @@ Partial Public Class Form1
                 pagekind = PaperKind.A3
             End If
             If height < 720 Then
-                pagekind = PaperKind.B4
+                pagekind = PaperKind.B5
             End If
             If height <= 595 Then
                 pagekind = PaperKind.A5
