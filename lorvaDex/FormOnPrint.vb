@@ -341,13 +341,13 @@ Public Class FormOnPrint
         Dim course_id As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(print_course_id.Item(0).InnerText))
         Dim order As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(order_no.Item(0).InnerText))
         Dim amount As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(total_amount))
-        Dim post_data As String = target_url + "printService.do?SUB_TYPE=302&OPERATION=52&caller=lmAdmin.do" + _
+        Dim post_data As String = "SUB_TYPE=302&OPERATION=52&caller=lmAdmin.do" + _
                                     "&LoginID=" + HttpUtility.UrlEncode(loginid) + _
                                     "&Password=" + HttpUtility.UrlEncode(password) + _
                                     "&PRINT_COURSE=" + HttpUtility.UrlEncode(course_id) + _
                                     "&PRINT_ORDER=" + HttpUtility.UrlEncode(order) + _
                                     "&PRINT_AMOUNT=" + HttpUtility.UrlEncode(amount)
-        browser.WebBrowser1.Navigate(post_data)
+        browser.WebBrowser1.Navigate(target_url + "printService.do", "", Encoding.UTF8.GetBytes(post_data), "Content-Type: application/x-www-form-urlencoded" + vbCrLf)
         'Formの位置
         browser.Left = frmForm1.Left
         browser.Top = frmForm1.Top

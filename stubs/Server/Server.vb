@@ -604,7 +604,7 @@ Module Server
                 Return If(File.Exists(f), File.ReadAllBytes(f), Nothing)
             Case "printservice.do"
                 ' The payment page of an order (its fields in base64): nothing is paid here.
-                Return "Order " & utf8.GetString(Convert.FromBase64String(q("PRINT_ORDER") & "")) & ": not paid."
+                Return "Order " & utf8.GetString(Convert.FromBase64String(If(form("PRINT_ORDER"), q("PRINT_ORDER")) & "")) & ": not paid."
             Case "version.xml"
                 Return New XElement("modules", New XElement("module", New XAttribute("name", "lorvaDex.exe"), New XAttribute("version", Setting("version"))))
             Case "control.xml"
