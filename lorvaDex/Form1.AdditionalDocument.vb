@@ -193,7 +193,7 @@ Partial Public Class Form1
                         Exit Sub
                     End If
                     Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") & " " & "PDFのダウンロード終了" & " " & tempPath)
-                    FileCopy(tempPath, g_localpdf & "\" & g_pdffiles.Item(count))
+                    FileCopy(Path.ChangeExtension(tempPath, ".tmp"), g_localpdf & "\" & g_pdffiles.Item(count))
                     ' Stamping the server's Last-Modified makes the next HEAD comparison equal, so
                     ' the file is not fetched again.
                     System.IO.File.SetLastWriteTime(g_localpdf & "\" & g_pdffiles.Item(count), DateTime.Parse(strUpdate))

@@ -598,7 +598,7 @@ Partial Public Class Form1
                                 Return False
                             End If
                             Trace.WriteLine(DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss.fff") + " PDFのダウンロード終了 " + tmpfname)
-                            FileCopy(tmpfname, g_localpdf + "\" & g_pdffiles(idx))
+                            FileCopy(System.IO.Path.ChangeExtension(tmpfname, ".tmp"), g_localpdf + "\" & g_pdffiles(idx))
                             System.IO.File.SetLastWriteTime(g_localpdf + "\" & g_pdffiles(idx), DateTime.Parse(lastupd))
                         Else
                             tmpfname = System.IO.Path.ChangeExtension(tmpfname, ".tmp")

@@ -313,7 +313,7 @@ Public Class ServerJobTests
         ' C001's document list is left as it was.
         Dim index = Path.Combine(Host.ServerData(), "docs", "C001", "index.txt"), kept = File.ReadAllText(index)
         Try
-            Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentAskedAsListedBody), Meeting)
+            Host.Run(GetType(ServerJobTests), NameOf(AddedDocumentAskedAsListedBody), New Dictionary(Of String, String)(Meeting) From {{"localpdf_path", "localpdf"}})
         Finally
             File.WriteAllText(index, kept)
         End Try
@@ -323,11 +323,12 @@ Public Class ServerJobTests
     End Sub
 
     Public Shared Sub AddedDocumentAskedAsListedBody_Prepare(key As RegistryKey)
+        Directory.CreateDirectory(Path.Combine(Host.Work, "localpdf"))
         Host.OnDialog = Sub(d) SignIn(d, "teacher")
     End Sub
 
     ' In C001, whose Slides are zipped, each added document is asked for as it is listed: a plain PDF as .pdf, and with a
-    ' whiteboard open, a document the server lists as zipped as .zip.
+    ' whiteboard open, a document the server lists as zipped as .zip. Each one downloaded is kept in the local PDF folder, unpacked.
     Public Shared Sub AddedDocumentAskedAsListedBody(f As lorvaDex.Form1)
         Dim pick = Path.Combine(Host.Work, "plain.pdf")
         File.Copy(Path.Combine(Host.Root, "tests", "data", "book.pdf"), pick)
@@ -341,6 +342,8 @@ Public Class ServerJobTests
         File.AppendAllText(Path.Combine(Environment.GetEnvironmentVariable("SERVER_DATA"), "docs", "C001", "index.txt"), "packed.pdf,Packed,,true" & vbLf)
         f.ButtonItem_AddDoc.RaiseClick()
         Assert.Equal({"Introduction", "Slides", "plain.pdf", lorvaDex.My.Resources.Resources.TEXT_WHITEBOARD, "Packed"}, f.MdiChildren.Select(Function(c) c.Text).ToArray())
+        Assert.Equal(File.ReadAllBytes(pick), File.ReadAllBytes(Path.Combine(Host.Work, "localpdf", "packed.pdf")))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Host.Root, "stubs", "Server", "data", "docs", "C001", "slides.pdf")), File.ReadAllBytes(Path.Combine(Host.Work, "localpdf", "slides.pdf")))
     End Sub
 
     Public Shared Sub AddedDocumentJoinsMeetingBody_Prepare(key As RegistryKey)
