@@ -30,6 +30,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ButtonItem_Paint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem_Paint.Click
 
+        If GetFormDocument() Is Nothing Then Exit Sub
         Reset_Button_Checked()
 
         Const cst_BMPWIDTH As Integer = 800

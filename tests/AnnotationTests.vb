@@ -551,6 +551,13 @@ Public Class AnnotationTests
             Assert.Equal(Color.Red.ToArgb(), img.GetPixel(10, 300).ToArgb())
             Assert.Equal(Color.White.ToArgb(), img.GetPixel(100, 20).ToArgb())
         End Using
+        ' With a lab window active the comment tools stay on; Paint has no document and does nothing.
+        Dim lab As New lorvaDex.FormVLAB With {.MdiParent = f, .frmForm1 = f}
+        lab.Show()
+        Assert.Same(lab, f.ActiveMdiChild)
+        Assert.True(f.RibbonBar_Comment.Enabled)
+        f.ButtonItem_Paint.RaiseClick()
+        Assert.Empty(Directory.GetFiles(f.g_screencapturepath, "*.bmp"))
     End Sub
 
     <Fact>
