@@ -88,7 +88,7 @@ Partial Public Class FormDocument
             Dim png_path As String = frmForm1.g_screencapturepath & Pre_Name2 & ".png"
             Dim bmp_path As String = frmForm1.g_screencapturepath & Pre_Name2 & ".bmp"
 
-            Dim outFile As New IO.FileStream(png_path, FileMode.Open, FileAccess.Write, IO.FileShare.Write)
+            Dim outFile As New IO.FileStream(png_path, FileMode.Create, FileAccess.Write, IO.FileShare.Write)
             outFile.Write(Me.PdfFileAttachmentsView1.SelectedFileAttachment.Data, 0, Me.PdfFileAttachmentsView1.SelectedFileAttachment.Data.Length)
             outFile.Close()
 

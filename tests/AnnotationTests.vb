@@ -659,6 +659,10 @@ Public Class AnnotationTests
         Assert.Equal("edited drawing", att.Description)
         Dim png As String = Path.Combine(f.g_screencapturepath, "drawing.png")
         Assert.Equal(File.ReadAllBytes(png), att.Data)
+        ' The capture folder without the picture: the edit writes it there from the attachment.
+        File.Delete(png)
+        d.ToolStripMenuItem_EditFile.PerformClick()
+        Assert.Equal(File.ReadAllBytes(png), att.Data)
         ' An older drawing.png in the capture folder: the save embeds the attachment's own data.
         Using b As New Bitmap(2, 2)
             b.Save(png, Imaging.ImageFormat.Png)
