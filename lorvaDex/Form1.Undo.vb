@@ -363,16 +363,16 @@ Partial Public Class Form1
         End If
 
 
-        ' Undo of a move or resize: the recorded annotation is refreshed in the page's annotation
-        ' list.
+        ' Undo of a move or resize: the rectangle saved before it in reset_annotation_save is written
+        ' back, and the page's annotation list is refreshed.
         If form_doc.reset_Type = 3 Then
             Dim annotation As PDFAnnotation = form_doc.reset_annotation
-            annotation.PDFRectangle.LLX = form_doc.reset_annotation.PDFRectangle.LLX
-            annotation.PDFRectangle.LLY = form_doc.reset_annotation.PDFRectangle.LLY
-            annotation.PDFRectangle.URX = form_doc.reset_annotation.PDFRectangle.URX
-            annotation.PDFRectangle.URY = form_doc.reset_annotation.PDFRectangle.URY
-            annotation.PDFRectangle.Width = form_doc.reset_annotation.PDFRectangle.Width
-            annotation.PDFRectangle.Height = form_doc.reset_annotation.PDFRectangle.Height
+            annotation.PDFRectangle.LLX = form_doc.reset_annotation_save.PDFRectangle.LLX
+            annotation.PDFRectangle.LLY = form_doc.reset_annotation_save.PDFRectangle.LLY
+            annotation.PDFRectangle.URX = form_doc.reset_annotation_save.PDFRectangle.URX
+            annotation.PDFRectangle.URY = form_doc.reset_annotation_save.PDFRectangle.URY
+            annotation.PDFRectangle.Width = form_doc.reset_annotation_save.PDFRectangle.Width
+            annotation.PDFRectangle.Height = form_doc.reset_annotation_save.PDFRectangle.Height
             ' Same recount as in the restore branch. last_cnt is read before save_AnnotationInfo
             ' changes the page count.
             Dim last_cnt As Integer = form_doc.all_annotation_cnt(form_doc.PdfPageView1.PageNumber)
