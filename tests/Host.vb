@@ -37,6 +37,22 @@ Public Module Host
         End Get
     End Property
 
+    ''' <summary>A server of the test's own on port 18650: each request is answered with reply(request) until it is disposed.</summary>
+    Public Function Listen(reply As Func(Of Net.HttpListenerRequest, String)) As Net.HttpListener
+        Dim l As New Net.HttpListener()
+        l.Prefixes.Add("http://127.0.0.1:18650/")
+        l.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Do
+                                         Dim c = l.GetContext()
+                                         Dim b = Text.Encoding.UTF8.GetBytes(reply(c.Request))
+                                         c.Response.OutputStream.Write(b, 0, b.Length)
+                                         c.Response.Close()
+                                     Loop
+                                 End Sub)
+        Return l
+    End Function
+
     ''' <summary>Starts the server stand-in once for the test run, on a copy of its data.</summary>
     Public Function ServerData() As String
         SyncLock GetType(Host)

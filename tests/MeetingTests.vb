@@ -577,19 +577,11 @@ Public Class MeetingTests
         Wait(Function() f.LabelItem_MeetingStatus.Text <> "")
         Assert.StartsWith(lorvaDex.My.Resources.Resources.TEXT_HAED_ELAPSE, f.LabelItem_MeetingStatus.Text)
         ' A reply without the separator, such as an error text, is passed over and the polling goes on.
-        Using l As New Net.HttpListener()
-            l.Prefixes.Add("http://127.0.0.1:18650/")
-            l.Start()
-            Dim asked As Boolean = False
-            Task.Run(Sub()
-                         Do
-                             Dim c = l.GetContext()
-                             Dim b = Text.Encoding.UTF8.GetBytes("Service unavailable")
-                             c.Response.OutputStream.Write(b, 0, b.Length)
-                             c.Response.Close()
-                             asked = asked Or c.Request.Url.Query.Contains("mode=cost")
-                         Loop
-                     End Sub)
+        Dim asked As Boolean = False
+        Using Host.Listen(Function(r)
+                              asked = asked Or r.Url.Query.Contains("mode=cost")
+                              Return "Service unavailable"
+                          End Function)
             Dim url = f.server_URL
             f.server_URL = "http://127.0.0.1:18650"
             Wait(Function() asked)

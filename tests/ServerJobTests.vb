@@ -564,18 +564,10 @@ Public Class ServerJobTests
         Dim url = f.server_URL, asked As String = Nothing
         f.g_servertype = 2
         f.g_CustCourseOnly = True
-        Using l As New Net.HttpListener()
-            l.Prefixes.Add("http://127.0.0.1:18650/")
-            l.Start()
-            Task.Run(Sub()
-                         Do
-                             Dim c = l.GetContext()
-                             If c.Request.Url.Query.Contains("mode=password") Then asked = c.Request.Url.AbsolutePath
-                             Dim b = Text.Encoding.UTF8.GetBytes(If(c.Request.Url.Query.Contains("mode=auth"), "<XMLData><UserID>N001</UserID><UserName>New</UserName><CustCD>C02</CustCD><RequireChangePassword>1</RequireChangePassword><Message>Set</Message></XMLData>", "<XMLData/>"))
-                             c.Response.OutputStream.Write(b, 0, b.Length)
-                             c.Response.Close()
-                         Loop
-                     End Sub)
+        Using Host.Listen(Function(r)
+                              If r.Url.Query.Contains("mode=password") Then asked = r.Url.AbsolutePath
+                              Return If(r.Url.Query.Contains("mode=auth"), "<XMLData><UserID>N001</UserID><UserName>New</UserName><CustCD>C02</CustCD><RequireChangePassword>1</RequireChangePassword><Message>Set</Message></XMLData>", "<XMLData/>")
+                          End Function)
             f.server_URL = "http://127.0.0.1:18650/srv"
             script.Enqueue(Sub(d) Answer(d, Nothing, "newuser", "fresh1"))
             script.Enqueue(Sub(d) Answer(d, Nothing, new1:="fresh2", new2:="fresh2"))
