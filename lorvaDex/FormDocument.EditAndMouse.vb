@@ -43,7 +43,7 @@ Partial Public Class FormDocument
 
         If TabControl1.SelectedTab.Equals(TabItem6) Then
 
-            If AdvTree2.SelectedNode.Level = 0 Then
+            If AdvTree2.SelectedNode Is Nothing OrElse AdvTree2.SelectedNode.Level = 0 Then
                 Exit Sub
             End If
             selected_annotation = CType(AdvTree2.SelectedNode.Tag, PDFAnnotation)
@@ -72,6 +72,7 @@ Partial Public Class FormDocument
     Private Sub ToolStripMenuItem_EditFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_EditFile.Click
 
         If TabControl1.SelectedTab.Equals(TabItem3) Then
+            If Me.PdfFileAttachmentsView1.SelectedFileAttachment Is Nothing Then Exit Sub
             If IO.Path.GetExtension(Me.PdfFileAttachmentsView1.SelectedFileAttachment.FileName).ToLower = ".avi" Then
                 Dim S_FileName As String = frmForm1.g_screencapturepath & IO.Path.GetFileName(Me.PdfFileAttachmentsView1.SelectedFileAttachment.FileName)
                 If IO.File.Exists(S_FileName) Then
@@ -165,7 +166,7 @@ Partial Public Class FormDocument
 
         If TabControl1.SelectedTab.Equals(TabItem6) Then
 
-            If AdvTree2.SelectedNode.Level = 1 Then
+            If AdvTree2.SelectedNode IsNot Nothing AndAlso AdvTree2.SelectedNode.Level = 1 Then
                 selected_annotation = CType(AdvTree2.SelectedNode.Tag, PDFAnnotation)
                 PdfPageView1_AnnotationDoubleClick(Nothing, Nothing)
             End If

@@ -520,6 +520,11 @@ Public Class AnnotationTests
         Assert.Equal(3, Annots(d).Count)
         d.ToolStripMenuItem_DeleteFile.PerformClick()
         Assert.Equal(2, Annots(d).Count)
+        ' with no node selected, Delete and Edit on the tree do nothing
+        d.AdvTree2.SelectedNode = Nothing
+        d.ToolStripMenuItem_DeleteFile.PerformClick()
+        d.ToolStripMenuItem_EditFile.PerformClick()
+        Assert.Equal(2, Annots(d).Count)
         f.ButtonItem_Clear.RaiseClick()
         Assert.Equal(0, Annots(d).Count)
         Assert.Equal(0, Annots(SaveAndReopen(f)).Count)
@@ -690,6 +695,8 @@ Public Class AnnotationTests
         Host.OnDialog = Sub(dlg) dlg.DialogResult = DialogResult.OK
         d.ToolStripMenuItem_DeleteFile.PerformClick()
         Assert.Empty(d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment))
+        ' with no attachment selected, Edit does nothing
+        d.ToolStripMenuItem_EditFile.PerformClick()
         d = SaveAndReopen(f)
         Assert.Empty(d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment))
         Assert.Equal("drawing.png", Path.GetFileName(Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single().FileName))
