@@ -246,19 +246,19 @@ Partial Public Class FormDocument
 
             Dim p_path As String = frmForm1.g_screencapturepath & Pre_Name
 
-            If IO.Path.GetExtension(Pre_Name) = ".jpg" Then
+            If IO.Path.GetExtension(Pre_Name).ToLower = ".jpg" Then
                 Dim p_img As Image = Image.FromFile(g_path)
                 p_img.Save(p_path, Drawing.Imaging.ImageFormat.Jpeg)
                 p_img.Dispose()
             End If
 
-            If IO.Path.GetExtension(Pre_Name) = ".gif" Then
+            If IO.Path.GetExtension(Pre_Name).ToLower = ".gif" Then
                 Dim p_img As Image = Image.FromFile(g_path)
                 p_img.Save(p_path, Drawing.Imaging.ImageFormat.Gif)
                 p_img.Dispose()
             End If
 
-            If IO.Path.GetExtension(Pre_Name) = ".png" Then
+            If IO.Path.GetExtension(Pre_Name).ToLower = ".png" Then
                 Dim p_img As Image = Image.FromFile(g_path)
                 p_img.Save(p_path, Drawing.Imaging.ImageFormat.Png)
                 p_img.Dispose()

@@ -691,6 +691,20 @@ Public Class AnnotationTests
         f.ButtonItem_recaction.RaiseClick()
         Assert.Contains("|0|annotation-fileattachment-modify,", File.ReadAllText(f.g_recfile))
         Assert.Equal(File.ReadAllBytes(png), CType(d.selected_annotation, PDFFileAttachmentAnnotation).Data)
+        ' a placed picture whose extension is in upper case keeps its edit
+        Dim shot As String = Path.Combine(f.g_screencapturepath, "shot.PNG")
+        Using b As New Bitmap(40, 40)
+            b.Save(shot, Imaging.ImageFormat.Png)
+        End Using
+        Host.OnDialog = Sub(dlg) Choose(dlg, shot)
+        f.ButtonItem_FileAtt.RaiseClick()
+        Click(d, 100, 200)
+        f.ButtonItem_EditHand.RaiseClick()
+        Click(d, 105, 195)
+        d.ToolStripMenuItem_Edit.PerformClick()
+        Using img As New Bitmap(New MemoryStream(CType(d.selected_annotation, PDFFileAttachmentAnnotation).Data))
+            Assert.Equal(Color.Red.ToArgb(), img.GetPixel(10, 20).ToArgb())
+        End Using
         ' delete the document's attachment
         Host.OnDialog = Sub(dlg) dlg.DialogResult = DialogResult.OK
         d.ToolStripMenuItem_DeleteFile.PerformClick()
@@ -699,7 +713,7 @@ Public Class AnnotationTests
         d.ToolStripMenuItem_EditFile.PerformClick()
         d = SaveAndReopen(f)
         Assert.Empty(d.PdfDocument1.FileAttachments.Cast(Of PDFFileAttachment))
-        Assert.Equal("drawing.png", Path.GetFileName(Annots(d).OfType(Of PDFFileAttachmentAnnotation).Single().FileName))
+        Assert.Equal({"drawing.png", "shot.PNG"}, Annots(d).OfType(Of PDFFileAttachmentAnnotation).Select(Function(a) Path.GetFileName(a.FileName)).ToArray())
     End Sub
 
     ' ---- rules: every kind of annotation through the XML and restoreAnnotation ----
