@@ -347,8 +347,8 @@ Partial Public Class FormDocument
                 Dim appearance As PDFImageAppearance = DirectCast(note.Appearance, PDFImageAppearance)
                 Dim strmMemory As New MemoryStream
 
-                Dim image1 As Image = appearance.Image
-                image1.Save(strmMemory, Drawing.Imaging.ImageFormat.Png)
+                Dim image1 As Image = New Bitmap(appearance.Image)
+                image1.Save(g_path, Drawing.Imaging.ImageFormat.Bmp)
                 image1.Dispose()
                 strmMemory.Close()
 
