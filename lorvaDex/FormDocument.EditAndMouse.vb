@@ -385,6 +385,7 @@ Partial Public Class FormDocument
                 Dim bmp As New Bitmap(g_path)
                 bmp.MakeTransparent(Color.White)
                 bmp.Save(p_path, Drawing.Imaging.ImageFormat.Png)
+                bmp.Dispose()
 
                 IO.File.Delete(g_path)
 
