@@ -392,7 +392,7 @@ Partial Public Class FormDocument
                 PdfPageView1.BeginContentUpdate()
 
                 note.ModifiedDate = Now()
-                appearance.Image = CType(Image.FromFile(p_path), Bitmap)
+                appearance.Image = New Bitmap(New MemoryStream(IO.File.ReadAllBytes(p_path)))
                 note.Appearance = appearance
 
                 PdfPageView1.EndContentUpdate()
