@@ -198,12 +198,12 @@ Partial Public Class FormDocument
             If frmForm1.g_picturemode = True Then
                 PdfPageView1.Cursor = Cursors.WaitCursor
                 Dim p_img As Image = Image.FromFile(frmForm1.pic_filename)
-                ' A BMP is re-saved as PNG in the screen-capture folder. pic_filename takes the
-                ' .png extension, so the upload and ha_annotation use the PNG name.
+                ' A BMP is re-saved as PNG in the screen-capture folder. pic_filename then names
+                ' that copy, so the upload and ha_annotation use it.
                 If IO.Path.GetExtension(frmForm1.pic_filename).ToLower = ".bmp" Then
                     p_img.Save(frmForm1.g_screencapturepath & System.IO.Path.GetFileNameWithoutExtension(frmForm1.pic_filename) & ".png", System.Drawing.Imaging.ImageFormat.Png)
                     p_img.Dispose()
-                    frmForm1.pic_filename = System.IO.Path.ChangeExtension(frmForm1.pic_filename, ".png")
+                    frmForm1.pic_filename = frmForm1.g_screencapturepath & System.IO.Path.GetFileNameWithoutExtension(frmForm1.pic_filename) & ".png"
 
                     p_img = Image.FromFile(frmForm1.g_screencapturepath & System.IO.Path.GetFileName(frmForm1.pic_filename))
                 Else
@@ -211,12 +211,12 @@ Partial Public Class FormDocument
                     Dim extstr As String = IO.Path.GetExtension(frmForm1.pic_filename).ToLower()
 
                     ' An extension with upper-case letters is rewritten as a lower-case copy in
-                    ' the screen-capture folder.
+                    ' the screen-capture folder, which pic_filename then names.
                     If System.IO.Path.GetExtension(frmForm1.pic_filename) <> extstr Then
 
                         p_img.Save(frmForm1.g_screencapturepath & System.IO.Path.GetFileNameWithoutExtension(frmForm1.pic_filename) & extstr)
                         p_img.Dispose()
-                        frmForm1.pic_filename = System.IO.Path.ChangeExtension(frmForm1.pic_filename, extstr)
+                        frmForm1.pic_filename = frmForm1.g_screencapturepath & System.IO.Path.GetFileNameWithoutExtension(frmForm1.pic_filename) & extstr
                         p_img = Image.FromFile(frmForm1.g_screencapturepath & System.IO.Path.GetFileName(frmForm1.pic_filename))
                     End If
 
