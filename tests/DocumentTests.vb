@@ -527,7 +527,11 @@ Public Class DocumentTests
                                 d.DialogResult = DialogResult.Yes
                             ElseIf TypeOf d Is PrintPreviewDialog AndAlso Not shown Then
                                 shown = True
-                                Host.Pump(1000)
+                                ' the preview draws its pages in the background; a slow machine takes longer than a second
+                                Dim till As Date = Now.AddSeconds(10)
+                                Do
+                                    Host.Pump(200)
+                                Loop Until pages >= 3 OrElse Now > till
                                 d.Close()
                             ElseIf Not TypeOf d Is PrintPreviewDialog Then
                                 d.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
