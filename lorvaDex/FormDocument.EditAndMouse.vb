@@ -345,12 +345,10 @@ Partial Public Class FormDocument
 
 
                 Dim appearance As PDFImageAppearance = DirectCast(note.Appearance, PDFImageAppearance)
-                Dim strmMemory As New MemoryStream
 
                 Dim image1 As Image = New Bitmap(appearance.Image)
                 image1.Save(g_path, Drawing.Imaging.ImageFormat.Bmp)
                 image1.Dispose()
-                strmMemory.Close()
 
                 Dim l_check_dt As Date
                 l_check_dt = IO.File.GetLastWriteTime(g_path)
