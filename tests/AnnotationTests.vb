@@ -56,12 +56,6 @@ Public Class AnnotationTests
         Host.Pump(200)
     End Sub
 
-    ''' <summary>Answers Mono's open file dialog with a path.</summary>
-    Private Shared Sub Choose(d As Form, file As String)
-        d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-        CType(d.AcceptButton, Button).PerformClick()
-    End Sub
-
     ''' <summary>Saves with the ribbon's Save, closes the window and reopens the saved XML from the recent list.</summary>
     Private Shared Function SaveAndReopen(f As lorvaDex.Form1) As lorvaDex.FormDocument
         Dim d = f.GetFormDocument()

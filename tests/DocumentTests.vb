@@ -528,10 +528,7 @@ Public Class DocumentTests
                             ElseIf TypeOf d Is PrintPreviewDialog AndAlso Not shown Then
                                 shown = True
                                 ' the preview draws its pages in the background; a slow machine takes longer than a second
-                                Dim till As Date = Now.AddSeconds(10)
-                                Do
-                                    Host.Pump(200)
-                                Loop Until pages >= 3 OrElse Now > till
+                                Host.Pump(10000, Function() pages >= 3)
                                 d.Close()
                             ElseIf Not TypeOf d Is PrintPreviewDialog Then
                                 d.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
@@ -601,10 +598,7 @@ Public Class DocumentTests
                        Using c As New Net.WebClient()
                            c.UploadValues(f.serverMessage_URL & "?mode=send&from=T001&to=R1", New Specialized.NameValueCollection From {{"xml", line}})
                        End Using
-                       Dim till = Now.AddSeconds(5)
-                       Do
-                           Host.Pump(100)
-                       Loop Until Application.OpenForms.OfType(Of lorvaDex.FormFileShow).Any() Xor line.StartsWith("annotation-showend") Or Now > till
+                       Host.Pump(5000, Function() Application.OpenForms.OfType(Of lorvaDex.FormFileShow).Any() Xor line.StartsWith("annotation-showend"))
                        Return Application.OpenForms.OfType(Of lorvaDex.FormFileShow).FirstOrDefault()
                    End Function
         Dim url = f.serverRelayURL & "/getfile.php?room=R1&file=pic.png"

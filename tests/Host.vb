@@ -178,16 +178,16 @@ Public Module Host
         Return 1
     End Function
 
-    ''' <summary>Lets the window's queued work (timers, posted calls, downloads) run for a while.</summary>
     ''' <summary>Answers Mono's open or save file dialog with a path.</summary>
     Public Sub Choose(d As Form, file As String)
         d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
         CType(d.AcceptButton, Button).PerformClick()
     End Sub
 
-    Public Sub Pump(Optional ByVal milliseconds As Integer = 500)
+    ''' <summary>Lets the window's queued work (timers, posted calls, downloads) run for a while, or until done is true.</summary>
+    Public Sub Pump(Optional ByVal milliseconds As Integer = 500, Optional ByVal done As Func(Of Boolean) = Nothing)
         Dim till As Date = Now.AddMilliseconds(milliseconds)
-        Do While Now < till
+        Do While Now < till AndAlso (done Is Nothing OrElse Not done())
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop

@@ -189,10 +189,7 @@ Public Class SyncTests
     End Sub
 
     Private Shared Sub WaitFor(cond As Func(Of Boolean), what As String)
-        Dim till = Now.AddSeconds(10)
-        Do Until cond() Or Now > till
-            Host.Pump(100)
-        Loop
+        Host.Pump(10000, cond)
         Assert.True(cond(), what)
     End Sub
 
@@ -420,10 +417,7 @@ Public Class SyncTests
             n = annots.Count
             again = sent1 And Not firsts.Add(ss(0))
             Send(f, line)
-            Dim till = Now.AddSeconds(5)
-            Do Until done(ss) Or Now > till
-                Host.Pump(100)
-            Loop
+            Host.Pump(5000, Function() done(ss))
             Assert.True(done(ss), line)
             ' After the painting the page is sent again: a kind seen before is then a copy.
             sent1 = sent1 Or ss(0) = "annotation-paint"
